@@ -228,6 +228,31 @@ Partial Public NotInheritable Class ThisAddIn
         Return False
     End Function
 
+    ''' <summary>
+    ''' Adds the product's add-in file, from the Addins folder or else the Templates folder, to
+    ''' PowerPoint's add-ins and loads it; LoadBehavior 3 loads it at every start.
+    ''' </summary>
+    Private Sub LoadAddins()
+        Dim AddinFile As String = Me.ProductFiles & "Addins\" & Me.ProductAddin
+        If Not System.IO.File.Exists(AddinFile) Then AddinFile = Me.ProductFiles & "Templates\" & Me.ProductAddin
+        Me.PPTAddin = pApp.AddIns.Add(AddinFile)
+        Me.PPTAddin.Loaded = MsoTriState.msoTrue
+        Me.PPTAddin.AutoLoad = If(Me.LoadBehavior = 3, MsoTriState.msoTrue, MsoTriState.msoFalse)
+    End Sub
+
+    ''' <summary>
+    ''' Unloads and removes the product's add-in from PowerPoint's add-ins once its file is gone.
+    ''' </summary>
+    Private Sub RemoveAddins()
+        For i = pApp.AddIns.Count To 1 Step -1
+            Me.PPTAddin = pApp.AddIns(i)
+            If Me.PPTAddin.FullName.EndsWith("\" & Me.ProductAddin, StringComparison.OrdinalIgnoreCase) Then
+                Me.PPTAddin.Loaded = MsoTriState.msoFalse
+                pApp.AddIns.Remove(i)
+            End If
+        Next
+    End Sub
+
     Private Function RemoveProductFiles() As Boolean
         Return True
     End Function
