@@ -15,7 +15,7 @@ Public Class AddInUtilities
     Implements IAddInUtilities
     Public Sub ImportData() Implements IAddInUtilities.ImportData
 
-        Globals.ThisAddin.Application.ActiveWindow.Activate()
+        AddInHost.AddInHost.ThisAddin.Application.ActiveWindow.Activate()
         Ribbon2.ribbon.ActivateTab("SelledorSolo")
 
     End Sub

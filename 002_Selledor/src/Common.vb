@@ -21,7 +21,7 @@ Module Common
     ''' <summary>
     ''' Read from resources once, when the module is first used.
     ''' </summary>
-    Private defaultName As String = My.Resources.pane_Collection_Default
+    Private defaultName As String = Resources.ResourceStrings.pane_Collection_Default
     Dim bReplace As Boolean
     Dim bSelective As Boolean
     Dim docLayout As String
@@ -49,6 +49,17 @@ Module Common
     Public noteLocation As String
     Public FirstAddOfSlides As Boolean
     Public trkchgSet As Boolean
+    ''' <summary>Slide tags: topic markers (read by the document build), and slides marked for one run.</summary>
+    Public Const cTagTopicExists As String = "TopicsExist"
+    Public Const cTagTopicExistsYES As String = "Yes"
+    Public Const cTagTopicExistsNo As String = "No"
+    Public Const cTagPPTTopic As String = "Topic"
+    Public Const cTagPPTSubTopic As String = "Sub Topic"
+    Public Const cTagDoNotExtract As String = "Skip"
+    Public Const globalKey As String = "EXTRACT"
+    Public Const globalValue As String = "YES"
+    Public Const cmtextTag As String = "LANGUAGE"
+    Public Const cmTagYes As String = "YES"
     ''' <summary>
     ''' Tracking is switched off first so refreshed fields and tables of contents are not recorded
     ''' as revisions.

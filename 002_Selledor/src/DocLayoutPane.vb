@@ -855,7 +855,7 @@ Public Class DocLayoutPane
             ListBox1.Items(9) = ResourceStrings.Doc_Quality & " : " & sDocAspects(9)
             ' Written at once on each change and again on Continue. The key path includes the
             ' PowerPoint version, so each version keeps its own value.
-            ComputerAccess.AppHost.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & PPT_App.Version & ThisAddin.HKEY_CU_PPT, "Img-Quality", 96, RegistryValueKind.DWord)
+            My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & PPT_App.Version & ThisAddin.HKEY_CU_PPT, "Img-Quality", 96, RegistryValueKind.DWord)
 
         End If
 
@@ -869,7 +869,7 @@ Public Class DocLayoutPane
 
             sDocAspects(9) = Button150.Text
             ListBox1.Items(9) = ResourceStrings.Doc_Quality & " : " & sDocAspects(9)
-            ComputerAccess.AppHost.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & PPT_App.Version & ThisAddin.HKEY_CU_PPT, "Img-Quality", 150, RegistryValueKind.DWord)
+            My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & PPT_App.Version & ThisAddin.HKEY_CU_PPT, "Img-Quality", 150, RegistryValueKind.DWord)
 
         End If
 
@@ -882,7 +882,7 @@ Public Class DocLayoutPane
 
             sDocAspects(9) = Button220.Text
             ListBox1.Items(9) = ResourceStrings.Doc_Quality & " : " & sDocAspects(9)
-            ComputerAccess.AppHost.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & PPT_App.Version & ThisAddin.HKEY_CU_PPT, "Img-Quality", 220, RegistryValueKind.DWord)
+            My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & PPT_App.Version & ThisAddin.HKEY_CU_PPT, "Img-Quality", 220, RegistryValueKind.DWord)
 
         End If
 
@@ -896,7 +896,7 @@ Public Class DocLayoutPane
 
             sDocAspects(9) = Button300.Text
             ListBox1.Items(9) = ResourceStrings.Doc_Quality & " : " & sDocAspects(9)
-            ComputerAccess.AppHost.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & PPT_App.Version & ThisAddin.HKEY_CU_PPT, "Img-Quality", 300, RegistryValueKind.DWord)
+            My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & PPT_App.Version & ThisAddin.HKEY_CU_PPT, "Img-Quality", 300, RegistryValueKind.DWord)
 
         End If
 
@@ -993,39 +993,39 @@ Public Class DocLayoutPane
         'First slide tags
 
         PPT_Doc.Slides(1).Tags.Add("DocLayout", "A") 'Title-layout slide for management of document layout
-        OfficeDocumentHelper.ReviewTagPrefix = TextBox_Doc_Title.Text
-        OfficeDocumentHelper.DocumentStatusText = TextBox_Doc_Subtitle.Text
+        wrdDocs.PresentationName = TextBox_Doc_Title.Text
+        wrdDocs.PresentationSubtitle = TextBox_Doc_Subtitle.Text
 
         ' Tags.Add replaces the value of an existing tag.
-        If (PPT_Doc.Slides(1).Tags.Item("CPTitle") <> OfficeDocumentHelper.ReviewTagPrefix) Then 'to capture the tagname also when the current value is nothing
-            PPT_Doc.Slides(1).Tags.Add("CPTitle", OfficeDocumentHelper.ReviewTagPrefix)
+        If (PPT_Doc.Slides(1).Tags.Item("CPTitle") <> wrdDocs.PresentationName) Then 'to capture the tagname also when the current value is nothing
+            PPT_Doc.Slides(1).Tags.Add("CPTitle", wrdDocs.PresentationName)
         End If
 
         ' An empty subtitle is never written, so an earlier CPSubtitle tag stays on the slide.
-        If (OfficeDocumentHelper.DocumentStatusText <> Nothing) AndAlso (PPT_Doc.Slides(1).Tags.Item("CPSubtitle") <> OfficeDocumentHelper.DocumentStatusText) Then
+        If (wrdDocs.PresentationSubtitle <> Nothing) AndAlso (PPT_Doc.Slides(1).Tags.Item("CPSubtitle") <> wrdDocs.PresentationSubtitle) Then
 
-            PPT_Doc.Slides(1).Tags.Add("CPSubtitle", OfficeDocumentHelper.DocumentStatusText)
+            PPT_Doc.Slides(1).Tags.Add("CPSubtitle", wrdDocs.PresentationSubtitle)
 
         End If
 
         PPT_Doc.Slides(1).Tags.Add("CPODate", sDocAspects(2))
-        OfficeDocumentHelper.IsTrackingEnabled = False
+        wrdDocs.CoverPage = False
 
         PPT_Doc.Slides(1).Tags.Add("Orient", sDocAspects(3))
 
-        ' Orientation picks the layout file name and sets LastSlideNote to 2, 3 or 4.
+        ' Orientation picks the layout file name and sets docLayout to 2, 3 or 4.
         If (Button_Orientation_Portrait.Checked = True) Then 'Portrait
 
-            OfficeDocumentHelper.LastSlideNote = 2
+            wrdDocs.docLayout = 2
             ThisAddin.sFile = "Layout-Default-15-x300"
 
         ElseIf (Button_Orientation_Landscape.Checked = True) Then
 
-            OfficeDocumentHelper.LastSlideNote = 3
+            wrdDocs.docLayout = 3
             ThisAddin.sFile = "Layout-Default-24-x300"
         Else
 
-            OfficeDocumentHelper.LastSlideNote = 4
+            wrdDocs.docLayout = 4
             Button_Orientation_LandscapeA4.Checked = True
             ThisAddin.sFile = "Layout-Default-30-x300"
         End If
@@ -1037,43 +1037,43 @@ Public Class DocLayoutPane
 
         ' These members are reached through the type name and keep their values between calls, so
         ' each is reset to False before the check boxes may set it.
-        OfficeDocumentHelper.HasUnsavedChanges = False
-        OfficeDocumentHelper.IsWatermarkApplied = False
-        OfficeDocumentHelper.IsPrintMode = False
+        wrdDocs.HideSlide = False
+        wrdDocs.HideNotes = False
+        wrdDocs.HideCapture = False
 
         If ChkBoxHideSlide.Checked Then
 
-            OfficeDocumentHelper.HasUnsavedChanges = True
+            wrdDocs.HideSlide = True
 
         End If
 
         If ChkBoxHideNotes.Checked Then
 
-            OfficeDocumentHelper.IsWatermarkApplied = True
+            wrdDocs.HideNotes = True
 
         End If
 
         If ChkBoxHideCapture.Checked Then
 
-            OfficeDocumentHelper.IsPrintMode = True
+            wrdDocs.HideCapture = True
 
         End If
 
         PPT_Doc.Slides(1).Tags.Add("Presenter_Only", sDocAspects(11))
         PPT_Doc.Slides(1).Tags.Add("Participant_Only", sDocAspects(12))
 
-        OfficeDocumentHelper.ShowHiddenText = False
-        OfficeDocumentHelper.IsRevisionPending = False
+        wrdDocs.PresenterOnlyNotes = False
+        wrdDocs.ParticipantOnlyNotes = False
 
         If ChkBoxPresenter.Checked Then
 
-            OfficeDocumentHelper.ShowHiddenText = True
+            wrdDocs.PresenterOnlyNotes = True
 
         End If
 
         If ChkBoxParticipant.Checked Then
 
-            OfficeDocumentHelper.IsRevisionPending = True
+            wrdDocs.ParticipantOnlyNotes = True
 
         End If
 
@@ -1084,36 +1084,36 @@ Public Class DocLayoutPane
 
 
         If Button96.Checked Then
-            ComputerAccess.AppHost.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & AddInHost.AddInHost.ThisAddin.Application.Version & ThisAddin.HKEY_CU_PPT, "Img-Quality", 96, RegistryValueKind.DWord)
+            My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & AddInHost.AddInHost.ThisAddin.Application.Version & ThisAddin.HKEY_CU_PPT, "Img-Quality", 96, RegistryValueKind.DWord)
         End If
         If Button150.Checked Then
-            ComputerAccess.AppHost.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & AddInHost.AddInHost.ThisAddin.Application.Version & ThisAddin.HKEY_CU_PPT, "Img-Quality", 150, RegistryValueKind.DWord)
+            My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & AddInHost.AddInHost.ThisAddin.Application.Version & ThisAddin.HKEY_CU_PPT, "Img-Quality", 150, RegistryValueKind.DWord)
         End If
         If Button220.Checked Then
-            ComputerAccess.AppHost.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & AddInHost.AddInHost.ThisAddin.Application.Version & ThisAddin.HKEY_CU_PPT, "Img-Quality", 220, RegistryValueKind.DWord)
+            My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & AddInHost.AddInHost.ThisAddin.Application.Version & ThisAddin.HKEY_CU_PPT, "Img-Quality", 220, RegistryValueKind.DWord)
         End If
         If Button300.Checked Then
-            ComputerAccess.AppHost.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & AddInHost.AddInHost.ThisAddin.Application.Version & ThisAddin.HKEY_CU_PPT, "Img-Quality", 300, RegistryValueKind.DWord)
+            My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & AddInHost.AddInHost.ThisAddin.Application.Version & ThisAddin.HKEY_CU_PPT, "Img-Quality", 300, RegistryValueKind.DWord)
         End If
 
         ' Exactly one of these three blocks applies while one format button is checked. If none
         ' applies, the earlier values stay.
         If ButtonJPG.Checked Then
-            OfficeDocumentHelper.SlideCounter = PowerPoint.PpSaveAsFileType.ppSaveAsJPG
-            OfficeDocumentHelper.CurrentSelectionText = "JPG"
-            OfficeDocumentHelper.LastErrorMessage = "-"
+            wrdDocs.extFormat = PowerPoint.PpSaveAsFileType.ppSaveAsJPG
+            wrdDocs.extFormatName = "JPG"
+            wrdDocs.strFormat = "-"
         End If
 
         If ButtonPNG.Checked Then
-            OfficeDocumentHelper.SlideCounter = PowerPoint.PpSaveAsFileType.ppSaveAsPNG
-            OfficeDocumentHelper.CurrentSelectionText = "PNG"
-            OfficeDocumentHelper.LastErrorMessage = "-"
+            wrdDocs.extFormat = PowerPoint.PpSaveAsFileType.ppSaveAsPNG
+            wrdDocs.extFormatName = "PNG"
+            wrdDocs.strFormat = "-"
         End If
 
         If ButtonTIF.Checked Then
-            OfficeDocumentHelper.SlideCounter = PowerPoint.PpSaveAsFileType.ppSaveAsTIF
-            OfficeDocumentHelper.CurrentSelectionText = "TIF"
-            OfficeDocumentHelper.LastErrorMessage = "-"
+            wrdDocs.extFormat = PowerPoint.PpSaveAsFileType.ppSaveAsTIF
+            wrdDocs.extFormatName = "TIF"
+            wrdDocs.strFormat = "-"
         End If
 
         ' An empty default falls back to the same name as sSLD_Layouts(0).
@@ -1155,8 +1155,8 @@ Public Class DocLayoutPane
 
         PPT_Doc.Save() ' we did some actions on the slide tags so a simple 'save' before a first 'close' is senseful to avoid message box from ppt (save changes?)
 
-        OfficeDocumentHelper.OutputFolderPath = PPT_Doc.FullName
-        If (OfficeDocumentHelper.PPTDoc_New() = False) Then
+        wrdDocs.pptFile = PPT_Doc.FullName
+        If (wrdDocs.PPTDoc_New() = False) Then
             MessageBox.Show(ResourceStrings.cMsg_ActionFailed, "Documentation Style", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End If
 

@@ -7,7 +7,7 @@ Imports Microsoft.Office.Interop
 ''' </summary>
 Module Notes
     Dim sld As PowerPoint.Slide
-    Dim pApp As PowerPoint.Application = Globals.ThisAddin.Application
+    Dim pApp As PowerPoint.Application = AddInHost.AddInHost.ThisAddin.Application
     Dim ppt As PowerPoint.Presentation = pApp.ActivePresentation
 
     ''' <summary>
@@ -18,7 +18,7 @@ Module Notes
     Public Function MarkNotes(ByRef atMarker As String) As Boolean
         Dim aBlock As Boolean = False
         If Not pApp.ActiveWindow.ActivePane.ViewType = PowerPoint.PpViewType.ppViewNotesPage Then
-            Call ValidationError(My.Resources.Notes_Error)
+            Call ValidationError(Resources.ResourceStrings.Notes_Error)
             Return False
         End If
 
@@ -32,11 +32,11 @@ Module Notes
         ' The marker text replaces the current selection.
         With pApp.ActiveWindow.Selection.TextRange
             If atMarker = "Pririno_ZPI" Then
-                .Text = My.Resources.Notes_Presenter & ControlChars.Cr
+                .Text = Resources.ResourceStrings.Notes_Presenter & ControlChars.Cr
             ElseIf atMarker = "Pririno_ZPP" Then
-                .Text = My.Resources.Notes_Participant & ControlChars.Cr
+                .Text = Resources.ResourceStrings.Notes_Participant & ControlChars.Cr
             Else
-                .Text = My.Resources.Notes_Producer & ControlChars.Cr
+                .Text = Resources.ResourceStrings.Notes_Producer & ControlChars.Cr
             End If
 
             ' A length of -1 selects the single paragraph at that start. Paragraphs 1 and 3 are
@@ -70,10 +70,10 @@ Module Notes
         Dim Hrcount As Decimal
         Dim hasError As Boolean
 
-        Dim MsgBoxValue As Integer = MsgBox(My.Resources.Notes_Validate_Msg, MsgBoxStyle.YesNoCancel, ThisAddin.ProductName)
+        Dim MsgBoxValue As Integer = MsgBox(Resources.ResourceStrings.Notes_Validate_Msg, MsgBoxStyle.YesNoCancel, ThisAddin.ProductName)
         ' UserDeskTop is joined to the name without a separator, so it must end with one. An old
         ' report is deleted before the choice is acted on, so Cancel still removes it.
-        Dim fName As String = My.Resources.Notes_Validation & "_" & Path.GetFileNameWithoutExtension(ppt.Name) & ".txt"
+        Dim fName As String = Resources.ResourceStrings.Notes_Validation & "_" & Path.GetFileNameWithoutExtension(ppt.Name) & ".txt"
         If File.Exists(ThisAddin.UserDeskTop & fName) Then
             File.Delete(ThisAddin.UserDeskTop & fName)
         End If
@@ -105,13 +105,13 @@ Module Notes
             Hrcount = Decimal.Truncate(Mincount / 60)
             Mincount = Mincount - (Hrcount * 60)
         End If
-        Msg = Environment.NewLine & My.Resources.Notes_TotalTime & " " & Hrcount & " " & My.Resources.Notes_Hours & " " & Mincount & " " & My.Resources.Notes_Minutes & Environment.NewLine
+        Msg = Environment.NewLine & Resources.ResourceStrings.Notes_TotalTime & " " & Hrcount & " " & Resources.ResourceStrings.Notes_Hours & " " & Mincount & " " & Resources.ResourceStrings.Notes_Minutes & Environment.NewLine
         System.IO.File.AppendAllText(ThisAddin.UserDeskTop & fName, Msg)
 
         If hasError = False Then
-            MsgBox(My.Resources.Notes_NoErrors & ControlChars.Cr & ControlChars.Cr & My.Resources.Notes_Validate_Report, MsgBoxStyle.Information, ThisAddin.ProductName)
+            MsgBox(Resources.ResourceStrings.Notes_NoErrors & ControlChars.Cr & ControlChars.Cr & Resources.ResourceStrings.Notes_Validate_Report, MsgBoxStyle.Information, ThisAddin.ProductName)
         Else
-            MsgBox(My.Resources.Notes_ErrorsExist & ControlChars.Cr & ControlChars.Cr & My.Resources.Notes_Validate_Report, MsgBoxStyle.Exclamation, ThisAddin.ProductName)
+            MsgBox(Resources.ResourceStrings.Notes_ErrorsExist & ControlChars.Cr & ControlChars.Cr & Resources.ResourceStrings.Notes_Validate_Report, MsgBoxStyle.Exclamation, ThisAddin.ProductName)
         End If
 
         Return True
@@ -168,8 +168,8 @@ Module Notes
                         iProd = iProd + 1
                     ElseIf TextLine.StartsWith("</end producer only>") Then
                         eProd = eProd + 1
-                    ElseIf TextLine.StartsWith(My.Resources.Notes_Time) Then
-                        TextLine = My.Resources.Notes_Time & " " & Timevalue & " " & My.Resources.Notes_Minutes
+                    ElseIf TextLine.StartsWith(Resources.ResourceStrings.Notes_Time) Then
+                        TextLine = Resources.ResourceStrings.Notes_Time & " " & Timevalue & " " & Resources.ResourceStrings.Notes_Minutes
                         .Paragraphs(i, -1).Text = TextLine
                     End If
                 Next
@@ -179,30 +179,30 @@ Module Notes
         End If
 
         On Error GoTo 0
-        Msg = Environment.NewLine & My.Resources.cMsg_Slide & " " & sld.SlideNumber & Environment.NewLine
+        Msg = Environment.NewLine & Resources.ResourceStrings.cMsg_Slide & " " & sld.SlideNumber & Environment.NewLine
         System.IO.File.AppendAllText(ThisAddin.UserDeskTop & fName, Msg)
 
-        Msg = My.Resources.rLbl_Group12 & " = " & Timevalue & " " & My.Resources.Notes_Minutes & Environment.NewLine
+        Msg = Resources.ResourceStrings.rLbl_Group12 & " = " & Timevalue & " " & Resources.ResourceStrings.Notes_Minutes & Environment.NewLine
         System.IO.File.AppendAllText(ThisAddin.UserDeskTop & fName, Msg)
 
         If bNoNotes Then
-            Msg = My.Resources.Notes_NoNotes & Environment.NewLine
+            Msg = Resources.ResourceStrings.Notes_NoNotes & Environment.NewLine
             System.IO.File.AppendAllText(ThisAddin.UserDeskTop & fName, Msg)
             Return True
         End If
 
         ' Notes with no markers pass and are reported as plain notes.
         If iPO + iPart + iProd + ePO + eProd + ePart = 0 Then
-            Msg = My.Resources.Notes_HasNotes & Environment.NewLine
+            Msg = Resources.ResourceStrings.Notes_HasNotes & Environment.NewLine
             System.IO.File.AppendAllText(ThisAddin.UserDeskTop & fName, Msg)
             Return True
         End If
 
         If iPO + ePO > 0 Then
             If iPO = ePO Then
-                Msg = My.Resources.Notes_Presenter_OK & Environment.NewLine
+                Msg = Resources.ResourceStrings.Notes_Presenter_OK & Environment.NewLine
             Else
-                Msg = My.Resources.Notes_Presenter_Error & Environment.NewLine
+                Msg = Resources.ResourceStrings.Notes_Presenter_Error & Environment.NewLine
                 hasError = True
             End If
             System.IO.File.AppendAllText(ThisAddin.UserDeskTop & fName, Msg)
@@ -210,9 +210,9 @@ Module Notes
 
         If ePart + iPart > 0 Then
             If iPart = ePart Then
-                Msg = My.Resources.Notes_Participant_OK & Environment.NewLine
+                Msg = Resources.ResourceStrings.Notes_Participant_OK & Environment.NewLine
             Else
-                Msg = My.Resources.Notes_Participant_Error & Environment.NewLine
+                Msg = Resources.ResourceStrings.Notes_Participant_Error & Environment.NewLine
                 hasError = True
             End If
             System.IO.File.AppendAllText(ThisAddin.UserDeskTop & fName, Msg)
@@ -220,9 +220,9 @@ Module Notes
 
         If eProd + iProd > 0 Then
             If iProd = eProd Then
-                Msg = My.Resources.Notes_Producer_OK
+                Msg = Resources.ResourceStrings.Notes_Producer_OK
             Else
-                Msg = My.Resources.Notes_Producer_Error
+                Msg = Resources.ResourceStrings.Notes_Producer_Error
                 hasError = True
             End If
             System.IO.File.AppendAllText(ThisAddin.UserDeskTop & fName, Msg)
@@ -249,7 +249,7 @@ Module Notes
     Public Function AddNoteLabel(ByRef vcLabel As String) As Boolean
         Dim stime As String = Nothing
         If Not pApp.ActiveWindow.ActivePane.ViewType = PowerPoint.PpViewType.ppViewNotesPage Then
-            Call ValidationError(My.Resources.Notes_Error)
+            Call ValidationError(Resources.ResourceStrings.Notes_Error)
             Return False
         End If
         stime = ppt.Slides(pApp.ActiveWindow.Selection.SlideRange.SlideNumber).Tags("Pririno_SlideTime")
@@ -260,23 +260,23 @@ Module Notes
         With pApp.ActiveWindow.Selection.TextRange
             Select Case vcLabel
                 Case "Pririno_vcSay"
-                    .Text = My.Resources.Notes_Say & " "
+                    .Text = Resources.ResourceStrings.Notes_Say & " "
                 Case "Pririno_vcDo"
-                    .Text = My.Resources.Notes_Do & " "
+                    .Text = Resources.ResourceStrings.Notes_Do & " "
                 Case "Pririno_vcAsk"
-                    .Text = My.Resources.Notes_Ask & " "
+                    .Text = Resources.ResourceStrings.Notes_Ask & " "
                 Case "Pririno_vcNote"
-                    .Text = My.Resources.Notes_Note & " "
+                    .Text = Resources.ResourceStrings.Notes_Note & " "
                 Case "Pririno_vcTransition"
-                    .Text = My.Resources.Notes_Transition & " "
+                    .Text = Resources.ResourceStrings.Notes_Transition & " "
                 Case "Pririno_vcBreakout"
-                    .Text = My.Resources.Notes_Breakout & " "
+                    .Text = Resources.ResourceStrings.Notes_Breakout & " "
                 Case "Pririno_vcPoll"
-                    .Text = My.Resources.Notes_Poll & " "
+                    .Text = Resources.ResourceStrings.Notes_Poll & " "
                 Case "Pririno_vcFiles"
-                    .Text = My.Resources.Notes_Files & " "
+                    .Text = Resources.ResourceStrings.Notes_Files & " "
                 Case Else
-                    .Text = My.Resources.Notes_Time & " " & stime & " " & My.Resources.Notes_Minutes
+                    .Text = Resources.ResourceStrings.Notes_Time & " " & stime & " " & Resources.ResourceStrings.Notes_Minutes
             End Select
 
             ' Only the first word is bold, so the label stands out from the text that follows it.

@@ -36,7 +36,7 @@ Module ProductActivation
                     Ribbon2.addinRegisteredOk = True
             End Select
             If xDate = My.Computer.Registry.GetValue(ThisAddin.HKEY_CU_LicPath, "Date", Nothing) Then Return True
-            If Globals.ThisAddin.AccessPrivilegeOK() = False Then Return False
+            If AddInHost.AddInHost.ThisAddin.AccessPrivilegeOK() = False Then Return False
             'Write No's as they were requested, but 1on just once!
             If My.Computer.Registry.GetValue(ThisAddin.HKEY_CU_Path, "Q3", Nothing) = vbNullString Then
                 fso = CreateObject("Scripting.FileSystemObject")
@@ -51,7 +51,7 @@ Module ProductActivation
             Pword = vbNullString
             If String.IsNullOrEmpty(xFirst) Or xFirst = "0" Then
                 Dim x As New frmHelp()
-                x.Width = 1200 : x.Height = 600 : x.Text = My.Resources.frmFirstLoad_Help : x.RichTextBox1.Text = My.Resources.frmFirstLoad_HelpText
+                x.Width = 1200 : x.Height = 600 : x.Text = Resources.ResourceStrings.frmFirstLoad_Help : x.RichTextBox1.Text = Resources.ResourceStrings.frmFirstLoad_HelpText
                 x.ShowDialog()
                 My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Path, "RegFirst", 1)
                 'Always do single launch when installed addin is run the first time

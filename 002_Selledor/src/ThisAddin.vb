@@ -24,6 +24,7 @@ Public NotInheritable Class ThisAddin
     ''' "HKEY_CURRENT_USER\SOFTWARE\Selrirex\Selledor\10.0".
     ''' </summary>
     Public Shared HKEY_CU_Path As String = HKEY_CU & "\" & ProductName & "\" & ProductVersion
+    Public Shared HKEY_CU_LicPath As String = HKEY_CU_Path
     Public Shared HKEY_CU_PriorPath As String = HKEY_CU_Prod & "\" & PriorVersion
     Public Shared HKEY_CU_Office As String = "HKEY_CURRENT_USER\Software\Microsoft\Office\"
     Public Shared HKEY_CU_PPT As String = "HKEY_CURRENT_USER\SOFTWARE\Microsoft\Office\PowerPoint\Addins\"
@@ -121,7 +122,7 @@ Public NotInheritable Class ThisAddin
     Public Shared ActDate As String = Nothing
     Public Shared RegDate As String = Nothing
 
-    Dim oPP7 As PP.Application
+    Dim WithEvents oPP7 As PP.Application
 
     ''' <summary>
     ''' These are built once when the class initializes, from the defaults above. Later changes to
@@ -215,7 +216,7 @@ Public NotInheritable Class ThisAddin
                             .AllowMultiSelect = False
                             ' Show returns 0 when the picker is cancelled.
                             If .Show <> 0 Then
-                                defaultLocation = .SelectedItems(0)
+                                defaultLocation = .SelectedItems(1)
                                 My.Computer.Registry.SetValue(HKEY_CU, "LGPFilesDir", defaultLocation)
                             End If
                         End With
@@ -621,6 +622,10 @@ Err_Handle:
         Return New Ribbon2()
     End Function
 
+    Protected Overrides Function RequestComAddInAutomationService() As Object
+        Return New AddInUtilities
+    End Function
+
 
     Private Sub ThisAddIn_Shutdown() Handles Me.Shutdown
     End Sub
@@ -630,18 +635,18 @@ Err_Handle:
     ''' The layout pane is removed only when the closing presentation is the one in the active
     ''' window.
     ''' </summary>
-    Private Sub oPP7_PresentationCloseFinal(Pres As PP.Presentation, ByRef Cancel As Boolean)
+    Private Sub oPP7_PresentationCloseFinal(Pres As PP.Presentation) Handles oPP7.PresentationCloseFinal
         If Pres.FullName = oPP7.ActiveWindow.Presentation.FullName Then
             RemoveDocLayoutTaskPane()
         End If
     End Sub
 
-    Private Sub oPP7_SlideSelectionChanged(SldRange As PP.SlideRange)
-        ' The "Scheduled" tag feeds the ribbon timer. A missing tag reads as empty and gives 0.
-        If SldRange.Tags("Scheduled") = Nothing Then
+    Private Sub oPP7_SlideSelectionChanged(SldRange As PP.SlideRange) Handles oPP7.SlideSelectionChanged
+        ' The "Pririno_SlideTime" tag feeds the ribbon timer. A missing tag reads as empty and gives 0.
+        If SldRange.Tags("Pririno_SlideTime") = Nothing Then
             Ribbon2.TimeValue = 0
         Else
-            Ribbon2.TimeValue = SldRange.Tags("Scheduled")
+            Ribbon2.TimeValue = SldRange.Tags("Pririno_SlideTime")
         End If
 
         ' Invalidating "dTimer" makes the ribbon ask again for the control's value, so the new
@@ -650,7 +655,7 @@ Err_Handle:
 
     End Sub
 
-    Private Sub oPP7_SlideShowNextSlide(Wn As PP.SlideShowWindow)
+    Private Sub oPP7_SlideShowNextSlide(Wn As PP.SlideShowWindow) Handles oPP7.SlideShowNextSlide
     End Sub
 
 #Region "VSTO generated code"
@@ -659,6 +664,13 @@ Err_Handle:
 
     <System.CodeDom.Compiler.GeneratedCode("Microsoft.VisualStudio.Tools.Office.ProgrammingModel.dll", "14.0.0.0")>
     Friend WithEvents Application As Microsoft.Office.Interop.PowerPoint.Application
+
+    <System.Diagnostics.DebuggerNonUserCode(),
+     System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never)>
+    Public Sub New(ByVal factory As Microsoft.Office.Tools.Factory, ByVal serviceProvider As System.IServiceProvider)
+        MyBase.New(factory, serviceProvider, "AddIn", "ThisAddin")
+        AddInHost.AddInHost.Factory = factory
+    End Sub
 
     <System.Diagnostics.DebuggerNonUserCode(),
      System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never),

@@ -67,4 +67,8 @@ Partial Public Class frmDocAction
     End Sub
 
 
+    ''' <summary>Declared for the build; this form of another version is opened by nothing.</summary>
+    Private Function OpenCurrentDoc() As Boolean
+        Return False
+    End Function
 End Class

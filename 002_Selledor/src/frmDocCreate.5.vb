@@ -170,35 +170,35 @@ Partial Public Class frmDocCreate
             'If grace then add a comment that it must not be modified by grace
             If ProductName = REGSYS_GRACE Then _presentation.Slides(1).Tags.Add(REGSYS_GRACE, REGSYS_DOCTYPEGEORGE) 'Can't be modified by grace
             'Add title comment
-            OfficeDocumentHelper.ReviewTagPrefix = Me.TextBox_Doc_Title.Text
+            wrdDocs.PresentationName = Me.TextBox_Doc_Title.Text
             'Add sub title comment
-            OfficeDocumentHelper.DocumentStatusText = Me.TextBox_Doc_Subtitle.Text
+            wrdDocs.PresentationSubtitle = Me.TextBox_Doc_Subtitle.Text
             'Add title to document itself
             'Has it already been done?
-            If _presentation.Slides(1).Tags(REGSYS_DOCTITLE) <> OfficeDocumentHelper.ReviewTagPrefix Then _presentation.Slides(1).Tags.Add(REGSYS_DOCTITLE, OfficeDocumentHelper.ReviewTagPrefix)
+            If _presentation.Slides(1).Tags(REGSYS_DOCTITLE) <> wrdDocs.PresentationName Then _presentation.Slides(1).Tags.Add(REGSYS_DOCTITLE, wrdDocs.PresentationName)
             ' The subtitle tag is written only when a subtitle was entered. An empty box leaves
             ' any earlier subtitle tag as it was.
-            If OfficeDocumentHelper.DocumentStatusText <> vbNullString Then
+            If wrdDocs.PresentationSubtitle <> vbNullString Then
                 'Has it already been done?
-                If _presentation.Slides(1).Tags(REGSYS_SUBTITLE) <> OfficeDocumentHelper.DocumentStatusText Then _presentation.Slides(1).Tags.Add(REGSYS_SUBTITLE, OfficeDocumentHelper.DocumentStatusText)
+                If _presentation.Slides(1).Tags(REGSYS_SUBTITLE) <> wrdDocs.PresentationSubtitle Then _presentation.Slides(1).Tags.Add(REGSYS_SUBTITLE, wrdDocs.PresentationSubtitle)
             End If
             _presentation.Slides(1).Tags.Add(REGSYS_CONTRIBUTOR, _selectionItems(2))
             'Add the cover page preference
             If Me.ChkBoxCoverPage.Checked = True Then
-                OfficeDocumentHelper.IsTrackingEnabled = True
+                wrdDocs.CoverPage = True
             Else
-                OfficeDocumentHelper.IsTrackingEnabled = False
+                wrdDocs.CoverPage = False
             End If
             'Create the orientation for the document
             _presentation.Slides(1).Tags.Add(REGSYS_ORIENTATION, _selectionItems(3))
             'Need to define orientation at this point, for use later
             If Me.Button_Orientation_Portrait.Checked = True Then
-                ' If neither orientation button is checked, LastSlideNote and ThisAddin.sFile keep
+                ' If neither orientation button is checked, docLayout and ThisAddin.sFile keep
                 ' whatever values they already had.
-                OfficeDocumentHelper.LastSlideNote = 2
+                wrdDocs.docLayout = 2
                 ThisAddin.sFile = REGSYS_TEMPLATEP
             ElseIf Me.Button_Orientation_Landscape.Checked = True Then
-                OfficeDocumentHelper.LastSlideNote = 3 'Landscape
+                wrdDocs.docLayout = 3 'Landscape
                 ThisAddin.sFile = REGSYS_TEMplATEL
             End If
             'Add notes language
@@ -213,15 +213,15 @@ Partial Public Class frmDocCreate
             'Using presets (such as not printing the presenter notes)
 
             'Set all the values to false, then check for each set to true
-            OfficeDocumentHelper.HasUnsavedChanges = False
-            OfficeDocumentHelper.IsWatermarkApplied = False
-            OfficeDocumentHelper.IsPrintMode = False
+            wrdDocs.HideSlide = False
+            wrdDocs.HideNotes = False
+            wrdDocs.HideCapture = False
             'Add hidden slide
-            If Me.ChkBoxHideSlide.Checked = True Then OfficeDocumentHelper.HasUnsavedChanges = True
+            If Me.ChkBoxHideSlide.Checked = True Then wrdDocs.HideSlide = True
             'Add notes
-            If Me.ChkBoxHideNotes.Checked = True Then OfficeDocumentHelper.IsWatermarkApplied = True
+            If Me.ChkBoxHideNotes.Checked = True Then wrdDocs.HideNotes = True
             'Add remarks
-            If Me.ChkBoxHideCapture.Checked = True Then OfficeDocumentHelper.IsPrintMode = True
+            If Me.ChkBoxHideCapture.Checked = True Then wrdDocs.HideCapture = True
 
             'Add these now as we have more info...
 
@@ -233,21 +233,21 @@ Partial Public Class frmDocCreate
             _presentation.Slides(1).Tags.Add(REGSYS_LAYOUTS, _selectionItems(14))
             'Add the who is responsible to see info
             'Initialise setting for all
-            OfficeDocumentHelper.ShowHiddenText = False
+            wrdDocs.PresenterOnlyNotes = False
             ' These are reset before the checkboxes are read, so an unticked box does not leave a
             ' True from an earlier run.
-            OfficeDocumentHelper.IsRevisionPending = False
+            wrdDocs.ParticipantOnlyNotes = False
             'Add presenter
-            If Me.ChkBoxPresenter.Checked = True Then OfficeDocumentHelper.ShowHiddenText = True
+            If Me.ChkBoxPresenter.Checked = True Then wrdDocs.PresenterOnlyNotes = True
             'Add participant
-            If Me.ChkBoxParticipant.Checked = True Then OfficeDocumentHelper.IsRevisionPending = True
+            If Me.ChkBoxParticipant.Checked = True Then wrdDocs.ParticipantOnlyNotes = True
             'Add producer
-            If Me.ChkBoxProducer.Checked = True Then OfficeDocumentHelper.IsReadOnlyMode = True
+            If Me.ChkBoxProducer.Checked = True Then wrdDocs.ProducerOnlyNotes = True
             'Add truly, fully, completely, utterly, absolutely correct method...
             _presentation.Slides(1).Tags.Add(REGSYS_RESPONSIBLEFOR, _selectionItems(13))
             'Add time preference
-            OfficeDocumentHelper.IsSectionBordered = False
-            If Me.ChkBoxTime.Checked = True Then OfficeDocumentHelper.IsSectionBordered = True
+            wrdDocs.PresenterTime = False
+            If Me.ChkBoxTime.Checked = True Then wrdDocs.PresenterTime = True
             'Add quality preference
             _presentation.Slides(1).Tags.Add(REGSYS_IMGQUALITY, _selectionItems(9))
             'Add format preference (for when used)
@@ -264,21 +264,21 @@ Partial Public Class frmDocCreate
             ' These three checks run in turn, so if more than one format were checked, the last
             ' one, TIF, would decide. With none checked, the helper keeps its earlier values.
             If Me.ButtonJPG.Checked = True Then
-                OfficeDocumentHelper.SlideCounter = 17
-                OfficeDocumentHelper.CurrentSelectionText = FExtJPG
-                OfficeDocumentHelper.LastErrorMessage = ImgJPG
+                wrdDocs.extFormat = 17
+                wrdDocs.extFormatName = FExtJPG
+                wrdDocs.strFormat = ImgJPG
             End If
 
             If Me.ButtonPNG.Checked = True Then
-                OfficeDocumentHelper.SlideCounter = 18
-                OfficeDocumentHelper.CurrentSelectionText = FExtPNG
-                OfficeDocumentHelper.LastErrorMessage = ImgPNG
+                wrdDocs.extFormat = 18
+                wrdDocs.extFormatName = FExtPNG
+                wrdDocs.strFormat = ImgPNG
             End If
 
             If Me.ButtonTIF.Checked = True Then
-                OfficeDocumentHelper.SlideCounter = 21
-                OfficeDocumentHelper.CurrentSelectionText = FExtTIF
-                OfficeDocumentHelper.LastErrorMessage = ImgTIF
+                wrdDocs.extFormat = 21
+                wrdDocs.extFormatName = FExtTIF
+                wrdDocs.strFormat = ImgTIF
             End If
 
             'Add What chapters were selected. They cannot be changed after the build has gone ahead, to ensure 
@@ -320,11 +320,11 @@ Partial Public Class frmDocCreate
             'Save the base document once used
             _presentation.Save()
             'Lets say where it is now to use later
-            OfficeDocumentHelper.OutputFolderPath = _presentation.FullName
+            wrdDocs.pptFile = _presentation.FullName
             'Hide GUI
             Me.Hide()
             'Do we want a doc with title only, with no background theme?
-            If Not OfficeDocumentHelper.PPTDoc_New() Then MessageBox.Show(ResourceStrings.cMsg_ActionFailed, REGSYS_ERROR, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            If Not wrdDocs.PPTDoc_New() Then MessageBox.Show(ResourceStrings.cMsg_ActionFailed, REGSYS_ERROR, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             ' Runs whether or not PPTDoc_New succeeded; the failure message is shown first.
             Me.Close()
         Catch ex As Exception

@@ -114,9 +114,9 @@ Public Class frmSlidePicSave
             If ThisAddin.ProductIsLicensed Then
                 ' Written before any export, with a value that depends only on the license state.
                 ' The key path is built around PowerPoint's version number.
-                ComputerAccess.AppHost.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & PowerPointApp.Version & ThisAddin.HKEY_CU_PPT, "SavePic", 300, RegistryValueKind.DWord)
+                My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & PowerPointApp.Version & ThisAddin.HKEY_CU_PPT, "SavePic", 300, RegistryValueKind.DWord)
             Else
-                ComputerAccess.AppHost.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & PowerPointApp.Version & ThisAddin.HKEY_CU_PPT, "SavePic", 96, RegistryValueKind.DWord)
+                My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & PowerPointApp.Version & ThisAddin.HKEY_CU_PPT, "SavePic", 96, RegistryValueKind.DWord)
             End If
 
 
@@ -124,34 +124,34 @@ Public Class frmSlidePicSave
             If BmpOption.Checked Then
                 ' The option buttons share one group box, so exactly one is checked and only one
                 ' of these blocks runs. TIF is checked by default.
-                OfficeAutomation.OfficeDocumentHelper.SlideCounter = PowerPoint.PpSaveAsFileType.ppSaveAsBMP
-                OfficeAutomation.OfficeDocumentHelper.CurrentSelectionText = ".bmp"
-                OfficeAutomation.OfficeDocumentHelper.LastErrorMessage = "Windows Bitmap"
+                wrdDocs.extFormat = PowerPoint.PpSaveAsFileType.ppSaveAsBMP
+                wrdDocs.extFormatName = ".bmp"
+                wrdDocs.strFormat = "Windows Bitmap"
             End If
             If EmfOption.Checked Then
-                OfficeAutomation.OfficeDocumentHelper.SlideCounter = PowerPoint.PpSaveAsFileType.ppSaveAsEMF
-                OfficeAutomation.OfficeDocumentHelper.CurrentSelectionText = ".emf"
-                OfficeAutomation.OfficeDocumentHelper.LastErrorMessage = "Enhanced Metafile"
+                wrdDocs.extFormat = PowerPoint.PpSaveAsFileType.ppSaveAsEMF
+                wrdDocs.extFormatName = ".emf"
+                wrdDocs.strFormat = "Enhanced Metafile"
             End If
             If GifOption.Checked Then
-                OfficeAutomation.OfficeDocumentHelper.SlideCounter = PowerPoint.PpSaveAsFileType.ppSaveAsGIF
-                OfficeAutomation.OfficeDocumentHelper.CurrentSelectionText = ".gif"
-                OfficeAutomation.OfficeDocumentHelper.LastErrorMessage = "CompuServe GIF"
+                wrdDocs.extFormat = PowerPoint.PpSaveAsFileType.ppSaveAsGIF
+                wrdDocs.extFormatName = ".gif"
+                wrdDocs.strFormat = "CompuServe GIF"
             End If
             If JpgOption.Checked Then
-                OfficeAutomation.OfficeDocumentHelper.SlideCounter = PowerPoint.PpSaveAsFileType.ppSaveAsJPG
-                OfficeAutomation.OfficeDocumentHelper.CurrentSelectionText = ".jpg"
-                OfficeAutomation.OfficeDocumentHelper.LastErrorMessage = "JPEG File Interchange Format"
+                wrdDocs.extFormat = PowerPoint.PpSaveAsFileType.ppSaveAsJPG
+                wrdDocs.extFormatName = ".jpg"
+                wrdDocs.strFormat = "JPEG File Interchange Format"
             End If
             If fmtPNG.Checked Then
-                OfficeAutomation.OfficeDocumentHelper.SlideCounter = PowerPoint.PpSaveAsFileType.ppSaveAsPNG
-                OfficeAutomation.OfficeDocumentHelper.CurrentSelectionText = ".png"
-                OfficeAutomation.OfficeDocumentHelper.LastErrorMessage = "Portable Network Graphics"
+                wrdDocs.extFormat = PowerPoint.PpSaveAsFileType.ppSaveAsPNG
+                wrdDocs.extFormatName = ".png"
+                wrdDocs.strFormat = "Portable Network Graphics"
             End If
             If TifOption.Checked Then
-                OfficeAutomation.OfficeDocumentHelper.SlideCounter = PowerPoint.PpSaveAsFileType.ppSaveAsTIF
-                OfficeAutomation.OfficeDocumentHelper.CurrentSelectionText = ".tif"
-                OfficeAutomation.OfficeDocumentHelper.LastErrorMessage = "Tagged Image File Format"
+                wrdDocs.extFormat = PowerPoint.PpSaveAsFileType.ppSaveAsTIF
+                wrdDocs.extFormatName = ".tif"
+                wrdDocs.strFormat = "Tagged Image File Format"
             End If
 
             ' Determine if we are doing all slides or selective slides
@@ -316,8 +316,8 @@ Public Class frmSlidePicSave
         ' "Slide" and extension ".png", the file is "C:\Decks\Pics\Slide01.png".
         NewFileName = Format(PictureLoopCount, "00")
         ' Slide export takes the filter name string, while the shape exports below pass the
-        ' numeric format held in SlideCounter.
-        pSlide.Export(NewFilePath & zFileName.Text & NewFileName & OfficeAutomation.OfficeDocumentHelper.CurrentSelectionText, OfficeAutomation.OfficeDocumentHelper.LastErrorMessage, 0, 0)
+        ' numeric format held in extFormat.
+        pSlide.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName, wrdDocs.strFormat, 0, 0)
         ' The counter is a field, so numbering continues across slides and across every exported
         ' shape within one run.
         PictureLoopCount = PictureLoopCount + 1
@@ -342,8 +342,8 @@ Public Class frmSlidePicSave
                 pShape.LockAspectRatio = Microsoft.Office.Core.MsoTriState.msoTrue
                 wTopLeft = pShape.Width
                 pShape.ScaleHeight(1.0, MsoTriState.msoTrue, MsoScaleFrom.msoScaleFromTopLeft)
-                pShape.Export(NewFilePath & zFileName.Text & NewFileName & OfficeAutomation.OfficeDocumentHelper.CurrentSelectionText, _
-                            OfficeAutomation.OfficeDocumentHelper.SlideCounter, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
+                pShape.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName, _
+                            wrdDocs.extFormat, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
                 PictureLoopCount = PictureLoopCount + 1
                 pShape.Width = wTopLeft
 
@@ -355,8 +355,8 @@ Public Class frmSlidePicSave
                         pShape.LockAspectRatio = MsoTriState.msoTrue
                         wTopLeft = pShape.Width
                         pShape.ScaleHeight(1.0, MsoTriState.msoTrue, MsoScaleFrom.msoScaleFromTopLeft)
-                        pShape.Export(NewFilePath & zFileName.Text & NewFileName & OfficeAutomation.OfficeDocumentHelper.CurrentSelectionText,
-                            OfficeAutomation.OfficeDocumentHelper.SlideCounter, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
+                        pShape.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName,
+                            wrdDocs.extFormat, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
                         PictureLoopCount = PictureLoopCount + 1
                         pShape.Width = wTopLeft
                     End If
@@ -381,8 +381,8 @@ Public Class frmSlidePicSave
                 NewFileName = Format(PictureLoopCount, "00")
                 pShape.LockAspectRatio = MsoTriState.msoTrue
                 wTopLeft = pShape.Width
-                pShape.Export(NewFilePath & zFileName.Text & NewFileName & OfficeAutomation.OfficeDocumentHelper.CurrentSelectionText,
-                             OfficeAutomation.OfficeDocumentHelper.SlideCounter, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
+                pShape.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName,
+                             wrdDocs.extFormat, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
                 PictureLoopCount = PictureLoopCount + 1
                 pShape.Width = wTopLeft
 
@@ -391,8 +391,8 @@ Public Class frmSlidePicSave
                     NewFileName = Format(PictureLoopCount, "00")
                     pShape.LockAspectRatio = MsoTriState.msoTrue
                     wTopLeft = pShape.Width
-                    pShape.Export(NewFilePath & zFileName.Text & NewFileName & OfficeAutomation.OfficeDocumentHelper.CurrentSelectionText,
-                        OfficeAutomation.OfficeDocumentHelper.SlideCounter, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
+                    pShape.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName,
+                        wrdDocs.extFormat, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
                     PictureLoopCount = PictureLoopCount + 1
                     pShape.Width = wTopLeft
                 End If
@@ -415,8 +415,8 @@ Public Class frmSlidePicSave
                 NewFileName = Format(PictureLoopCount, "00")
                 pShape.LockAspectRatio = MsoTriState.msoTrue
                 wTopLeft = pShape.Width
-                pShape.Export(NewFilePath & zFileName.Text & NewFileName & OfficeAutomation.OfficeDocumentHelper.CurrentSelectionText,
-                             OfficeAutomation.OfficeDocumentHelper.SlideCounter, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
+                pShape.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName,
+                             wrdDocs.extFormat, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
                 PictureLoopCount = PictureLoopCount + 1
                 pShape.Width = wTopLeft
 
@@ -425,8 +425,8 @@ Public Class frmSlidePicSave
                     NewFileName = Format(PictureLoopCount, "00")
                     pShape.LockAspectRatio = MsoTriState.msoTrue
                     wTopLeft = pShape.Width
-                    pShape.Export(NewFilePath & zFileName.Text & NewFileName & OfficeAutomation.OfficeDocumentHelper.CurrentSelectionText,
-                        OfficeAutomation.OfficeDocumentHelper.SlideCounter, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
+                    pShape.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName,
+                        wrdDocs.extFormat, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
                     PictureLoopCount = PictureLoopCount + 1
                     pShape.Width = wTopLeft
                 End If
@@ -447,8 +447,8 @@ Public Class frmSlidePicSave
                 NewFileName = Format(PictureLoopCount, "00")
                 pShape.LockAspectRatio = MsoTriState.msoTrue
                 wTopLeft = pShape.Width
-                pShape.Export(NewFilePath & zFileName.Text & NewFileName & OfficeAutomation.OfficeDocumentHelper.CurrentSelectionText,
-                             OfficeAutomation.OfficeDocumentHelper.SlideCounter, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
+                pShape.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName,
+                             wrdDocs.extFormat, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
                 PictureLoopCount = PictureLoopCount + 1
                 pShape.Width = wTopLeft
 
@@ -457,8 +457,8 @@ Public Class frmSlidePicSave
                     NewFileName = Format(PictureLoopCount, "00")
                     pShape.LockAspectRatio = MsoTriState.msoTrue
                     wTopLeft = pShape.Width
-                    pShape.Export(NewFilePath & zFileName.Text & NewFileName & OfficeAutomation.OfficeDocumentHelper.CurrentSelectionText,
-                        OfficeAutomation.OfficeDocumentHelper.SlideCounter, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
+                    pShape.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName,
+                        wrdDocs.extFormat, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
                     PictureLoopCount = PictureLoopCount + 1
                     pShape.Width = wTopLeft
                 End If

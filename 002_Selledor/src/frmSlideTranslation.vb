@@ -279,6 +279,9 @@ s1:
         CopyTable(o)
     End Sub
 
+    Private Sub CopyTable(o As PowerPoint.Slide)
+    End Sub
+
 
     Private Sub TranslateText()
 

@@ -191,7 +191,7 @@ Partial Class frmTags
         '
         'ReplaceName
         '
-        Me.ReplaceName.Image = Global.Resources.ResourceStrings.replace
+        Me.ReplaceName.Image = Global.Resources.ResourceStrings.replace_button
         resources.ApplyResources(Me.ReplaceName, "ReplaceName")
         Me.ReplaceName.Name = "ReplaceName"
         Me.ReplaceName.TabStop = False

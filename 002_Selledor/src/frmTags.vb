@@ -586,9 +586,8 @@ Public Class frmTags
                     StoreSTopName = Nothing
                 End If
                 If DoNotExtract = True Then
-                    ' Loading only tests this tag for a non-empty value, so any non-empty text
-                    ' marks exclusion.
-                    oPres.Slides(x).Tags.Add(cTagDoNotExtract, "PowerPoint Sonnet")
+                    ' "Y" is the value the document build compares to skip the slide.
+                    oPres.Slides(x).Tags.Add(cTagDoNotExtract, "Y")
                     BHasChanged = True
                     DoNotExtract = False
                 End If

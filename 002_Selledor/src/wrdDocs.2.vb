@@ -5,11 +5,11 @@ Imports Microsoft.Office.Core
 Imports System.Windows.Forms
 Imports System.IO
 
-Module wrdDocs
+Partial Module wrdDocs
 
     Private wApp As Word.Application
     Private notesDoc As Word.Document
-    Private pApp As PPT.Application = Globals.ThisAddin.Application
+    Private pApp As PPT.Application = AddInHost.AddInHost.ThisAddin.Application
     Private uSlides As String = Nothing
     Private strCurDoc As String = Nothing
     Private wrkDir As String = Nothing
@@ -627,7 +627,7 @@ Module wrdDocs
 
         wApp.ScreenUpdating = True
 
-        MessageBox.Show(My.Resources.cMsg_ActionSuccessful, ThisAddin.ProductName, MessageBoxButtons.OK,
+        MessageBox.Show(Resources.ResourceStrings.cMsg_ActionSuccessful, ThisAddin.ProductName, MessageBoxButtons.OK,
             MessageBoxIcon.Information)
         Return True
 

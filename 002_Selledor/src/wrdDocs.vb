@@ -2,12 +2,14 @@ Imports Microsoft.Office.Interop.Word
 Imports Microsoft.Office.Tools.Ribbon
 Imports System.Reflection
 
-Module wrdDocs
+Partial Module wrdDocs
 
-    Public DemoMode As Boolean = False
 #Region "Functions"
 
-    
+    ''' <summary>Builds the Word document from the slides; written by the document issue.</summary>
+    Public Function PPTDoc_New() As Boolean
+        Return False
+    End Function
 #End Region
 
 End Module

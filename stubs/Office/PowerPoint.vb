@@ -1,5 +1,6 @@
 ' Stand-in for the PowerPoint object model (Microsoft.Office.Interop.PowerPoint): an in-memory
-' model of presentations, read from and saved to a small XML file of this stand-in's own.
+' model of presentations, their window and selection, read from and saved to a small XML file of
+' this stand-in's own (see Presentation.Load). Shapes and text are in PowerPointShapes.vb.
 Imports System.IO
 Imports System.Xml.Linq
 Imports Microsoft.Office.Core
@@ -9,6 +10,37 @@ Namespace Microsoft.Office.Interop.PowerPoint
     Public Delegate Sub EApplication_PresentationCloseFinalEventHandler(Pres As Presentation)
     Public Delegate Sub EApplication_SlideSelectionChangedEventHandler(SldRange As SlideRange)
     Public Delegate Sub EApplication_SlideShowNextSlideEventHandler(Wn As SlideShowWindow)
+
+    Public Enum PpViewType
+        ppViewSlide = 1
+        ppViewNotesPage = 3
+        ppViewNormal = 9
+    End Enum
+
+    Public Enum PpSelectionType
+        ppSelectionNone = 0
+        ppSelectionSlides = 1
+        ppSelectionShapes = 2
+        ppSelectionText = 3
+    End Enum
+
+    Public Enum PpSlideLayout
+        ppLayoutTitle = 1
+        ppLayoutText = 2
+        ppLayoutTitleOnly = 11
+        ppLayoutBlank = 12
+        ppLayoutVerticalTitleAndText = 27
+        ppLayoutVerticalTitleAndTextOverChart = 28
+    End Enum
+
+    Public Enum PpSaveAsFileType
+        ppSaveAsGIF = 16
+        ppSaveAsJPG = 17
+        ppSaveAsPNG = 18
+        ppSaveAsBMP = 19
+        ppSaveAsTIF = 21
+        ppSaveAsEMF = 23
+    End Enum
 
     Public Class Application
         Public Event PresentationCloseFinal As EApplication_PresentationCloseFinalEventHandler
@@ -30,17 +62,27 @@ Namespace Microsoft.Office.Interop.PowerPoint
 
         Public ReadOnly Property ActivePresentation As Presentation
             Get
-                If Presentations.Count = 0 Then Throw New Global.System.Runtime.InteropServices.COMException("No presentation is open.")
+                If Presentations.Count = 0 Then Throw Fail("No presentation is open.")
                 Return Presentations.Active
             End Get
         End Property
+
+        ''' <summary>The window of the active presentation (each presentation has one).</summary>
+        Public ReadOnly Property ActiveWindow As DocumentWindow
+            Get
+                Return ActivePresentation.Window
+            End Get
+        End Property
+
+        Public Function FileDialog(Type As MsoFileDialogType) As Global.Microsoft.Office.Core.FileDialog
+            Return New Global.Microsoft.Office.Core.FileDialog(Type)
+        End Function
 
         Friend Sub OnPresentationClosed(pres As Presentation)
             RaiseEvent PresentationCloseFinal(pres)
         End Sub
 
-        ''' <summary>Raised by the host when the user selects slides.</summary>
-        Public Sub RaiseSlideSelectionChanged(range As SlideRange)
+        Friend Sub OnSlideSelectionChanged(range As SlideRange)
             RaiseEvent SlideSelectionChanged(range)
         End Sub
     End Class
@@ -174,10 +216,11 @@ Namespace Microsoft.Office.Interop.PowerPoint
             Return pres
         End Function
 
+        ''' <summary>PresentationCloseFinal comes while the presentation is still open.</summary>
         Friend Sub Closed(pres As Presentation)
+            _app.OnPresentationClosed(pres)
             _items.Remove(pres)
             If Active Is pres Then Active = _items.LastOrDefault()
-            _app.OnPresentationClosed(pres)
         End Sub
 
         Public Function GetEnumerator() As IEnumerator(Of Presentation) Implements IEnumerable(Of Presentation).GetEnumerator
@@ -188,6 +231,108 @@ Namespace Microsoft.Office.Interop.PowerPoint
         End Function
     End Class
 
+    Public Class DocumentWindow
+        Friend Sub New(pres As Presentation)
+            Presentation = pres
+            Selection = New Selection(Me)
+            ActivePane = New Pane(Me)
+        End Sub
+
+        Public ReadOnly Property Presentation As Presentation
+        Public ReadOnly Property Selection As Selection
+        Public ReadOnly Property ActivePane As Pane
+        Public Property ViewType As PpViewType = PpViewType.ppViewNormal
+
+        Public Sub Activate()
+            Presentation.Application.Presentations.Active = Presentation
+        End Sub
+    End Class
+
+    ''' <summary>The window's pane; it shows what the window shows.</summary>
+    Public Class Pane
+        Private ReadOnly _w As DocumentWindow
+
+        Friend Sub New(w As DocumentWindow)
+            _w = w
+        End Sub
+
+        Public Property ViewType As PpViewType
+            Get
+                Return _w.ViewType
+            End Get
+            Set(value As PpViewType)
+                _w.ViewType = value
+            End Set
+        End Property
+    End Class
+
+    ''' <summary>What the user (or code through Select) has selected: slides, shapes on them, text in a shape.</summary>
+    Public Class Selection
+        Private ReadOnly _w As DocumentWindow
+        Friend Slides As New List(Of Slide)
+        Friend Shapes As New List(Of Shape)
+        Friend Text As TextRange
+
+        Friend Sub New(w As DocumentWindow)
+            _w = w
+        End Sub
+
+        Public ReadOnly Property Type As PpSelectionType
+            Get
+                Return If(Text IsNot Nothing, PpSelectionType.ppSelectionText, If(Shapes.Count > 0, PpSelectionType.ppSelectionShapes, If(Slides.Count > 0, PpSelectionType.ppSelectionSlides, PpSelectionType.ppSelectionNone)))
+            End Get
+        End Property
+
+        Public ReadOnly Property SlideRange As SlideRange
+            Get
+                Return New SlideRange(Slides)
+            End Get
+        End Property
+
+        Public ReadOnly Property ShapeRange As ShapeRange
+            Get
+                If Shapes.Count = 0 Then Throw Fail("Nothing appropriate is currently selected.")
+                Return New ShapeRange(Shapes)
+            End Get
+        End Property
+
+        Public ReadOnly Property TextRange As TextRange
+            Get
+                If Text Is Nothing Then Throw Fail("Nothing appropriate is currently selected.")
+                Return Text
+            End Get
+        End Property
+
+        Public ReadOnly Property TextRange2 As TextRange2
+            Get
+                Return New TextRange2(TextRange)
+            End Get
+        End Property
+
+        Public Sub Copy()
+            If Text IsNot Nothing Then Text.Copy() Else ShapeRange(1).Copy()
+        End Sub
+
+        Public Sub Unselect()
+            Shapes.Clear()
+            Text = Nothing
+        End Sub
+
+        ''' <summary>Selects; raises SlideSelectionChanged when the selected slides change.</summary>
+        Friend Sub SetTo(slides As IEnumerable(Of Slide), Optional shapes As IEnumerable(Of Shape) = Nothing, Optional text As TextRange = Nothing)
+            Dim changed = Not Me.Slides.SequenceEqual(slides)
+            Me.Slides = slides.ToList()
+            Me.Shapes = If(shapes, Enumerable.Empty(Of Shape)()).ToList()
+            Me.Text = text
+            If changed Then _w.Presentation.Application.OnSlideSelectionChanged(SlideRange)
+        End Sub
+    End Class
+
+    ''' <summary>
+    ''' A presentation. Its file is XML of this stand-in's own:
+    ''' presentation[@lang] / slide[@layout, @section] with tag, shape, comment[@author, @date] and
+    ''' notes (text of the notes body and further shapes); see Shape.FromXml for shapes.
+    ''' </summary>
     Public Class Presentation
         Private ReadOnly _owner As Presentations
         Private _fullName As String
@@ -196,10 +341,15 @@ Namespace Microsoft.Office.Interop.PowerPoint
             Application = app
             _owner = owner
             Slides = New Slides(Me)
+            SectionProperties = New SectionProperties(Me)
+            Window = New DocumentWindow(Me)
         End Sub
 
         Public ReadOnly Property Application As Application
         Public ReadOnly Property Slides As Slides
+        Public ReadOnly Property SectionProperties As SectionProperties
+        Friend ReadOnly Window As DocumentWindow
+        Public Property DefaultLanguageID As MsoLanguageID = MsoLanguageID.msoLanguageIDEnglishUS
         Public Property Saved As MsoTriState = MsoTriState.msoTrue
 
         ''' <summary>Full path of the file, or the window name while never saved.</summary>
@@ -223,7 +373,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
         End Property
 
         Public Sub Save()
-            If _fullName Is Nothing Then Throw New Global.System.Runtime.InteropServices.COMException("The presentation has never been saved.")
+            If _fullName Is Nothing Then Throw Fail("The presentation has never been saved.")
             Write(_fullName)
         End Sub
 
@@ -237,23 +387,78 @@ Namespace Microsoft.Office.Interop.PowerPoint
         End Sub
 
         Friend Sub Load(file As String)
-            Dim doc = XDocument.Load(file)
+            Dim doc = XDocument.Load(file, LoadOptions.PreserveWhitespace)
+            DefaultLanguageID = Val(If(doc.Root.@lang, "1033"))
             For Each s In doc.Root.Elements("slide")
-                Slides.Load(s)
+                Slides.AddSlide(Slides.Count + 1).Load(s)
             Next
             _fullName = file
+            Window.Selection.Slides = Slides.L.Take(1).ToList()
         End Sub
 
         Private Sub Write(file As String)
-            Dim root As New XElement("presentation", Slides.Select(Function(s) s.ToXml()))
-            Call New XDocument(root).Save(file)
+            Dim root As New XElement("presentation", New XAttribute("lang", CInt(DefaultLanguageID)), Slides.L.Select(Function(s) s.ToXml()))
+            root.Save(file, SaveOptions.DisableFormatting)
             Saved = MsoTriState.msoTrue
         End Sub
     End Class
 
+    ''' <summary>The sections, in the order of their first slide; a slide names its section.</summary>
+    Public Class SectionProperties
+        Private ReadOnly _pres As Presentation
+
+        Friend Sub New(pres As Presentation)
+            _pres = pres
+        End Sub
+
+        Private ReadOnly Property Names As List(Of String)
+            Get
+                Return _pres.Slides.L.Select(Function(s) s.Section).Where(Function(n) n IsNot Nothing).Distinct().ToList()
+            End Get
+        End Property
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return Names.Count
+            End Get
+        End Property
+
+        Public Function Name(sectionIndex As Integer) As String
+            Return Names(sectionIndex - 1)
+        End Function
+
+        Friend Function IndexOf(section As String) As Integer
+            Return Names.IndexOf(section) + 1
+        End Function
+    End Class
+
+    ''' <summary>A collection as the object model hands them out: read-only and 1-based.</summary>
+    Public MustInherit Class OneBasedList(Of T)
+        Implements IEnumerable(Of T)
+        Friend L As New List(Of T)
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return L.Count
+            End Get
+        End Property
+
+        Default Public ReadOnly Property Item(Index As Integer) As T
+            Get
+                Return L(Index - 1)
+            End Get
+        End Property
+
+        Public Function GetEnumerator() As IEnumerator(Of T) Implements IEnumerable(Of T).GetEnumerator
+            Return L.ToList().GetEnumerator()
+        End Function
+        Private Function GetEnumerator1() As Collections.IEnumerator Implements Collections.IEnumerable.GetEnumerator
+            Return GetEnumerator()
+        End Function
+    End Class
+
     Public Class Slides
-        Implements IEnumerable(Of Slide)
-        Private ReadOnly _items As New List(Of Slide)
+        Inherits OneBasedList(Of Slide)
         Private _nextId As Integer = 256
 
         Friend Sub New(parent As Presentation)
@@ -262,57 +467,57 @@ Namespace Microsoft.Office.Interop.PowerPoint
 
         Public ReadOnly Property Parent As Presentation
 
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _items.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(index As Integer) As Slide
-            Get
-                Return _items(index - 1)
-            End Get
-        End Property
-
-        Friend Function IndexOf(slide As Slide) As Integer
-            Return _items.IndexOf(slide) + 1
+        ''' <summary>All slides, or those of an index or an array of indexes.</summary>
+        Public Function Range(Optional Index As Object = Nothing) As SlideRange
+            If Index Is Nothing OrElse TypeOf Index Is Global.System.Reflection.Missing Then Return New SlideRange(L)
+            If TypeOf Index Is Array Then Return New SlideRange(CType(Index, Collections.IEnumerable).Cast(Of Object)().Select(Function(i) Item(CInt(i))))
+            Return New SlideRange({Item(CInt(Index))})
         End Function
 
         Public Function AddSlide(Index As Integer) As Slide
             Dim slide As New Slide(Me, _nextId)
             _nextId += 1
-            _items.Insert(Index - 1, slide)
+            L.Insert(Index - 1, slide)
             Return slide
-        End Function
-
-        Friend Sub Load(x As XElement)
-            Dim slide = AddSlide(Count + 1)
-            slide.Load(x)
-        End Sub
-
-        Public Function GetEnumerator() As IEnumerator(Of Slide) Implements IEnumerable(Of Slide).GetEnumerator
-            Return _items.GetEnumerator()
-        End Function
-        Private Function GetEnumerator1() As Collections.IEnumerator Implements Collections.IEnumerable.GetEnumerator
-            Return _items.GetEnumerator()
         End Function
     End Class
 
     Public Class Slide
         Private ReadOnly _owner As Slides
+        Private ReadOnly _main As Slide
+        Private _notes As Slide
+        Friend Section As String
 
-        Friend Sub New(owner As Slides, id As Integer)
+        ''' <summary>main is the slide whose notes page this is, if it is one.</summary>
+        Friend Sub New(owner As Slides, id As Integer, Optional main As Slide = Nothing)
             _owner = owner
+            _main = main
             SlideID = id
-            Tags = New Tags()
+            Shapes = New Shapes(Me)
         End Sub
 
         Public ReadOnly Property SlideID As Integer
-        Public ReadOnly Property Tags As Tags
+        Public ReadOnly Property Tags As New Tags
+        Public ReadOnly Property Shapes As Shapes
+        Public ReadOnly Property Comments As New Comments
+        Public Property Layout As PpSlideLayout = PpSlideLayout.ppLayoutText
+        Public ReadOnly Property HasNotesPage As MsoTriState = MsoTriState.msoTrue
+
+        Friend ReadOnly Property Main As Slide
+            Get
+                Return If(_main, Me)
+            End Get
+        End Property
+
+        Friend ReadOnly Property Presentation As Presentation
+            Get
+                Return _owner.Parent
+            End Get
+        End Property
 
         Public ReadOnly Property SlideIndex As Integer
             Get
-                Return _owner.IndexOf(Me)
+                Return _owner.L.IndexOf(Main) + 1
             End Get
         End Property
 
@@ -322,64 +527,100 @@ Namespace Microsoft.Office.Interop.PowerPoint
             End Get
         End Property
 
+        Public ReadOnly Property SectionIndex As Integer
+            Get
+                Return Presentation.SectionProperties.IndexOf(Section)
+            End Get
+        End Property
+
+        ''' <summary>The notes page: placeholder 1 is the slide image, placeholder 2 the notes body.</summary>
+        Public ReadOnly Property NotesPage As SlideRange
+            Get
+                If _notes Is Nothing Then
+                    _notes = New Slide(_owner, SlideID, Me)
+                    _notes.Shapes.Add(MsoShapeType.msoPlaceholder, PpPlaceholderType.ppPlaceholderTitle, "Slide Image Placeholder 1")
+                    _notes.Shapes.Add(MsoShapeType.msoPlaceholder, PpPlaceholderType.ppPlaceholderBody, "Notes Placeholder 2")
+                End If
+                Return New SlideRange({_notes})
+            End Get
+        End Property
+
+        Public Sub [Select]()
+            Presentation.Window.Selection.SetTo({Main})
+        End Sub
+
+        ''' <summary>Writes a picture of the slide (1280 x 720 unless scaled) in the format the filter or extension names.</summary>
+        Public Sub Export(Path As String, FilterName As String, Optional ScaleWidth As Integer = 0, Optional ScaleHeight As Integer = 0)
+            Dim w = If(ScaleWidth > 0, ScaleWidth, 1280)
+            SavePicture(Path, FilterName, w, If(ScaleHeight > 0, ScaleHeight, w * 9 \ 16), Sub(g) Shapes.L.ForEach(Sub(s) s.Draw(g, w / SlideWidth, 0, 0)))
+        End Sub
+
         Friend Sub Load(x As XElement)
+            Layout = Val(If(x.@layout, "2"))
+            Section = x.@section
             Tags.Load(x)
+            Shapes.Load(x)
+            Comments.L.AddRange(x.Elements("comment").Select(Function(c) New Comment(c.@author, Date.Parse(If(c.@date, "2000-01-01"), Globalization.CultureInfo.InvariantCulture), Dec(c.Value))))
+            Dim n = x.Element("notes")
+            If n Is Nothing Then Return
+            NotesPage.Shapes(2).Frame.Load(n.Element("text"))
+            _notes.Shapes.Load(n)
         End Sub
 
         Friend Function ToXml() As XElement
-            Return New XElement("slide", Tags.ToXml())
+            Return New XElement("slide", A("layout", CInt(Layout)), A("section", Section), Tags.ToXml(), Shapes.L.Select(Function(s) s.ToXml()),
+                                Comments.L.Select(Function(c) New XElement("comment", A("author", c.Author), A("date", c.DateTime.ToString("s")), Enc(c.Text))),
+                                If(_notes Is Nothing, Nothing, New XElement("notes", _notes.Shapes(2).Frame.ToXml("text"), _notes.Shapes.L.Skip(2).Select(Function(s) s.ToXml()))))
         End Function
     End Class
 
-    ''' <summary>The slides the user has selected.</summary>
+    ''' <summary>Some slides, as the selection or Slides.Range hands them out.</summary>
     Public Class SlideRange
-        Implements IEnumerable(Of Slide)
-        Private ReadOnly _slides As List(Of Slide)
+        Inherits OneBasedList(Of Slide)
 
-        Public Sub New(slides As IEnumerable(Of Slide))
-            _slides = slides.ToList()
+        Friend Sub New(slides As IEnumerable(Of Slide))
+            L.AddRange(slides)
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _slides.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(index As Integer) As Slide
-            Get
-                Return _slides(index - 1)
-            End Get
-        End Property
 
         ''' <summary>The tags of the first slide in the range.</summary>
         Public ReadOnly Property Tags As Tags
             Get
-                Return _slides(0).Tags
+                Return L(0).Tags
+            End Get
+        End Property
+
+        Public ReadOnly Property Shapes As Shapes
+            Get
+                Return L(0).Shapes
             End Get
         End Property
 
         Public ReadOnly Property SlideIndex As Integer
             Get
-                Return _slides(0).SlideIndex
+                Return L(0).SlideIndex
             End Get
         End Property
 
         Public ReadOnly Property SlideNumber As Integer
             Get
-                Return _slides(0).SlideNumber
+                Return L(0).SlideNumber
             End Get
         End Property
 
-        Public Function GetEnumerator() As IEnumerator(Of Slide) Implements IEnumerable(Of Slide).GetEnumerator
-            Return _slides.GetEnumerator()
-        End Function
-        Private Function GetEnumerator1() As Collections.IEnumerator Implements Collections.IEnumerable.GetEnumerator
-            Return _slides.GetEnumerator()
-        End Function
+        Public Sub [Select]()
+            L(0).Presentation.Window.Selection.SetTo(L.Select(Function(s) s.Main))
+        End Sub
     End Class
 
-    ''' <summary>Name/value pairs on a slide; names are kept upper case as PowerPoint does.</summary>
+    Public Class ShapeRange
+        Inherits OneBasedList(Of Shape)
+
+        Friend Sub New(shapes As IEnumerable(Of Shape))
+            L.AddRange(shapes)
+        End Sub
+    End Class
+
+    ''' <summary>Name/value pairs on a slide or shape; names are kept upper case as PowerPoint does.</summary>
     Public Class Tags
         Private ReadOnly _items As New List(Of KeyValuePair(Of String, String))
 
@@ -429,6 +670,22 @@ Namespace Microsoft.Office.Interop.PowerPoint
         Friend Function ToXml() As IEnumerable(Of XElement)
             Return _items.Select(Function(p) New XElement("tag", New XAttribute("name", p.Key), p.Value))
         End Function
+    End Class
+
+    Public Class Comments
+        Inherits OneBasedList(Of Comment)
+    End Class
+
+    Public Class Comment
+        Friend Sub New(author As String, [date] As Date, text As String)
+            Me.Author = author
+            DateTime = [date]
+            Me.Text = text
+        End Sub
+
+        Public ReadOnly Property Author As String
+        Public ReadOnly Property DateTime As Date
+        Public ReadOnly Property Text As String
     End Class
 
 End Namespace

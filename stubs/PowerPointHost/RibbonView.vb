@@ -11,14 +11,17 @@ Public Class RibbonView
     Private ReadOnly _callbacks As Object
     Private ReadOnly _controls As New Dictionary(Of String, Control)
     Private ReadOnly _getText As New Dictionary(Of String, String)
+    Private ReadOnly _after As Action
 
-    Private Sub New(tabs As TabControl, callbacks As Object)
+    Private Sub New(tabs As TabControl, callbacks As Object, after As Action)
         _tabs = tabs
         _callbacks = callbacks
+        _after = after
     End Sub
 
-    Public Shared Function Build(tabs As TabControl, ui As IRibbonExtensibility) As RibbonView
-        Dim view As New RibbonView(tabs, ui)
+    ''' <summary>after runs when a button's callback has returned (the host shows what it changed).</summary>
+    Public Shared Function Build(tabs As TabControl, ui As IRibbonExtensibility, Optional after As Action = Nothing) As RibbonView
+        Dim view As New RibbonView(tabs, ui, after)
         Dim xml = XDocument.Parse(ui.GetCustomUI("Microsoft.PowerPoint.Presentation"))
         Dim ns = xml.Root.Name.Namespace
         For Each tabXml In xml.Descendants(ns + "tab")
@@ -56,7 +59,10 @@ Public Class RibbonView
             c = panel
         Else
             Dim button As New Button With {.Text = If(item.@label, id), .AutoSize = True, .Name = id}
-            AddHandler button.Click, Sub() Invoke(item.@onAction, rc)
+            AddHandler button.Click, Sub()
+                                         Invoke(item.@onAction, rc)
+                                         _after?.Invoke()
+                                     End Sub
             _controls(id) = button
             c = button
         End If
