@@ -220,8 +220,8 @@ Namespace Microsoft.Office.Tools
                 If _paneArea Is Nothing Then Return
                 If value Then
                     Control.Dock = DockStyle.Fill
-                    _paneArea.Controls.Add(Control)
                     _paneArea.Visible = True
+                    _paneArea.Controls.Add(Control)
                 Else
                     _paneArea.Controls.Remove(Control)
                     _paneArea.Visible = _paneArea.Controls.Count > 0

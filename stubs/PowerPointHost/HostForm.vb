@@ -8,7 +8,7 @@ Public Class HostForm
     Inherits Form
 
     Public ReadOnly App As PP.Application
-    Public ReadOnly Ribbon As New TabControl With {.Dock = DockStyle.Top, .Height = 120}
+    Public ReadOnly Ribbon As New TabControl With {.Dock = DockStyle.Top, .Height = 150}
     Public ReadOnly SlideList As New ListBox With {.Dock = DockStyle.Left, .Width = 200, .SelectionMode = SelectionMode.MultiExtended}
     Public ReadOnly NormalView As New RadioButton With {.Text = "Normal", .Checked = True, .AutoSize = True}
     Public ReadOnly NotesView As New RadioButton With {.Text = "Notes Page", .AutoSize = True}
@@ -16,6 +16,8 @@ Public Class HostForm
     Public ReadOnly NotesBox As New TextBox With {.Dock = DockStyle.Fill, .Multiline = True, .ScrollBars = ScrollBars.Both, .Visible = False}
     Public ReadOnly PaneArea As New Panel With {.Dock = DockStyle.Right, .Width = 370, .Visible = False}
     Public ReadOnly AddIns As New List(Of AddInBase)
+    ''' <summary>Each add-in's automation object by name, as Office's COMAddIns(name).Object.</summary>
+    Public ReadOnly COMAddIns As New Dictionary(Of String, Object)
     Private _showing As Boolean
 
     Public Sub New(app As PP.Application)
@@ -39,11 +41,12 @@ Public Class HostForm
 
     Public Sub LoadAddIns(assemblyNames As IEnumerable(Of String))
         Dim loader As New AddInLoader(App)
-        Dim factory As New Factory(PaneArea, Nothing)
+        Dim factory As New Factory(PaneArea, Function() App.ActiveWindow)
         For Each assemblyName In assemblyNames
             Dim addIn = loader.Load(assemblyName, factory)
             If addIn Is Nothing Then Continue For
             AddIns.Add(addIn)
+            COMAddIns(assemblyName) = addIn.AutomationObject
             Dim ui = addIn.GetRibbon()
             If ui IsNot Nothing Then RibbonView.Build(Ribbon, ui, AddressOf ShowSlide)
         Next

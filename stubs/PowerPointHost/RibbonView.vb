@@ -26,14 +26,13 @@ Public Class RibbonView
         Dim ns = xml.Root.Name.Namespace
         For Each tabXml In xml.Descendants(ns + "tab")
             Dim page As New TabPage(If(tabXml.@label, tabXml.@id)) With {.Name = tabXml.@id}
-            Dim flow As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .AutoScroll = True}
+            Dim flow As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .AutoScroll = True, .WrapContents = False}
             page.Controls.Add(flow)
             For Each group In tabXml.Elements(ns + "group")
-                Dim box As New GroupBox With {.Text = group.@label, .AutoSize = True}
-                Dim inner As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .AutoSize = True, .FlowDirection = FlowDirection.TopDown, .WrapContents = True, .MaximumSize = New Drawing.Size(0, 80)}
-                box.Controls.Add(inner)
+                Dim box As New FlowLayoutPanel With {.AutoSize = True, .FlowDirection = FlowDirection.TopDown, .MaximumSize = New Drawing.Size(0, 96), .BorderStyle = BorderStyle.FixedSingle}
+                box.Controls.Add(New Label With {.Text = group.@label, .AutoSize = True, .Font = New Drawing.Font(box.Font, Drawing.FontStyle.Bold)})
                 For Each item In group.Descendants().Where(Function(e) e.Attribute("id") IsNot Nothing AndAlso (e.@onAction IsNot Nothing OrElse e.@onChange IsNot Nothing))
-                    inner.Controls.Add(view.MakeControl(item))
+                    box.Controls.Add(view.MakeControl(item))
                 Next
                 flow.Controls.Add(box)
             Next
