@@ -169,7 +169,7 @@ Module Notes
                     ElseIf TextLine.StartsWith("</end producer only>") Then
                         eProd = eProd + 1
                     ElseIf TextLine.StartsWith(Resources.ResourceStrings.Notes_Time) Then
-                        TextLine = Resources.ResourceStrings.Notes_Time & " " & Timevalue & " " & Resources.ResourceStrings.Notes_Minutes
+                        TextLine = Resources.ResourceStrings.Notes_Time & " " & Timevalue & " " & Resources.ResourceStrings.Notes_Minutes & If(TextLine.EndsWith(vbCr), vbCr, "")
                         .Paragraphs(i, -1).Text = TextLine
                     End If
                 Next
@@ -252,7 +252,7 @@ Module Notes
             Call ValidationError(Resources.ResourceStrings.Notes_Error)
             Return False
         End If
-        stime = ppt.Slides(pApp.ActiveWindow.Selection.SlideRange.SlideNumber).Tags("Pririno_SlideTime")
+        stime = ppt.Slides(pApp.ActiveWindow.Selection.SlideRange.SlideIndex).Tags("Pririno_SlideTime")
         If stime = Nothing Then
             stime = 0
         End If

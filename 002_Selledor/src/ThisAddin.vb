@@ -27,7 +27,7 @@ Public NotInheritable Class ThisAddin
     Public Shared HKEY_CU_LicPath As String = HKEY_CU_Path
     Public Shared HKEY_CU_PriorPath As String = HKEY_CU_Prod & "\" & PriorVersion
     Public Shared HKEY_CU_Office As String = "HKEY_CURRENT_USER\Software\Microsoft\Office\"
-    Public Shared HKEY_CU_PPT As String = "HKEY_CURRENT_USER\SOFTWARE\Microsoft\Office\PowerPoint\Addins\"
+    Public Shared HKEY_CU_PPT As String = "\PowerPoint\Addins\"
 
     Public Shared ControlFreak As String = "{8D300301-F9CF-48FD-B9F2-771ADBDD5F96}"
     Public Shared zCtrlFile As String = "Controls.bin"
@@ -263,17 +263,17 @@ Public NotInheritable Class ThisAddin
             ' key keeps the last line's value.
             For Each item As String In System.IO.File.ReadAllLines(LGPMasters & gPrefFile)
                 If item.StartsWith("SlideFrame|") Then
-                    uPrefSlideFrame = item.Remove(0, 4)
+                    uPrefSlideFrame = item.Remove(0, 11)
                 ElseIf item.StartsWith("ControlCopyright|") Then
-                    uPrefCopyright = item.Remove(0, 4)
+                    uPrefCopyright = item.Remove(0, 17)
                 ElseIf item.StartsWith("ControlRevDate|") Then
-                    uPrefRevDate = item.Remove(0, 4)
+                    uPrefRevDate = item.Remove(0, 15)
                 ElseIf item.StartsWith("ControlLogoFile|") Then
-                    uPrefLogoFile = item.Remove(0, 4)
+                    uPrefLogoFile = item.Remove(0, 16)
                 ElseIf item.StartsWith("ControlSaveLoc|") Then
-                    uPrefSaveFile = item.Remove(0, 4)
+                    uPrefSaveFile = item.Remove(0, 15)
                 ElseIf item.StartsWith("ControlUpdates|") Then
-                    uPrefUpdates = item.Remove(0, 4)
+                    uPrefUpdates = item.Remove(0, 15)
                 End If
             Next
 
@@ -410,32 +410,31 @@ Err_Handle:
 
     Public Sub zAPPsSaveSld()
         Dim save As frmSlidePicSave = New frmSlidePicSave
-        ' extType picks the output format. Slides save as .pptx, pictures as .png, and charts,
-        ' SmartArt and tables as .jpg.
-        save.extType = ".pptx"
+        ' extType names the kind of object the form saves; the format is chosen on the form.
+        save.extType = "Slide"
         save.ShowDialog()
     End Sub
 
     Public Sub zAPPsSavePic()
         Dim save As frmSlidePicSave = New frmSlidePicSave
-        save.extType = ".png"
+        save.extType = "Image"
         save.ShowDialog()
     End Sub
 
     Public Sub zAPPsSaveCht()
         Dim save As frmSlidePicSave = New frmSlidePicSave
-        save.extType = ".jpg"
+        save.extType = "Chart"
         save.ShowDialog()
     End Sub
 
     Public Sub zAPPsSaveSmt()
         Dim save As frmSlidePicSave = New frmSlidePicSave
-        save.extType = ".jpg"
+        save.extType = "SmartArt"
         save.ShowDialog()
     End Sub
     Public Sub zAPPsSaveTbl()
         Dim save As frmSlidePicSave = New frmSlidePicSave
-        save.extType = ".jpg"
+        save.extType = "Table"
         save.ShowDialog()
     End Sub
 
@@ -522,9 +521,7 @@ Err_Handle:
                         Shape.Title = Slide.Tags("Outline") & " " & ResourceStrings.cMsg_Video
                     ElseIf Shape.Type = Office.MsoShapeType.msoPlaceholder Then
                         If Shape.PlaceholderFormat.ContainedType = Office.MsoShapeType.msoMedia Then
-                            If Shape.Type = Office.MsoShapeType.msoMedia Then
-                                Shape.Title = Slide.Tags("Outline") & " " & ResourceStrings.cMsg_Video
-                            End If
+                            Shape.Title = Slide.Tags("Outline") & " " & ResourceStrings.cMsg_Video
                         End If
                     End If
                 Next

@@ -392,7 +392,7 @@ Public Class frmAccessibility
                                 Else
                                     If ObjListBox1.GetItemChecked(2) Then
                                         If ReplaceExisting.Checked Or oShape.Title = Nothing Then
-                                            If oShape.Type = MsoShapeType.msoLinkedPicture Then
+                                            If oShape.PlaceholderFormat.ContainedType = MsoShapeType.msoLinkedPicture Then
                                                 ' The file name is taken without folder or extension
                                                 ' and joined straight onto the label with no space.
                                                 ' For a link to photos\harbour.jpg, the title ends
@@ -403,7 +403,7 @@ Public Class frmAccessibility
                                             End If
                                         End If
                                         If ReplaceExisting.Checked Or oShape.AlternativeText = Nothing Then
-                                            If oShape.Type = MsoShapeType.msoLinkedPicture Then
+                                            If oShape.PlaceholderFormat.ContainedType = MsoShapeType.msoLinkedPicture Then
                                                 ' For a linked picture, the alternative text is the
                                                 ' full source path of the link, not just the file
                                                 ' name.

@@ -64,6 +64,7 @@ Public Class frmSlidePicLink
             ' Zero linked pictures means there is nothing to relink.
             If cntLinked.Text = 0 Then
                 Beep()
+                MsgText.Text = frmLinkLblText2
                 MsgText.ForeColor = Color.Red
                 Exit Sub
             End If
@@ -108,8 +109,8 @@ Public Class frmSlidePicLink
             CountPics()
 
 
-            MsgText.Text = frmInsertMsg1
-            MsgText.ForeColor = Color.Blue
+            ' A picture that failed has left its message in red.
+            If MsgText.ForeColor <> Color.Red Then MsgText.Text = frmInsertMsg1
             Me.cntLinked.Select()
             Me.Cancel_Button.Focus()
             ' One run per opening of the dialog.
@@ -290,10 +291,6 @@ Public Class frmSlidePicLink
 
         Else
             GroupBox2.Enabled = False
-            ' Clearing the choices means a later re-check starts with none selected.
-            EmbedButton.Checked = False
-            LinkButton.Checked = False
-            LinkSaveButton.Checked = False
         End If
     End Sub
 

@@ -67,7 +67,7 @@ Public Class frmSlidePicSave
             End If
 
             ' Must have a folder name
-            If zFolderName.Text = Nothing Or FilenameIsOK(zFolderName.Text) = False Then
+            If zFolderName.Text = Nothing OrElse FilenameIsOK(zFolderName.Text) = False Then
                 Beep()
                 MsgText.Text = Resources.ResourceStrings.frmPicSaveText1
                 MsgText.ForeColor = Color.Red
@@ -75,7 +75,7 @@ Public Class frmSlidePicSave
             End If
 
             ' Must have a slide name
-            If zFileName.Text = Nothing Or FilenameIsOK(zFileName.Text) = False Then
+            If zFileName.Text = Nothing OrElse FilenameIsOK(zFileName.Text) = False Then
                 Beep()
                 MsgText.Text = Resources.ResourceStrings.frmPicSaveText2
                 MsgText.ForeColor = Color.Red
@@ -104,7 +104,7 @@ Public Class frmSlidePicSave
             Else
                 ' Path "C:\Decks" and folder "Pics" give "C:\Decks\Pics\". CreateDirectory also
                 ' makes intermediate folders, so a folder entry of "Pics\Big" creates both levels.
-                NewFilePath = NewFilePath & "\" & zFolderName.Text & "\"
+                NewFilePath = tPresentation.Path & "\" & zFolderName.Text & "\"
                 If Not IO.Directory.Exists(NewFilePath) Then
                     IO.Directory.CreateDirectory(NewFilePath)
                 End If
@@ -124,27 +124,27 @@ Public Class frmSlidePicSave
             If BmpOption.Checked Then
                 ' The option buttons share one group box, so exactly one is checked and only one
                 ' of these blocks runs. TIF is checked by default.
-                wrdDocs.extFormat = PowerPoint.PpSaveAsFileType.ppSaveAsBMP
+                wrdDocs.extFormat = PowerPoint.PpShapeFormat.ppShapeFormatBMP
                 wrdDocs.extFormatName = ".bmp"
                 wrdDocs.strFormat = "Windows Bitmap"
             End If
             If EmfOption.Checked Then
-                wrdDocs.extFormat = PowerPoint.PpSaveAsFileType.ppSaveAsEMF
+                wrdDocs.extFormat = PowerPoint.PpShapeFormat.ppShapeFormatEMF
                 wrdDocs.extFormatName = ".emf"
                 wrdDocs.strFormat = "Enhanced Metafile"
             End If
             If GifOption.Checked Then
-                wrdDocs.extFormat = PowerPoint.PpSaveAsFileType.ppSaveAsGIF
+                wrdDocs.extFormat = PowerPoint.PpShapeFormat.ppShapeFormatGIF
                 wrdDocs.extFormatName = ".gif"
                 wrdDocs.strFormat = "CompuServe GIF"
             End If
             If JpgOption.Checked Then
-                wrdDocs.extFormat = PowerPoint.PpSaveAsFileType.ppSaveAsJPG
+                wrdDocs.extFormat = PowerPoint.PpShapeFormat.ppShapeFormatJPG
                 wrdDocs.extFormatName = ".jpg"
                 wrdDocs.strFormat = "JPEG File Interchange Format"
             End If
             If fmtPNG.Checked Then
-                wrdDocs.extFormat = PowerPoint.PpSaveAsFileType.ppSaveAsPNG
+                wrdDocs.extFormat = PowerPoint.PpShapeFormat.ppShapeFormatPNG
                 wrdDocs.extFormatName = ".png"
                 wrdDocs.strFormat = "Portable Network Graphics"
             End If
@@ -259,8 +259,7 @@ Public Class frmSlidePicSave
             MsgText.Text = Resources.ResourceStrings.frmInsertMsg1
             MsgText.ForeColor = Color.Blue
             Cancel_Button.Focus()
-            ' OK stays disabled after a successful run. NewFilePath already ends in the export
-            ' folder and the counter has moved on, so another run needs the form opened again.
+            ' OK stays disabled after a successful run.
             OK_Button.Enabled = False
 
             Beep()
@@ -304,6 +303,8 @@ Public Class frmSlidePicSave
         ElseIf extType = "SmartArt" Then
             zFileName.Text = "SmartArt"
         End If
+        ' Shapes export in the PpShapeFormat formats, which have no TIFF.
+        If extType <> "Slide" Then fmtPNG.Checked = True : TifOption.Enabled = False
 
     End Sub
 

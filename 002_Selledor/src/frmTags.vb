@@ -123,21 +123,20 @@ Public Class frmTags
 
                     Next
 
-                    ' Prefixes the last item added, which is this slide's line when the slide has
-                    ' a title placeholder. With exclusion text X, ".S 3: Intro" becomes ".X .S 3:
-                    ' Intro".
-                    If bDoExtr <> "" Then
-                        PrevItemText = listBox1.Items(listBox1.Items.Count - 1)
-                        listBox1.Items(listBox1.Items.Count - 1) = "." + ResourceStrings.Tags_DoNotExtract + " " + PrevItemText
-                    End If
-
-
                     ' Every slide must end up with a line, because selection and saving parse
                     ' slide numbers from these lines. A slide without a title placeholder gets a
                     ' bare "N:" line.
                     If bHasAnyTextPlaceholder = False Then
                         listBox1.Items.Add("." + ResourceStrings.cMsg_Slide + " " + CType(thisSlide.SlideNumber, String) + ":")
                     End If
+
+                    ' Prefixes the last item added, which is this slide's line. With exclusion
+                    ' text X, ".S 3: Intro" becomes ".X .S 3: Intro".
+                    If bDoExtr <> "" Then
+                        PrevItemText = listBox1.Items(listBox1.Items.Count - 1)
+                        listBox1.Items(listBox1.Items.Count - 1) = "." + ResourceStrings.Tags_DoNotExtract + " " + PrevItemText
+                    End If
+
                     bHasAnyTextPlaceholder = False
 
                 Next slideNum
@@ -254,6 +253,7 @@ Public Class frmTags
             ' the failing statement instead of raising.
             On Error Resume Next
             PrevItemText = Trim(PrevItemText)
+            PrevItemText = Replace(PrevItemText, "." + ResourceStrings.Tags_DoNotExtract + " ", "")
             PrevItemText = Replace(PrevItemText, "." + ResourceStrings.cMsg_Slide, "") 'take out Slide
             ' Example: ".S 12: Intro" is trimmed and ".S" is removed, giving " 12: Intro". The
             ' colon is at index 3, so Left keeps " 12", and the conversion below yields 12.
@@ -267,7 +267,7 @@ Public Class frmTags
             PrevItemText = Replace(PrevItemText, ResourceStrings.Doc_TopicName, "")
             TopicName.Text = Trim(PrevItemText)
         ElseIf PrevItemText.Contains(ResourceStrings.Doc_SubTopicName) Then
-            PrevItemText = Replace(PrevItemText, ResourceStrings.Doc_SubTopicName, "")
+            PrevItemText = Replace(PrevItemText, "." + ResourceStrings.Doc_SubTopicName, "")
             TopicName.Text = Trim(PrevItemText)
         End If
     End Sub
@@ -504,7 +504,7 @@ Public Class frmTags
             If PrevItemText.Contains(ResourceStrings.Tags_DoNotExtract) Then
                 'Turning Off
                 PrevItemText = LTrim(PrevItemText)
-                PrevItemText = Replace(PrevItemText, ResourceStrings.Tags_DoNotExtract + " ", "")
+                PrevItemText = Replace(PrevItemText, "." + ResourceStrings.Tags_DoNotExtract + " ", "")
                 ListBox1.Items(idx) = PrevItemText
             ElseIf PrevItemText.Contains("." + ResourceStrings.cMsg_Slide) Then
                 'Turning On
@@ -543,6 +543,9 @@ Public Class frmTags
         StoreSTopName = Nothing
 
         AddInHost.AddInHost.ThisAddin.TagReset(True)
+        For Each s As PowerPoint.Slide In oPres.Slides
+            s.Tags.Delete(cTagPPTTopic) : s.Tags.Delete(cTagPPTSubTopic) : s.Tags.Delete(cTagDoNotExtract)
+        Next
 
         For i = 0 To Me.ListBox1.Items.Count - 1
             PrevItemText = Me.ListBox1.Items(i)
@@ -555,7 +558,7 @@ Public Class frmTags
             ElseIf PrevItemText.Contains(ResourceStrings.Doc_SubTopicName) Then
 
                 PrevItemText = Trim(PrevItemText)
-                PrevItemText = Replace(PrevItemText, ResourceStrings.Doc_SubTopicName, "") 'take out the word tag
+                PrevItemText = Replace(PrevItemText, "." + ResourceStrings.Doc_SubTopicName, "") 'take out the word tag
                 StoreSTopName = Trim(PrevItemText)
             End If
 
@@ -564,7 +567,7 @@ Public Class frmTags
                 If PrevItemText.Contains(ResourceStrings.Tags_DoNotExtract) Then
                     'Turning Off
                     PrevItemText = LTrim(PrevItemText)
-                    PrevItemText = Replace(PrevItemText, ResourceStrings.Tags_DoNotExtract + " ", "")
+                    PrevItemText = Replace(PrevItemText, "." + ResourceStrings.Tags_DoNotExtract + " ", "")
                     DoNotExtract = True
                 End If
 
@@ -618,7 +621,7 @@ Public Class frmTags
             If PrevItemText.Contains(ResourceStrings.Doc_TopicName) Or PrevItemText.Contains(ResourceStrings.Doc_SubTopicName) Then Me.ListBox1.Items.RemoveAt(i)
             If PrevItemText.Contains(ResourceStrings.Tags_DoNotExtract) Then
                 PrevItemText = LTrim(PrevItemText)
-                PrevItemText = Replace(PrevItemText, ResourceStrings.Tags_DoNotExtract + " ", "")
+                PrevItemText = Replace(PrevItemText, "." + ResourceStrings.Tags_DoNotExtract + " ", "")
                 Me.ListBox1.Items(i) = PrevItemText
             End If
         Next

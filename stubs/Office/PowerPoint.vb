@@ -330,12 +330,14 @@ Namespace Microsoft.Office.Interop.PowerPoint
 
     ''' <summary>
     ''' A presentation. Its file is XML of this stand-in's own:
-    ''' presentation[@lang] / slide[@layout, @section] with tag, shape, comment[@author, @date] and
-    ''' notes (text of the notes body and further shapes); see Shape.FromXml for shapes.
+    ''' presentation[@lang, @first (first slide number)] / slide[@layout, @section] with tag, shape,
+    ''' comment[@author, @date] and notes (text of the notes body and further shapes); see
+    ''' Shape.FromXml for shapes.
     ''' </summary>
     Public Class Presentation
         Private ReadOnly _owner As Presentations
         Private _fullName As String
+        Friend FirstNumber As Integer = 1
 
         Friend Sub New(app As Application, owner As Presentations)
             Application = app
@@ -389,6 +391,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
         Friend Sub Load(file As String)
             Dim doc = XDocument.Load(file, LoadOptions.PreserveWhitespace)
             DefaultLanguageID = Val(If(doc.Root.@lang, "1033"))
+            FirstNumber = Val(If(doc.Root.@first, "1"))
             For Each s In doc.Root.Elements("slide")
                 Slides.AddSlide(Slides.Count + 1).Load(s)
             Next
@@ -397,7 +400,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
         End Sub
 
         Private Sub Write(file As String)
-            Dim root As New XElement("presentation", New XAttribute("lang", CInt(DefaultLanguageID)), Slides.L.Select(Function(s) s.ToXml()))
+            Dim root As New XElement("presentation", New XAttribute("lang", CInt(DefaultLanguageID)), A("first", FirstNumber, FirstNumber = 1), Slides.L.Select(Function(s) s.ToXml()))
             root.Save(file, SaveOptions.DisableFormatting)
             Saved = MsoTriState.msoTrue
         End Sub
@@ -474,6 +477,12 @@ Namespace Microsoft.Office.Interop.PowerPoint
             Return New SlideRange({Item(CInt(Index))})
         End Function
 
+        Public Function Add(Index As Integer, Layout As PpSlideLayout) As Slide
+            Dim slide = AddSlide(Index)
+            slide.Layout = Layout
+            Return slide
+        End Function
+
         Public Function AddSlide(Index As Integer) As Slide
             Dim slide As New Slide(Me, _nextId)
             _nextId += 1
@@ -523,7 +532,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
 
         Public ReadOnly Property SlideNumber As Integer
             Get
-                Return SlideIndex
+                Return SlideIndex + Presentation.FirstNumber - 1
             End Get
         End Property
 

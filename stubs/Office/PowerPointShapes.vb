@@ -252,6 +252,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
 
         ''' <summary>Writes a picture of the shape at its size (or scaled); Filter or the extension picks the format.</summary>
         Public Sub Export(PathName As String, Filter As PpShapeFormat, Optional ScaleWidth As Integer = 0, Optional ScaleHeight As Integer = 0, Optional ExportMode As PpExportMode = PpExportMode.ppRelativeToSlide)
+            If Not [Enum].IsDefined(GetType(PpShapeFormat), Filter) Then Throw Fail("The value is out of range.")
             Dim w = If(ScaleWidth > 0, ScaleWidth, Math.Max(1, CInt(_w * 4 / 3)))
             SavePicture(PathName, [Enum].GetName(GetType(PpShapeFormat), Filter), w, If(ScaleHeight > 0, ScaleHeight, Math.Max(1, CInt(_h * 4 / 3))), Sub(g) Draw(g, w / Math.Max(_w, 1), Left, Top))
         End Sub
