@@ -33,7 +33,7 @@ Public Class frmSlideExtract
     ''' The work folder lies beside the presentation file and is used only for the temporary slide
     ''' image files.
     ''' </summary>
-    Dim workFolder As String = objPPT.ActivePresentation.Path & "\slideExtract"
+    Dim workFolder As String = objPPT.ActivePresentation.Path & "\slideExtract\"
     Private Shared iSaveAs As Integer = 0
     Dim myext As String = Nothing
     Dim myimagetype As String = Nothing

@@ -279,7 +279,36 @@ s1:
         CopyTable(o)
     End Sub
 
+    ''' <summary>Adds a row (name, text) per text shape, non-empty table cell and SmartArt node, and
+    ''' with CheckBox1 one for the notes, as ImportText reads them; wRange then follows the table.</summary>
     Private Sub CopyTable(o As PowerPoint.Slide)
+        Dim t As Word.Table = wRange.Tables(1)
+        Dim AddRow = Sub(n As String, s As String)
+                         t.Rows.Add()
+                         t.Rows(t.Rows.Count).Cells(1).Range.Text = n
+                         t.Rows(t.Rows.Count).Cells(2).Range.Text = s
+                     End Sub
+        For Each shp As PowerPoint.Shape In o.Shapes
+            If shp.Type = MSO.MsoShapeType.msoPlaceholder AndAlso (shp.PlaceholderFormat.Type = PowerPoint.PpPlaceholderType.ppPlaceholderDate OrElse shp.PlaceholderFormat.Type = PowerPoint.PpPlaceholderType.ppPlaceholderSlideNumber) Then Continue For
+            If shp.HasTextFrame = MSO.MsoTriState.msoTrue Then
+                If shp.TextFrame.HasText = MSO.MsoTriState.msoTrue Then AddRow(shp.Name, shp.TextFrame.TextRange.Text)
+            ElseIf shp.Type = MSO.MsoShapeType.msoTable OrElse shp.HasTable = MSO.MsoTriState.msoTrue Then
+                For r = 1 To shp.Table.Rows.Count
+                    For c = 1 To shp.Table.Columns.Count
+                        If shp.Table.Cell(r, c).Shape.TextFrame.HasText Then AddRow(shp.Name, shp.Table.Cell(r, c).Shape.TextFrame.TextRange.Text)
+                    Next
+                Next
+            ElseIf shp.Type = MSO.MsoShapeType.msoSmartArt OrElse (shp.Type = MSO.MsoShapeType.msoPlaceholder AndAlso shp.PlaceholderFormat.ContainedType = MSO.MsoShapeType.msoSmartArt) Then
+                For Each n As PowerPoint.Shape In shp.GroupItems
+                    If n.HasTextFrame = MSO.MsoTriState.msoTrue AndAlso n.TextFrame.HasText = MSO.MsoTriState.msoTrue Then AddRow(shp.Name, n.TextFrame.TextRange.Text)
+                Next
+            End If
+        Next
+        If CheckBox1.Checked AndAlso o.NotesPage.Shapes.Placeholders(2).TextFrame.HasText Then AddRow(ResourceStrings.sldNotes, o.NotesPage.Shapes.Placeholders(2).TextFrame.TextRange.Text)
+        wRange = t.Range
+        wRange.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
+        wRange.InsertParagraphAfter()
+        wRange.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
     End Sub
 
 
@@ -556,7 +585,7 @@ myErrHand:
                                 If Asc(oRange_Paragraph.Characters.Last.Text) = 13 Then
                                     oRange_Paragraph.MoveEnd(Word.WdUnits.wdCharacter, -1)
                                 End If
-                                oshape.TextFrame.TextRange.Paragraphs(paraIndex, -1).Text = oRange_Paragraph.Text
+                                oshape.TextFrame.TextRange.Paragraphs(paraIndex, -1).Text = oRange_Paragraph.Text & If(paraIndex < oRange.Paragraphs.Count OrElse oshape.TextFrame.TextRange.Paragraphs(paraIndex, -1).Text.EndsWith(vbCr), vbCr, "")
                             Next paraIndex
                             Exit For
                         End If
@@ -587,7 +616,7 @@ myErrHand:
                                         If Asc(oRange_Paragraph.Characters.Last.Text) = 13 Then
                                             oRange_Paragraph.MoveEnd(Word.WdUnits.wdCharacter, -1)
                                         End If
-                                        oshape.Table.Cell(r, c).Shape.TextFrame.TextRange.Paragraphs(paraIndex, -1).Text = oRange_Paragraph.Text
+                                        oshape.Table.Cell(r, c).Shape.TextFrame.TextRange.Paragraphs(paraIndex, -1).Text = oRange_Paragraph.Text & If(paraIndex < oRange.Paragraphs.Count OrElse oshape.Table.Cell(r, c).Shape.TextFrame.TextRange.Paragraphs(paraIndex, -1).Text.EndsWith(vbCr), vbCr, "")
                                     Next paraIndex
                                     rowIndex += 1
                                     Exit For
@@ -717,7 +746,7 @@ myErrHand:
                                                             End If
 
                                                             'Set Paragraph by paragraph
-                                                            shpg.Item(i).TextFrame.TextRange.Paragraphs(paraIndex, -1).Text = oRange_Paragraph.Text
+                                                            shpg.Item(i).TextFrame.TextRange.Paragraphs(paraIndex, -1).Text = oRange_Paragraph.Text & If(paraIndex < oRange.Paragraphs.Count OrElse shpg.Item(i).TextFrame.TextRange.Paragraphs(paraIndex, -1).Text.EndsWith(vbCr), vbCr, "")
                                                         Next
 
                                                         rowIndex += 1
