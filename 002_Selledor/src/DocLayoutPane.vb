@@ -330,8 +330,7 @@ Public Class DocLayoutPane
 
                 Else      'we are looking for the title and subtitle placeholders on slide 1
 
-                    ' If several title placeholders carry text, the last one wins, and each of
-                    ' them adds its own title row.
+                    ' If several title placeholders carry text, the last one wins.
                     For Each oShape In PPT_Doc.Slides(1).Shapes
 
 
@@ -381,6 +380,8 @@ Public Class DocLayoutPane
 
                 End If
 
+                ' Rows 0 and 1 are always the title and subtitle, so the fixed rows keep their slots.
+                ListBox1.Items.Clear() : ListBox1.Items.Add(ResourceStrings.Doc_CP_Title & " : " & sDocAspects(0)) : ListBox1.Items.Add(ResourceStrings.Doc_CP_SubTitle & " : " & sDocAspects(1))
                 sDocAspects(2) = ResourceStrings.cMsg_No
                 ListBox1.Items.Add(ResourceStrings.Doc_CP_Slide & " : " & sDocAspects(2))
 
@@ -425,8 +426,7 @@ Public Class DocLayoutPane
                 Button_Lay_Default.Checked = True  ' initial when working with a non Selledor PPT document we asume the default layout settings
 
                 ' Selecting while isLoading is True makes SelectedIndexChanged add the "Slide
-                ' Layout default" row. That row is row 5 only when both a title row and a subtitle
-                ' row were added before it.
+                ' Layout default" row, row 5.
                 ListView1.Items(0).Selected = True   'initial setting is default setting
                 sDocAspects(5) = sSLD_Layouts(0)   'initial setting is default setting
 
@@ -1184,17 +1184,14 @@ Public Class DocLayoutPane
     Private Function nPageSelect(ByRef text As String, bBefore As Boolean) As String
         Dim textOut As String
 
-        ' True removes the Doc_LayoutSelective text and returns what precedes the first hyphen.
-        ' False returns what follows the last hyphen. For "a-b-c", True gives "a" and False gives
-        ' "c".
+        ' An entry is "Doc_LayoutSelective : slides : Doc_Layout : layout name". True removes the
+        ' Doc_LayoutSelective text and returns the slide list, False the layout name after the last
+        ' " : ".
         If bBefore Then
             Dim textHelp As String = Replace(text, ResourceStrings.Doc_LayoutSelective, "")
-            ' With no hyphen, IndexOf returns -1 and Left throws ArgumentException for the
-            ' negative length.
-            textOut = Trim(Microsoft.VisualBasic.Left(textHelp, textHelp.IndexOf("-")))
+            textOut = Trim(Split(textHelp, " : ")(1))
         Else
-            ' With no hyphen, LastIndexOf returns -1, so the whole text is returned.
-            textOut = Trim(Microsoft.VisualBasic.Right(text, Len(text) - text.LastIndexOf("-") - 1))
+            textOut = Trim(Microsoft.VisualBasic.Right(text, Len(text) - text.LastIndexOf(" : ") - 3))
         End If
 
         Return textOut
