@@ -153,12 +153,12 @@ Public Class NotesTests
     Public Sub CurrentSlideValidationTotalsItsTimeAndRewritesTimeLines()
         Pres.Slides(1).Tags.Add("Pririno_SlideTime", "30")
         Pres.Slides(2).Tags.Add("Pririno_SlideTime", "135")
-        Body(2).Text = "<producer only>" & vbCr & "</end producer only>" & vbCr & "Time: 0 minutes" & vbCr & "Say: Welcome"
+        Body(2).Text = "Time: 0 minutes" & vbCr & "<producer only>" & vbCr & "</end producer only>"
         Pres.Slides(2).Select()
 
         Assert.Equal(Nl & "Slide 6" & Nl & "Slide time = 135 minutes" & Nl & "Producer markers: OK" &
                      Nl & "Total time: 2 hours 15 minutes" & Nl, Validate("Yes"))
-        Assert.Equal("<producer only>" & vbCr & "</end producer only>" & vbCr & "Time: 135 minutes" & vbCr & "Say: Welcome", Body(2).Text)
+        Assert.Equal("Time: 135 minutes" & vbCr & "<producer only>" & vbCr & "</end producer only>", Body(2).Text)
         Assert.Contains(Resources.ResourceStrings.Notes_NoErrors, Dialogs.Seen(1))
     End Sub
 

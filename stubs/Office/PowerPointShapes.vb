@@ -431,7 +431,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
 
         Public ReadOnly Property TextRange As TextRange
             Get
-                Return New TextRange(Me, 0, Text.Length)
+                Return New TextRange(Me, 0, -1)
             End Get
         End Property
 
@@ -476,6 +476,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
     Public Class TextRange
         Friend ReadOnly Frame As TextFrame
         Private _s, _n As Integer
+        Private _whole As Boolean
 
         Friend Sub New(frame As TextFrame, start As Integer, length As Integer, Optional count As Integer = 1)
             Me.Frame = frame
@@ -581,7 +582,9 @@ Namespace Microsoft.Office.Interop.PowerPoint
             Next
         End Sub
 
+        ''' <summary>A frame's whole range (length -1) follows the text as it changes.</summary>
         Private Sub Clamp()
+            If _whole OrElse _n < 0 Then _whole = True : _s = 0 : _n = Frame.Text.Length
             _s = Math.Min(_s, Frame.Text.Length)
             _n = Math.Min(_n, Frame.Text.Length - _s)
         End Sub
