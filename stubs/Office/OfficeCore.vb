@@ -150,12 +150,6 @@ Namespace Microsoft.Office.Core
     Public Class FileDialogFilters
         Friend ReadOnly L As New List(Of String())
 
-        Public ReadOnly Property Count As Integer
-            Get
-                Return L.Count
-            End Get
-        End Property
-
         Public Sub Add(Description As String, Extensions As String, Optional Position As Integer = 0)
             L.Insert(If(Position > 0, Math.Min(Position, L.Count + 1), L.Count + 1) - 1, {Description, Extensions})
         End Sub
@@ -163,12 +157,6 @@ Namespace Microsoft.Office.Core
 
     Public Class FileDialogSelectedItems
         Friend ReadOnly L As New List(Of String)
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return L.Count
-            End Get
-        End Property
 
         ''' <summary>1-based.</summary>
         Default Public ReadOnly Property Item(Index As Integer) As String

@@ -195,12 +195,6 @@ Namespace Microsoft.Office.Interop.PowerPoint
             End Get
         End Property
 
-        Default Public ReadOnly Property Item(index As Integer) As Presentation
-            Get
-                Return _items(index - 1)
-            End Get
-        End Property
-
         Public Function Add(Optional WithWindow As MsoTriState = MsoTriState.msoTrue) As Presentation
             Dim pres As New Presentation(_app, Me)
             _items.Add(pres)
@@ -352,7 +346,6 @@ Namespace Microsoft.Office.Interop.PowerPoint
         Public ReadOnly Property SectionProperties As SectionProperties
         Friend ReadOnly Window As DocumentWindow
         Public Property DefaultLanguageID As MsoLanguageID = MsoLanguageID.msoLanguageIDEnglishUS
-        Public Property Saved As MsoTriState = MsoTriState.msoTrue
 
         ''' <summary>Full path of the file, or the window name while never saved.</summary>
         Public ReadOnly Property FullName As String
@@ -402,7 +395,6 @@ Namespace Microsoft.Office.Interop.PowerPoint
         Private Sub Write(file As String)
             Dim root As New XElement("presentation", New XAttribute("lang", CInt(DefaultLanguageID)), A("first", FirstNumber, FirstNumber = 1), Slides.L.Select(Function(s) s.ToXml()))
             root.Save(file, SaveOptions.DisableFormatting)
-            Saved = MsoTriState.msoTrue
         End Sub
     End Class
 
@@ -607,12 +599,6 @@ Namespace Microsoft.Office.Interop.PowerPoint
         Public ReadOnly Property SlideIndex As Integer
             Get
                 Return L(0).SlideIndex
-            End Get
-        End Property
-
-        Public ReadOnly Property SlideNumber As Integer
-            Get
-                Return L(0).SlideNumber
             End Get
         End Property
 

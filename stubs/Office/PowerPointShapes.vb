@@ -104,7 +104,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
         Friend Items As List(Of Shape)
         Friend Src As String
         Friend Data As Byte()
-        Private _w, _h, _ow, _oh As Single
+        Private _w, _h, _oh As Single
 
         Friend Sub New(slide As Slide, group As Shape)
             Me.Slide = slide
@@ -262,7 +262,6 @@ Namespace Microsoft.Office.Interop.PowerPoint
             Top = y
             _w = w
             _h = h
-            _ow = w
             _oh = h
         End Sub
 
@@ -618,24 +617,6 @@ Namespace Microsoft.Office.Interop.PowerPoint
             End Get
             Set(value As MsoTriState)
                 _r.SetAttr(0, If(value = MsoTriState.msoFalse, Nothing, "1"))
-            End Set
-        End Property
-
-        Public Property Name As String
-            Get
-                Return If(_r.Attr(2), "Calibri")
-            End Get
-            Set(value As String)
-                _r.SetAttr(2, value)
-            End Set
-        End Property
-
-        Public Property Size As Single
-            Get
-                Return Val(If(_r.Attr(3), "18"))
-            End Get
-            Set(value As Single)
-                _r.SetAttr(3, Str(value).Trim())
             End Set
         End Property
 

@@ -10,9 +10,7 @@ Namespace Microsoft.VisualStudio.Tools.Applications.Runtime
     <AttributeUsage(AttributeTargets.Class)>
     Public NotInheritable Class StartupObjectAttribute
         Inherits Attribute
-        Public ReadOnly Property Index As Integer
         Public Sub New(index As Integer)
-            Me.Index = index
         End Sub
     End Class
 
@@ -41,14 +39,12 @@ Namespace Microsoft.Office.Tools
     Public MustInherit Class AddInBase
         Implements Microsoft.VisualStudio.Tools.Applications.Runtime.IEntryPoint
 
-        Private ReadOnly _factory As Factory
         Private ReadOnly _serviceProvider As IServiceProvider
 
         Public Event Startup As EventHandler
         Public Event Shutdown As EventHandler
 
         Protected Sub New(factory As Factory, serviceProvider As IServiceProvider, primaryCookie As String, identifier As String)
-            _factory = factory
             _serviceProvider = serviceProvider
         End Sub
 
@@ -133,7 +129,7 @@ Namespace Microsoft.Office.Tools
     End Class
 
     Public Class CustomTaskPaneCollection
-        Implements IDisposable, IEnumerable(Of CustomTaskPane)
+        Implements IDisposable
 
         Private ReadOnly _panes As New List(Of CustomTaskPane)
         Private ReadOnly _paneArea As Control
@@ -178,13 +174,6 @@ Namespace Microsoft.Office.Tools
                 Remove(pane)
             Next
         End Sub
-
-        Public Function GetEnumerator() As IEnumerator(Of CustomTaskPane) Implements IEnumerable(Of CustomTaskPane).GetEnumerator
-            Return _panes.GetEnumerator()
-        End Function
-        Private Function GetEnumerator1() As Collections.IEnumerator Implements Collections.IEnumerable.GetEnumerator
-            Return _panes.GetEnumerator()
-        End Function
     End Class
 
     ''' <summary>A task pane: the add-in's UserControl docked in the host's pane area while visible.</summary>

@@ -505,10 +505,6 @@ Namespace Microsoft.Office.Interop.Word
             End If
         End Sub
 
-        Public Sub SaveAs(Optional FileName As Object = Nothing, Optional FileFormat As Object = Nothing)
-            SaveAs2(FileName, FileFormat)
-        End Sub
-
         ''' <summary>Saves under a new name; text formats write plain text, others this stand-in's XML.</summary>
         Public Sub SaveAs2(Optional FileName As Object = Nothing, Optional FileFormat As Object = Nothing)
             _format = CInt(If(FileFormat, WdSaveFormat.wdFormatDocumentDefault))

@@ -98,7 +98,7 @@ Namespace Microsoft.Office.Interop.Word
         End Property
     End Class
 
-    ''' <summary>Floating shapes (text effects and pictures), as in headers for watermarks.</summary>
+    ''' <summary>Floating shapes (text effects), as in headers for watermarks.</summary>
     Public Class Shapes
         Implements IEnumerable(Of Shape)
         Friend ReadOnly L As New List(Of Shape)
@@ -124,14 +124,6 @@ Namespace Microsoft.Office.Interop.Word
             Return s
         End Function
 
-        ''' <summary>A floating picture, at its own size unless one is given.</summary>
-        Public Function AddPicture(FileName As String, Optional LinkToFile As Object = Nothing, Optional SaveWithDocument As Object = Nothing, Optional Left As Object = Nothing, Optional Top As Object = Nothing, Optional Width As Object = Nothing, Optional Height As Object = Nothing, Optional Anchor As Object = Nothing) As Shape
-            Dim p = Picture.FromFile(FileName)
-            Dim s As New Shape(Me) With {.Pic = p, .Left = CSng(If(Left, 0)), .Top = CSng(If(Top, 0)), .Width = CSng(If(Width, p.W)), .Height = CSng(If(Height, p.H))}
-            L.Add(s)
-            Return s
-        End Function
-
         Public Function GetEnumerator() As IEnumerator(Of Shape) Implements IEnumerable(Of Shape).GetEnumerator
             Return L.ToList().GetEnumerator()
         End Function
@@ -143,7 +135,6 @@ Namespace Microsoft.Office.Interop.Word
 
     Public Class Shape
         Private ReadOnly _owner As Shapes
-        Friend Pic As Picture
 
         Friend Sub New(owner As Shapes)
             _owner = owner
@@ -168,14 +159,12 @@ Namespace Microsoft.Office.Interop.Word
 
         Friend Function ToXml() As XElement
             Dim x = Kept.Save("shape", Me)
-            If Pic IsNot Nothing Then x.Add(New XAttribute("picture", Pic.Name), New XAttribute("data", Convert.ToBase64String(Pic.Data)))
             Return x
         End Function
 
         Friend Shared Function FromXml(x As XElement, owner As Shapes) As Shape
             Dim s As New Shape(owner)
             Kept.Load(x, s)
-            If x.Attribute("data") IsNot Nothing Then s.Pic = Picture.Make(x.Attribute("picture").Value, Convert.FromBase64String(x.Attribute("data").Value))
             Return s
         End Function
     End Class
@@ -265,10 +254,6 @@ Namespace Microsoft.Office.Interop.Word
         Friend Sub New(d As Document)
             _d = d
         End Sub
-
-        Public Function Exists(Name As String) As Boolean
-            Return L.Any(Function(b) String.Equals(b.Name, Name, StringComparison.OrdinalIgnoreCase))
-        End Function
 
         ''' <summary>By name, or by 1-based number in name order.</summary>
         Default Public ReadOnly Property Item(Index As Object) As Bookmark

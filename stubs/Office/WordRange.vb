@@ -459,10 +459,6 @@ Namespace Microsoft.Office.Interop.Word
 
     Public Class Replacement
         Public Property Text As String = ""
-
-        ''' <summary>Clears replacement formatting; the stand-in replaces text only.</summary>
-        Public Sub ClearFormatting()
-        End Sub
     End Class
 
     ''' <summary>Find and replace over a range: a find redefines the range to what it found.</summary>
@@ -544,7 +540,7 @@ Namespace Microsoft.Office.Interop.Word
 
     ''' <summary>A picture as Word keeps it: the file's bytes, so it outlives the file.</summary>
     Friend Class Picture
-        Friend Name As String, Data As Byte(), W, H As Single
+        Friend Name As String, Data As Byte()
 
         Friend Shared Function FromFile(f As String) As Picture
             Return Make(IO.Path.GetFileName(f), IO.File.ReadAllBytes(f))
@@ -554,8 +550,6 @@ Namespace Microsoft.Office.Interop.Word
             Dim p As New Picture With {.Name = name, .Data = data}
             Try
                 Using m As New IO.MemoryStream(data), i = Drawing.Image.FromStream(m)
-                    p.W = i.Width * 72 / i.HorizontalResolution
-                    p.H = i.Height * 72 / i.VerticalResolution
                 End Using
             Catch ex As ArgumentException
                 Throw New COMException("Word cannot read the picture " & name & ".")
