@@ -137,7 +137,13 @@ Public Class DocumentTests
         Assert.StartsWith("Documentation Style|" & Resources.ResourceStrings.cMsg_ActionFailed & "|", Dialogs.Seen.Single())
         Assert.Equal({"Blank", "Blank", "Blank", "Blank", "Picture"}, Pres.Slides.Select(Function(s) s.Tags("Layout-Default")))
 
+        ' A pane left by a presentation closed while another was active is removed when the next opens.
         p = Pane()
+        File.Copy(Path.Combine(Work, "deck.pptx"), Path.Combine(Work, "other.pptx"))
+        Dim other = Host.Window.App.Presentations.Open(Path.Combine(Work, "other.pptx"))
+        Pres.Close()
+        Pres = other
+        Assert.NotSame(p, Pane())
         Pres.Close()
         Pres = Nothing
         Assert.Empty(Host.Window.PaneArea.Controls)

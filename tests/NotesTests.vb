@@ -4,33 +4,33 @@ Imports Selledor
 Imports PP = Microsoft.Office.Interop.PowerPoint
 
 ''' <summary>
-''' Notes keeps the presentation that is active when it is first used (Notes.vb:4-11), so the notes
-''' tests share one: three slides numbered from 5, shown in Notes Page view.
+''' The notes tests share one presentation: three slides numbered from 5, shown in Notes Page view,
+''' opened after the setup step and the working folders are loaded, so reports go to the Desktop.
 ''' </summary>
 Public Class NotesPresentation
     Implements IDisposable
     Public ReadOnly Pres As PP.Presentation
-    ReadOnly Desktop As String = ThisAddin.UserDeskTop
 
     Public Sub New()
+        Dim unused = Host.Window
+        Setup.InstallSelledor()
+        Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\SOFTWARE\Selrirex", "LGPFilesDir", Path.GetTempPath())
+        Assert.True(AddInHost.AddInHost.ThisAddin.LoadVariables())
         Dim file = Path.Combine(Path.GetTempPath(), "Notes Script.pptx")
         IO.File.WriteAllText(file, "<presentation first=""5""><slide/><slide/><slide/></presentation>")
         Pres = Host.Window.App.Presentations.Open(file)
-        ThisAddin.UserDeskTop = Path.GetTempPath()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Pres.Close()
-        ThisAddin.UserDeskTop = Desktop
         File.Delete(Pres.FullName)
-        File.Delete(Path.Combine(Path.GetTempPath(), "NotesValidation_Notes Script.txt"))
+        File.Delete(NotesTests.Report("Notes Script"))
     End Sub
 End Class
 
 Public Class NotesTests
     Implements IClassFixture(Of NotesPresentation)
     ReadOnly Pres As PP.Presentation
-    ReadOnly Report As String = Path.Combine(Path.GetTempPath(), "NotesValidation_Notes Script.txt")
     ReadOnly Nl As String = Environment.NewLine
 
     Public Sub New(fixture As NotesPresentation)
@@ -47,16 +47,26 @@ Public Class NotesTests
         Return Pres.Slides(slide).NotesPage.Shapes.Placeholders(2).TextFrame.TextRange
     End Function
 
+    ''' <summary>The validation report of the named presentation, on the user's Desktop.</summary>
+    Public Shared Function Report(presentation As String) As String
+        Return Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Desktop), "NotesValidation_" & presentation & ".txt")
+    End Function
+
     ''' <summary>Validates with the answer given (Yes: current slide, No: all) and returns the report.</summary>
-    Private Function Validate(answer As String) As String
+    Private Function Validate(answer As String, Optional presentation As String = "Notes Script") As String
         Dialogs.Answering(Sub(f) Dialogs.Click(f, If(Dialogs.Seen.Count = 1, answer, "OK")), Sub() Assert.True(Notes.ValidateScriptDocument()))
-        Return If(File.Exists(Report), File.ReadAllText(Report), Nothing)
+        Return If(File.Exists(Report(presentation)), File.ReadAllText(Report(presentation)), Nothing)
     End Function
 
     <Fact>
-    Public Sub PresenterBlockTakesTheSelectedText()
+    Public Sub PresenterBlockTakesTheLinesSelectedByKeyboardInTheNotesBox()
         Body(1).Text = "Intro" & vbCr & "Welcome everyone" & vbCr & "End"
-        Body(1).Paragraphs(2).Select()
+        Pres.Slides(1).Select()
+        Host.Window.Show()
+        Host.Window.ShowSlide()
+        Dim box = Host.Window.NotesBox
+        box.Select(box.Text.IndexOf("Welcome"), ("Welcome everyone" & vbCrLf).Length)
+        box.GetType().GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {New KeyEventArgs(Keys.Shift Or Keys.Down)})
 
         Assert.True(Notes.MarkNotes("Pririno_ZPI"))
 
@@ -164,8 +174,23 @@ Public Class NotesTests
 
     <Fact>
     Public Sub CancelDeletesTheOldReportAndWritesNone()
-        File.WriteAllText(Report, "old")
+        File.WriteAllText(Report("Notes Script"), "old")
         Assert.Null(Validate("Cancel"))
+    End Sub
+
+    <Fact>
+    Public Sub ValidationReportsOnTheActivePresentation()
+        Dim file = Path.Combine(Path.GetTempPath(), "Second Deck.pptx")
+        IO.File.WriteAllText(file, "<presentation><slide/></presentation>")
+        Dim second = Host.Window.App.Presentations.Open(file)
+        Try
+            Assert.Equal(Nl & "Slide 1" & Nl & "Slide time = 0 minutes" & Nl & "No notes." & Nl &
+                         Nl & "Total time: 0 hours 0 minutes" & Nl, Validate("No", "Second Deck"))
+        Finally
+            second.Close()
+            IO.File.Delete(file)
+            IO.File.Delete(Report("Second Deck"))
+        End Try
     End Sub
 
     <Fact>

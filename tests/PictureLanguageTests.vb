@@ -32,12 +32,12 @@ Public Class PictureLanguageTests
         End Get
     End Property
 
-    ''' <summary>A w x h picture file of one colour; its Windows path.</summary>
-    Private Function Picture(name As String, c As Color, Optional w As Integer = 40, Optional h As Integer = 20) As String
+    ''' <summary>A w x h picture file of one colour (PNG unless another format is given); its Windows path.</summary>
+    Private Function Picture(name As String, c As Color, Optional w As Integer = 40, Optional h As Integer = 20, Optional format As Imaging.ImageFormat = Nothing) As String
         Directory.CreateDirectory(Path.GetDirectoryName(Path.Combine(Dir, name)))
         Using b As New Bitmap(w, h), g = Graphics.FromImage(b)
             g.Clear(c)
-            b.Save(Path.Combine(Dir, name))
+            b.Save(Path.Combine(Dir, name), If(format, Imaging.ImageFormat.Png))
         End Using
         Return Win & "\" & name.Replace("/", "\")
     End Function
@@ -162,10 +162,21 @@ Public Class PictureLanguageTests
         Assert.Equal(60.0F, shp.Width)
     End Sub
 
+    <Fact>
+    Public Sub LinkOfSelectedSlidesRelinksOnlyTheirPictures()
+        Dim old = Picture("old/a.png", Color.Red)
+        Picture("new/a.png", Color.Blue)
+        Deck($"<shape type='11' w='30' h='15' src='{old}'/>", $"<shape type='11' w='30' h='15' src='{old}'/>")
+        Pres.Slides(2).Select()
+        Relink(False, selected:=True)
+        Assert.Equal({old, Win & "\new\a.png"}, Pres.Slides.Select(Function(s) s.Shapes(1).LinkFormat.SourceFullName))
+    End Sub
+
     ''' <summary>Links to the new folder, replacing embedded or not (after the replace box went off and on); counts and message.</summary>
-    Private Function Relink(replace As Boolean) As String
+    Private Function Relink(replace As Boolean, Optional selected As Boolean = False) As String
         Dim counts = ""
         Run(Of frmSlidePicLink)(AddressOf AddIn.zAPPsLink, Sub(f)
+                                                              f.RadioButton2.Checked = selected
                                                               f.CheckBox1.Checked = True
                                                               f.TextBox3.Text = Win & "\new"
                                                               f.CheckBox2.Checked = replace
@@ -178,9 +189,12 @@ Public Class PictureLanguageTests
     End Function
 
     <Fact>
-    Public Sub InsertAddsTheFolderPicturesEmbeddedOrLinked()
+    Public Sub InsertAddsTheFolderPicturesEmbeddedOrLinkedAtTheirSizeAndSaveWritesThem()
         Picture("in/a.png", Color.Red)
-        Picture("in/b.jpg", Color.Blue)
+        ' Saved here, JPEG, BMP and TIFF files give no resolution: they are placed at 96 dpi.
+        Picture("in/b.jpg", Color.Blue, 32, 32, Imaging.ImageFormat.Jpeg)
+        Picture("in/d.bmp", Color.Blue, 16, 16, Imaging.ImageFormat.Bmp)
+        Picture("in/e.tif", Color.Blue, 24, 12, Imaging.ImageFormat.Tiff)
         IO.File.WriteAllText(Path.Combine(Dir, "in/c.txt"), "")
         Deck("<shape type='17'><text>First</text></shape>")
         Dim chooser = FileDialog.Chooser
@@ -197,11 +211,14 @@ Public Class PictureLanguageTests
         Finally
             FileDialog.Chooser = chooser
         End Try
-        Assert.Equal(5, Pres.Slides.Count)
+        Assert.Equal(9, Pres.Slides.Count)
         Dim pics = Pres.Slides.Cast(Of PP.Slide)().Skip(1).Select(Function(s) s.Shapes(1)).ToList()
-        Assert.Equal({"a.png", "b.jpg", "a.png", "b.jpg"}, pics.Select(Function(s) s.AlternativeText))
-        Assert.Equal({"msoPicture", "msoPicture", "msoLinkedPicture", "msoLinkedPicture"}, pics.Select(Function(s) s.Type.ToString()))
-        Assert.Equal(Win & "\in\b.jpg", pics(3).LinkFormat.SourceFullName)
+        Assert.Equal({"a.png", "b.jpg", "d.bmp", "e.tif", "a.png", "b.jpg", "d.bmp", "e.tif"}, pics.Select(Function(s) s.AlternativeText))
+        Assert.Equal({"msoPicture", "msoPicture", "msoPicture", "msoPicture", "msoLinkedPicture", "msoLinkedPicture", "msoLinkedPicture", "msoLinkedPicture"}, pics.Select(Function(s) s.Type.ToString()))
+        Assert.Equal(Win & "\in\b.jpg", pics(5).LinkFormat.SourceFullName)
+        Assert.Equal({"30x15", "24x24", "12x12", "18x9"}, pics.Take(4).Select(Function(s) s.Width & "x" & s.Height))
+        Assert.Equal(RS.frmInsertMsg1, Save(AddressOf AddIn.zAPPsSavePic, "PNG"))
+        Assert.Equal({"Pics\Image01.png", "Pics\Image02.png", "Pics\Image03.png", "Pics\Image04.png"}, Saved())
     End Sub
 
     <Fact>

@@ -122,12 +122,29 @@ Public Class StartupTests
         Answer(Sub() Host.Restart("Selledor"))
         Dim ribbon As New Ribbon2()
         Answer(Sub() ribbon.OnCount(Nothing), "Yes", "OK")
+        Dim titler = Dialogs.All(Host.Window.Ribbon).Single(Function(c) c.Name = "zAPPs508Titler")
+        Answer(Sub() GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(titler, {EventArgs.Empty}), "OK")
         Answer(Sub() ribbon.OnAbout(Nothing), "OK")
-        Assert.Equal(3, Dialogs.Seen.Count)
+        Assert.Equal(4, Dialogs.Seen.Count)
         Assert.Contains(Resources.ResourceStrings.thisaddin_FolderLocation_Confirm, Dialogs.Seen(0))
         Assert.Equal(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), Registry.GetValue("HKEY_CURRENT_USER\SOFTWARE\Selrirex", "LGPFilesDir", Nothing))
         Assert.StartsWith("Selledor|Selledor is not registered, so this command cannot run.", Dialogs.Seen(1))
-        Assert.StartsWith("About Selledor|", Dialogs.Seen(2))
+        Assert.Equal(Dialogs.Seen(1), Dialogs.Seen(2))
+        Assert.StartsWith("About Selledor|", Dialogs.Seen(3))
+    End Sub
+
+    <Fact>
+    Public Sub PreferencesSavedInTheirWindowAreReadByLoadVariables()
+        Assert.True(AddInHost.AddInHost.ThisAddin.LoadVariables())
+        AddInHost.AddInHost.ThisAddin.SetUserPref()
+        Dim f = Application.OpenForms.OfType(Of frmUserPref)().Single()
+        Dim boxes = Dialogs.All(f).OfType(Of TextBox)().ToList()
+        boxes(1).Text = "(c) Us"
+        boxes(5).Text = "Never"
+        Dialogs.Click(f, "Save")
+        Assert.True(AddInHost.AddInHost.ThisAddin.LoadVariables())
+        Assert.Equal({"(c) Us", "Never"}, {ThisAddin.uPrefCopyright, ThisAddin.uPrefUpdates})
+        Assert.Empty(Application.OpenForms.OfType(Of frmUserPref)())
     End Sub
 
     <Fact>

@@ -140,7 +140,7 @@ Module Common
         ' Set directly rather than through TrkChgOff, so TrkChgReset will not turn tracking back
         ' on.
         doc.TrackRevisions = False
-        wApp.AutoCorrect.ReplaceText = False
+        wApp.AutoCorrect.ReplaceText = True
         wApp.Browser.Target = Microsoft.Office.Interop.Word.WdBrowseTarget.wdBrowsePage
         doc.ActiveWindow.View.TableGridlines = True
 

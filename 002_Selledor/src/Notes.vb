@@ -2,13 +2,18 @@ Imports System.IO
 Imports Microsoft.Office.Interop
 
 ''' <summary>
-''' pApp and ppt are set once, when the module is first used. Every function here then acts on the
-''' presentation that was active at that moment, even if another one becomes active later.
+''' pApp is set once, when the module is first used. ppt is read at each use, so every function here
+''' acts on the presentation that is active when it runs.
 ''' </summary>
 Module Notes
     Dim sld As PowerPoint.Slide
     Dim pApp As PowerPoint.Application = AddInHost.AddInHost.ThisAddin.Application
-    Dim ppt As PowerPoint.Presentation = pApp.ActivePresentation
+
+    Private ReadOnly Property ppt As PowerPoint.Presentation
+        Get
+            Return pApp.ActivePresentation
+        End Get
+    End Property
 
     ''' <summary>
     ''' Works only in Notes Page view; otherwise it shows an error and returns False. Any selected

@@ -108,6 +108,9 @@ Public Class Ribbon2
     Public Sub OnAccessibility(ByVal control As Office.IRibbonControl)
         If Allowed() Then Call New frmAccessibility().ShowDialog()
     End Sub
+    Public Sub OnTitler(ByVal control As Office.IRibbonControl)
+        If Allowed() Then Addin.zAPPs508Titler()
+    End Sub
     ''' <summary>The control id names the block: Pririno_ZPI presenter, Pririno_ZPP participant, any other producer.</summary>
     Public Sub OnNotesBlock(ByVal control As Office.IRibbonControl)
         If Allowed() Then Notes.MarkNotes(control.Id)

@@ -122,13 +122,13 @@ Public Class frmCounts
             If oShape.Type = Microsoft.Office.Core.MsoShapeType.msoMedia Then
               hasMediaInSlide = True
               NumMediaFiles += 1
-          ElseIf oShape.Type = Microsoft.Office.Core.MsoShapeType.msoPlaceholder Then
-            If oShape.PlaceholderFormat.ContainedType = Microsoft.Office.Core.MsoShapeType.msoMedia OrElse
-                oShape.Type = Microsoft.Office.Core.MsoShapeType.msoMedia Then
-              hasMediaInSlide = True
-              NumMediaFiles += 1
+            ElseIf oShape.Type = Microsoft.Office.Core.MsoShapeType.msoPlaceholder Then
+              If oShape.PlaceholderFormat.ContainedType = Microsoft.Office.Core.MsoShapeType.msoMedia OrElse
+                  oShape.Type = Microsoft.Office.Core.MsoShapeType.msoMedia Then
+                hasMediaInSlide = True
+                NumMediaFiles += 1
+              End If
             End If
-          End If
           End If
 
           If hasPhotoInSlide = False Then

@@ -84,7 +84,15 @@ Public Class frmSlidePicLink
             Me.ProgressBar1.Value = 2
             Me.Refresh()
 
-            For Each sld As PowerPoint.Slide In pre.Slides
+            ' Determine if we are doing all slides or selective slides
+            Dim pSlideRange As PowerPoint.SlideRange
+            If RadioButton2.Checked Then
+                pSlideRange = app.ActiveWindow.Selection.SlideRange
+            Else
+                pSlideRange = pre.Slides.Range
+            End If
+
+            For Each sld As PowerPoint.Slide In pSlideRange
                 ' Walk backwards because a shape may be deleted and re-added below. Deleting one
                 ' shifts only higher indexes, and those have already been visited.
                 For shpNmbr As Integer = sld.Shapes.Count To 1 Step -1

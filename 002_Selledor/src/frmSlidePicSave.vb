@@ -123,7 +123,8 @@ Public Class frmSlidePicSave
             ' Export format, file extension and filter name
             If BmpOption.Checked Then
                 ' The option buttons share one group box, so exactly one is checked and only one
-                ' of these blocks runs. TIF is checked by default.
+                ' of these blocks runs. TIF is checked by default for slides; for the shape
+                ' commands PNG is checked and TIF is off.
                 wrdDocs.extFormat = PowerPoint.PpShapeFormat.ppShapeFormatBMP
                 wrdDocs.extFormatName = ".bmp"
                 wrdDocs.strFormat = "Windows Bitmap"

@@ -13,7 +13,7 @@ Public Class frmUserPref
     Public Sub New()
         Text = ThisAddin.ProductName & " - Preferences"
         Dim lines() As String = If(IO.File.Exists(PrefFile), IO.File.ReadAllLines(PrefFile), New String() {})
-        Dim grid As New TableLayoutPanel With {.ColumnCount = 2, .Padding = New Padding(8)}
+        Dim grid As New TableLayoutPanel With {.ColumnCount = 2, .RowCount = Keys.Length + 1, .Padding = New Padding(8)}
         For i = 0 To Keys.Length - 1
             Dim key = Keys(i) & "|"
             ' As in LoadVariables, a repeated key keeps the last line's value.

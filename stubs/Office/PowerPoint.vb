@@ -10,6 +10,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
     Public Delegate Sub EApplication_PresentationCloseFinalEventHandler(Pres As Presentation)
     Public Delegate Sub EApplication_SlideSelectionChangedEventHandler(SldRange As SlideRange)
     Public Delegate Sub EApplication_SlideShowNextSlideEventHandler(Wn As SlideShowWindow)
+    Public Delegate Sub EApplication_WindowActivateEventHandler(Pres As Presentation, Wn As DocumentWindow)
 
     Public Enum PpViewType
         ppViewSlide = 1
@@ -46,6 +47,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
         Public Event PresentationCloseFinal As EApplication_PresentationCloseFinalEventHandler
         Public Event SlideSelectionChanged As EApplication_SlideSelectionChangedEventHandler
         Public Event SlideShowNextSlide As EApplication_SlideShowNextSlideEventHandler
+        Public Event WindowActivate As EApplication_WindowActivateEventHandler
 
         Public Sub New()
             Presentations = New Presentations(Me)
@@ -84,6 +86,10 @@ Namespace Microsoft.Office.Interop.PowerPoint
 
         Friend Sub OnSlideSelectionChanged(range As SlideRange)
             RaiseEvent SlideSelectionChanged(range)
+        End Sub
+
+        Friend Sub OnWindowActivate(w As DocumentWindow)
+            RaiseEvent WindowActivate(w.Presentation, w)
         End Sub
     End Class
 
@@ -237,8 +243,10 @@ Namespace Microsoft.Office.Interop.PowerPoint
         Public ReadOnly Property ActivePane As Pane
         Public Property ViewType As PpViewType = PpViewType.ppViewNormal
 
+        ''' <summary>Makes its presentation the active one; the host brings its window to the front.</summary>
         Public Sub Activate()
             Presentation.Application.Presentations.Active = Presentation
+            Presentation.Application.OnWindowActivate(Me)
         End Sub
     End Class
 

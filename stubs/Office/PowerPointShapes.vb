@@ -58,7 +58,10 @@ Namespace Microsoft.Office.Interop.PowerPoint
             s.Src = If(LinkToFile = MsoTriState.msoFalse, Nothing, FileName)
             s.Data = If(SaveWithDocument = MsoTriState.msoFalse, Nothing, bytes)
             Using img = Image.FromStream(New MemoryStream(bytes))
-                s.Place(Left, Top, If(Width < 0, img.Width * 72 / img.HorizontalResolution, Width), If(Height < 0, img.Height * 72 / img.VerticalResolution, Height))
+                ' A file that gives no resolution is taken at 96 dpi, as Windows takes it.
+                Dim dpiX = If(img.HorizontalResolution > 0, img.HorizontalResolution, 96)
+                Dim dpiY = If(img.VerticalResolution > 0, img.VerticalResolution, 96)
+                s.Place(Left, Top, If(Width < 0, img.Width * 72 / dpiX, Width), If(Height < 0, img.Height * 72 / dpiY, Height))
             End Using
             Return s
         End Function

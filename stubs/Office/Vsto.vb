@@ -179,17 +179,26 @@ Namespace Microsoft.Office.Tools
     ''' <summary>A task pane: the add-in's UserControl docked in the host's pane area while visible.</summary>
     Public Class CustomTaskPane
         Private ReadOnly _paneArea As Control
+        Private ReadOnly _window As Object
 
         Friend Sub New(control As UserControl, title As String, paneArea As Control, window As Object)
             Me.Control = control
             Me.Title = title
-            Me.Window = window
+            _window = window
             _paneArea = paneArea
         End Sub
 
         Public ReadOnly Property Control As UserControl
         Public ReadOnly Property Title As String
+
+        ''' <summary>The document window the pane was added to; Nothing once its presentation is closed.</summary>
         Public ReadOnly Property Window As Object
+            Get
+                Dim w = TryCast(_window, Global.Microsoft.Office.Interop.PowerPoint.DocumentWindow)
+                If w IsNot Nothing AndAlso Not w.Presentation.Application.Presentations.Contains(w.Presentation) Then Return Nothing
+                Return _window
+            End Get
+        End Property
 
         Public Property Width As Integer
             Get

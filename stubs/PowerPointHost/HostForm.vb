@@ -36,6 +36,7 @@ Public Class HostForm
         AddHandler NotesBox.KeyUp, Sub() SelectNotes()
         AddHandler NotesBox.MouseUp, Sub() SelectNotes()
         AddHandler Activated, Sub() ShowSlide()
+        AddHandler app.WindowActivate, Sub() BringToFront()
         ShowSlide()
     End Sub
 
@@ -113,8 +114,9 @@ Public Class HostForm
     ''' <summary>The text selected (or the caret) in the notes box becomes the window's text selection.</summary>
     Private Sub SelectNotes()
         If Not NotesBox.Visible OrElse Slide Is Nothing Then Return
+        ' Mono's SelectionLength counts each line break in the selection twice; the selected text does not.
         Dim a = NotesPos(NotesBox.SelectionStart)
-        Notes.Characters(a + 1, NotesPos(NotesBox.SelectionStart + NotesBox.SelectionLength) - a).Select()
+        Notes.Characters(a + 1, NotesPos(NotesBox.SelectionStart + NotesBox.SelectedText.Length) - a).Select()
     End Sub
 
     ''' <summary>Writes what the user changed in the notes box into the notes, keeping the rest's formatting.</summary>

@@ -1,7 +1,8 @@
 ' Stand-in for the publisher's installers. For each product named as name:major:minor:addinfile
 ' (default selledor:10:1:Selledor.vsto) it writes the add-in manager's machine key and lays out
 ' the product folder under Program Files with its add-in file and MASTER collections. It also
-' installs Selledor: its installer values (never licence state) and its master data folder.
+' installs Selledor: its installer values (never licence state) and its master data folder, and makes
+' the user's Desktop folder, which every Windows user has (Validate notes writes its report there).
 Imports System.IO
 Imports Microsoft.Win32
 
@@ -30,6 +31,7 @@ Public Module Setup
         Dim masters = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFilesX86) & "/Selrirex/Selledor/10.0/Masters/"
         Directory.CreateDirectory(templates)
         Directory.CreateDirectory(prefs)
+        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.Desktop))
         Registry.SetValue(Key, "LGPTemplatesDir", templates)
         Registry.SetValue(Key & "\Selledor\10.0", "LGPMastersDir", prefs)
         Registry.SetValue(Key & "\Selledor\10.0", "GCL_OnlinePath", here)
