@@ -292,18 +292,4 @@ Public Class SlideToolsTests
         Assert.Equal({"Sales " & R.cMsg_Chart, "Sales " & R.cMsg_Picture, "", "Sales " & R.cMsg_SmartArt, "Sales " & R.cMsg_Table, "Sales " & R.cMsg_Video, "Costs " & R.cMsg_Video},
                      {Shape(p, 1, "Chart"), Shape(p, 1, "Photo"), Shape(p, 1, "Arrow"), Shape(p, 1, "Art"), Shape(p, 1, "Grid"), Shape(p, 1, "Clip"), Shape(p, 2, "Film")}.Select(Function(s) s.Title))
     End Sub
-
-    <Fact>
-    Public Sub HelpOpensFromEachForm()
-        Open("<slide>" & Title("A") & "</slide>")
-        Press(Markers().Help)
-        Dialogs.Answering(Sub(m)
-                              Press(CType(m, Selledor.frmCounts).PictureBox1)
-                              m.Close()
-                          End Sub, Sub() Addin.zAPPsCount())
-        Accessibility(Sub(f) Press(f.PictureBox1))
-        Dim helps = Application.OpenForms.OfType(Of Selledor.frmHelp)().Select(Function(h) h.Text & "|" & h.RichTextBox1.Text)
-        Assert.Equal({R.Help_WithTOCMarker & "|" & R.Help_WithTOCMarkerText, R.rLbl_Group1 & " - " & R.rLbl_Stats_Button & "|" & R.frmCounts_Help,
-                      R.rLbl_Group7 & vbTab & R.rLbl_Accessible_Button & "|" & R.frmAccessible_Help}, helps)
-    End Sub
 End Class

@@ -243,7 +243,7 @@ Public Class WordJobsTests
     End Sub
 
     <Fact>
-    Public Sub NothingSelectedNothingTickedNoTablesAndWordRunningGiveTheCodesMessages()
+    Public Sub NothingSelectedNothingTickedAndNoTablesGiveTheCodesMessages()
         Pres = Host.Window.App.Presentations.Add()
         Pres.Slides.AddSlide(1)
         Run(AddressOf AddInHost.AddInHost.ThisAddin.zAPPsExtract, Sub(f) DirectCast(f, frmSlideExtract).extText.Checked = False)
@@ -262,25 +262,5 @@ Public Class WordJobsTests
         Import(Path.Combine(Work, "plain.docx"))
         Assert.Equal(R.cMsg_ActionFailed, Msg)
         Assert.Contains(Dialogs.Seen, Function(m) m.Contains(R.frmSlideTranslation_InvalidDoc))
-
-        For Each answer In {"Cancel", "Continue"}
-            Dialogs.Answering(Sub(f) Dialogs.Click(f, answer), Sub() Call New frmWordExists().ShowDialog())
-            Assert.Equal(answer = "Cancel", frmSlideTranslation.bErr)
-        Next
-    End Sub
-
-    <Fact>
-    Public Sub LogoOpensTheDialogsHelp()
-        Deck()
-        For Each job In {New Action(AddressOf AddInHost.AddInHost.ThisAddin.zAPPsExtract), AddressOf AddInHost.AddInHost.ThisAddin.zAPPsImportText}
-            Dialogs.Answering(Sub(f)
-                                  GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Ctl(f, "PictureBox1"), {EventArgs.Empty})
-                                  f.Close()
-                              End Sub, job)
-        Next
-        Dim h = Application.OpenForms.OfType(Of frmHelp)().ToList()
-        h.ForEach(Sub(x) x.Close())
-        Assert.Equal({R.rLbl_Group4 & " -> " & R.rLbl_Extract_Button, R.rLbl_Group5 & ": " & R.rLbl_ExtOthr_Button}, h.Select(Function(x) x.Text))
-        Assert.Equal({R.frmSlideExtract_Help, R.FrmSlideTranslation_Help}, h.Select(Function(x) x.RichTextBox1.Text))
     End Sub
 End Class

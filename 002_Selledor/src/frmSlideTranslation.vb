@@ -283,32 +283,58 @@ s1:
     ''' with CheckBox1 one for the notes, as ImportText reads them; wRange then follows the table.</summary>
     Private Sub CopyTable(o As PowerPoint.Slide)
         Dim t As Word.Table = wRange.Tables(1)
-        Dim AddRow = Sub(n As String, s As String)
-                         t.Rows.Add()
-                         t.Rows(t.Rows.Count).Cells(1).Range.Text = n
-                         t.Rows(t.Rows.Count).Cells(2).Range.Text = s
-                     End Sub
+
         For Each shp As PowerPoint.Shape In o.Shapes
-            If shp.Type = MSO.MsoShapeType.msoPlaceholder AndAlso (shp.PlaceholderFormat.Type = PowerPoint.PpPlaceholderType.ppPlaceholderDate OrElse shp.PlaceholderFormat.Type = PowerPoint.PpPlaceholderType.ppPlaceholderSlideNumber) Then Continue For
+
+            ' The date and slide number placeholders are left out, as ImportText leaves them.
+            If shp.Type = MSO.MsoShapeType.msoPlaceholder AndAlso
+              (shp.PlaceholderFormat.Type = PowerPoint.PpPlaceholderType.ppPlaceholderDate OrElse
+               shp.PlaceholderFormat.Type = PowerPoint.PpPlaceholderType.ppPlaceholderSlideNumber) Then
+                Continue For
+            End If
+
             If shp.HasTextFrame = MSO.MsoTriState.msoTrue Then
-                If shp.TextFrame.HasText = MSO.MsoTriState.msoTrue Then AddRow(shp.Name, shp.TextFrame.TextRange.Text)
+                If shp.TextFrame.HasText = MSO.MsoTriState.msoTrue Then
+                    AddRow(t, shp.Name, shp.TextFrame.TextRange.Text)
+                End If
+
             ElseIf shp.Type = MSO.MsoShapeType.msoTable OrElse shp.HasTable = MSO.MsoTriState.msoTrue Then
                 For r = 1 To shp.Table.Rows.Count
                     For c = 1 To shp.Table.Columns.Count
-                        If shp.Table.Cell(r, c).Shape.TextFrame.HasText Then AddRow(shp.Name, shp.Table.Cell(r, c).Shape.TextFrame.TextRange.Text)
-                    Next
-                Next
+                        If shp.Table.Cell(r, c).Shape.TextFrame.HasText Then
+                            AddRow(t, shp.Name, shp.Table.Cell(r, c).Shape.TextFrame.TextRange.Text)
+                        End If
+                    Next c
+                Next r
+
             ElseIf shp.Type = MSO.MsoShapeType.msoSmartArt OrElse (shp.Type = MSO.MsoShapeType.msoPlaceholder AndAlso shp.PlaceholderFormat.ContainedType = MSO.MsoShapeType.msoSmartArt) Then
                 For Each n As PowerPoint.Shape In shp.GroupItems
-                    If n.HasTextFrame = MSO.MsoTriState.msoTrue AndAlso n.TextFrame.HasText = MSO.MsoTriState.msoTrue Then AddRow(shp.Name, n.TextFrame.TextRange.Text)
+                    If n.HasTextFrame = MSO.MsoTriState.msoTrue Then
+                        If n.TextFrame.HasText = MSO.MsoTriState.msoTrue Then
+                            AddRow(t, shp.Name, n.TextFrame.TextRange.Text)
+                        End If
+                    End If
                 Next
             End If
         Next
-        If CheckBox1.Checked AndAlso o.NotesPage.Shapes.Placeholders(2).TextFrame.HasText Then AddRow(ResourceStrings.sldNotes, o.NotesPage.Shapes.Placeholders(2).TextFrame.TextRange.Text)
+
+        If CheckBox1.Checked Then
+            If o.NotesPage.Shapes.Placeholders(2).TextFrame.HasText Then
+                AddRow(t, ResourceStrings.sldNotes, o.NotesPage.Shapes.Placeholders(2).TextFrame.TextRange.Text)
+            End If
+        End If
+
         wRange = t.Range
         wRange.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
         wRange.InsertParagraphAfter()
         wRange.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
+    End Sub
+
+    ''' <summary>Adds a row at the end of the table: the name in cell 1, the text in cell 2.</summary>
+    Private Sub AddRow(t As Word.Table, name As String, text As String)
+        t.Rows.Add()
+        t.Rows(t.Rows.Count).Cells(1).Range.Text = name
+        t.Rows(t.Rows.Count).Cells(2).Range.Text = text
     End Sub
 
 
