@@ -23,9 +23,7 @@ Namespace Microsoft.Office.Core
     End Interface
 
     Public Enum MsoAppLanguageID
-        msoLanguageIDInstall = 1
         msoLanguageIDUI = 2
-        msoLanguageIDHelp = 3
     End Enum
 
     Public Class LanguageSettings
@@ -33,8 +31,6 @@ Namespace Microsoft.Office.Core
 
         Public Sub New(uiLanguage As Integer)
             _ids(MsoAppLanguageID.msoLanguageIDUI) = uiLanguage
-            _ids(MsoAppLanguageID.msoLanguageIDInstall) = uiLanguage
-            _ids(MsoAppLanguageID.msoLanguageIDHelp) = uiLanguage
         End Sub
 
         Default Public ReadOnly Property LanguageID(id As MsoAppLanguageID) As Integer
@@ -47,8 +43,6 @@ Namespace Microsoft.Office.Core
     Public Enum MsoTriState
         msoTrue = -1
         msoFalse = 0
-        msoCTrue = 1
-        msoTriStateToggle = -3
         msoTriStateMixed = -2
     End Enum
 
@@ -74,16 +68,10 @@ Namespace Microsoft.Office.Core
 
     Public Enum MsoScaleFrom
         msoScaleFromTopLeft = 0
-        msoScaleFromMiddle = 1
-        msoScaleFromBottomRight = 2
     End Enum
 
     Public Enum MsoLanguageID
-        msoLanguageIDGerman = 1031
         msoLanguageIDEnglishUS = 1033
-        msoLanguageIDFrench = 1036
-        msoLanguageIDDutch = 1043
-        msoLanguageIDSpanish = 3082
     End Enum
 
     Public Enum MsoPresetTextEffect
@@ -91,7 +79,6 @@ Namespace Microsoft.Office.Core
     End Enum
 
     Public Enum MsoFileDialogType
-        msoFileDialogOpen = 1
         msoFileDialogSaveAs = 2
         msoFileDialogFilePicker = 3
         msoFileDialogFolderPicker = 4

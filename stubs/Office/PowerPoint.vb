@@ -34,12 +34,9 @@ Namespace Microsoft.Office.Interop.PowerPoint
     End Enum
 
     Public Enum PpSaveAsFileType
-        ppSaveAsGIF = 16
         ppSaveAsJPG = 17
         ppSaveAsPNG = 18
-        ppSaveAsBMP = 19
         ppSaveAsTIF = 21
-        ppSaveAsEMF = 23
     End Enum
 
     Public Class Application
@@ -55,7 +52,6 @@ Namespace Microsoft.Office.Interop.PowerPoint
 
         Public ReadOnly Property Version As String = "16.0"
         Public ReadOnly Property Build As String = "16130"
-        Public ReadOnly Property Name As String = "Microsoft PowerPoint"
         Public ReadOnly Property LanguageSettings As LanguageSettings
         Public ReadOnly Property Presentations As Presentations
         Public ReadOnly Property AddIns As AddIns
@@ -195,14 +191,14 @@ Namespace Microsoft.Office.Interop.PowerPoint
             End Get
         End Property
 
-        Public Function Add(Optional WithWindow As MsoTriState = MsoTriState.msoTrue) As Presentation
+        Public Function Add() As Presentation
             Dim pres As New Presentation(_app, Me)
             _items.Add(pres)
             Active = pres
             Return pres
         End Function
 
-        Public Function Open(FileName As String, Optional [ReadOnly] As MsoTriState = MsoTriState.msoFalse, Optional Untitled As MsoTriState = MsoTriState.msoFalse, Optional WithWindow As MsoTriState = MsoTriState.msoTrue) As Presentation
+        Public Function Open(FileName As String) As Presentation
             Dim pres As New Presentation(_app, Me)
             pres.Load(Path.GetFullPath(FileName.Replace("\", "/")))
             _items.Add(pres)
@@ -454,7 +450,6 @@ Namespace Microsoft.Office.Interop.PowerPoint
 
     Public Class Slides
         Inherits OneBasedList(Of Slide)
-        Private _nextId As Integer = 256
 
         Friend Sub New(parent As Presentation)
             Me.Parent = parent
@@ -476,8 +471,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
         End Function
 
         Public Function AddSlide(Index As Integer) As Slide
-            Dim slide As New Slide(Me, _nextId)
-            _nextId += 1
+            Dim slide As New Slide(Me)
             L.Insert(Index - 1, slide)
             Return slide
         End Function
@@ -490,14 +484,12 @@ Namespace Microsoft.Office.Interop.PowerPoint
         Friend Section As String
 
         ''' <summary>main is the slide whose notes page this is, if it is one.</summary>
-        Friend Sub New(owner As Slides, id As Integer, Optional main As Slide = Nothing)
+        Friend Sub New(owner As Slides, Optional main As Slide = Nothing)
             _owner = owner
             _main = main
-            SlideID = id
             Shapes = New Shapes(Me)
         End Sub
 
-        Public ReadOnly Property SlideID As Integer
         Public ReadOnly Property Tags As New Tags
         Public ReadOnly Property Shapes As Shapes
         Public ReadOnly Property Comments As New Comments
@@ -538,7 +530,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
         Public ReadOnly Property NotesPage As SlideRange
             Get
                 If _notes Is Nothing Then
-                    _notes = New Slide(_owner, SlideID, Me)
+                    _notes = New Slide(_owner, Me)
                     _notes.Shapes.Add(MsoShapeType.msoPlaceholder, PpPlaceholderType.ppPlaceholderTitle, "Slide Image Placeholder 1")
                     _notes.Shapes.Add(MsoShapeType.msoPlaceholder, PpPlaceholderType.ppPlaceholderBody, "Notes Placeholder 2")
                 End If

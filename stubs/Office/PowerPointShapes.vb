@@ -31,9 +31,6 @@ Namespace Microsoft.Office.Interop.PowerPoint
 
     Public Enum PpExportMode
         ppRelativeToSlide = 1
-        ppClipRelativeToSlide = 2
-        ppScaleToFit = 3
-        ppScaleXY = 4
     End Enum
 
     Public Class Shapes

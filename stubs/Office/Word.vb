@@ -13,7 +13,7 @@ Namespace Microsoft.Office.Interop.Word
     End Class
 
     Public Interface _Application
-        Sub Quit(Optional SaveChanges As Object = Nothing, Optional OriginalFormat As Object = Nothing, Optional RouteDocument As Object = Nothing)
+        Sub Quit(Optional SaveChanges As Object = Nothing)
     End Interface
 
     <ProgId("Word.Application")>
@@ -101,7 +101,7 @@ Namespace Microsoft.Office.Interop.Word
             _view?.Activate()
         End Sub
 
-        Public Sub Quit(Optional SaveChanges As Object = Nothing, Optional OriginalFormat As Object = Nothing, Optional RouteDocument As Object = Nothing) Implements _Application.Quit
+        Public Sub Quit(Optional SaveChanges As Object = Nothing) Implements _Application.Quit
             For Each d In Documents.ToList()
                 d.Close(SaveChanges)
             Next
@@ -114,13 +114,12 @@ Namespace Microsoft.Office.Interop.Word
             Return Inches * 72
         End Function
 
-        ''' <summary>Word's file dialogs, answered through Office.Core.FileDialog.Chooser. Save As and
-        ''' Open act on the chosen file when executed.</summary>
+        ''' <summary>Word's file dialogs, answered through Office.Core.FileDialog.Chooser. Save As
+        ''' acts on the chosen file when executed.</summary>
         Public ReadOnly Property FileDialog(FileDialogType As MsoFileDialogType) As Microsoft.Office.Core.FileDialog
             Get
                 Dim run As Action(Of String) = Nothing
                 If FileDialogType = MsoFileDialogType.msoFileDialogSaveAs Then run = Sub(f) ActiveDocument.SaveAs2(f)
-                If FileDialogType = MsoFileDialogType.msoFileDialogOpen Then run = Sub(f) Documents.Open(f)
                 Return New Microsoft.Office.Core.FileDialog(FileDialogType, run)
             End Get
         End Property
@@ -167,37 +166,21 @@ Namespace Microsoft.Office.Interop.Word
             _app = app
         End Sub
 
-        Public ReadOnly Property Count As Integer
-            Get
-                Return L.Count
-            End Get
-        End Property
-
-        ''' <summary>By 1-based number, or by name or full name.</summary>
-        Default Public ReadOnly Property Item(Index As Object) As Document
-            Get
-                If TypeOf Index Is String Then Return L.First(Function(d) String.Equals(d.Name, Index, StringComparison.OrdinalIgnoreCase) OrElse String.Equals(d.FullName, Index, StringComparison.OrdinalIgnoreCase))
-                Return L(CInt(Index) - 1)
-            End Get
-        End Property
-
         ''' <summary>A new document, holding a copy of the template's content when one is named.</summary>
-        Public Function Add(Optional Template As Object = Nothing, Optional NewTemplate As Object = Nothing, Optional DocumentType As Object = Nothing, Optional Visible As Object = Nothing) As Document
+        Public Function Add(Optional Template As Object = Nothing) As Document
             _app.Made += 1
             Dim d As New Document(_app, "Document" & _app.Made)
             If CStr(Template) <> "" Then d.Load(CStr(Template))
-            d.Saved = True
             Return Opened(d)
         End Function
 
         ''' <summary>Opens a file (or activates it when already open).</summary>
-        Public Function Open(FileName As Object, Optional ConfirmConversions As Object = Nothing, Optional [ReadOnly] As Object = Nothing, Optional AddToRecentFiles As Object = Nothing, Optional PasswordDocument As Object = Nothing, Optional PasswordTemplate As Object = Nothing, Optional Revert As Object = Nothing, Optional WritePasswordDocument As Object = Nothing, Optional WritePasswordTemplate As Object = Nothing, Optional Format As Object = Nothing, Optional Encoding As Object = Nothing, Optional Visible As Object = Nothing) As Document
+        Public Function Open(FileName As Object) As Document
             Dim full = IO.Path.GetFullPath(CStr(FileName))
             Dim d = L.FirstOrDefault(Function(x) x.FullName = full)
             If d Is Nothing Then
                 d = New Document(_app, full)
                 d.Load(full)
-                d.Saved = True
             End If
             Return Opened(d)
         End Function
@@ -272,29 +255,17 @@ Namespace Microsoft.Office.Interop.Word
     End Enum
 
     Public Enum WdFieldShading
-        wdFieldShadingNever = 0
         wdFieldShadingAlways = 1
         wdFieldShadingWhenSelected = 2
     End Enum
 
     Public Enum WdFieldType
         wdFieldEmpty = -1
-        wdFieldNumPages = 26
-        wdFieldFileName = 29
-        wdFieldDate = 31
         wdFieldPage = 33
-        wdFieldDocVariable = 64
     End Enum
 
     Public Enum WdFindWrap
         wdFindStop = 0
-        wdFindContinue = 1
-    End Enum
-
-    Public Enum WdReplace
-        wdReplaceNone = 0
-        wdReplaceOne = 1
-        wdReplaceAll = 2
     End Enum
 
     Public Enum WdHeaderFooterIndex
@@ -304,8 +275,6 @@ Namespace Microsoft.Office.Interop.Word
     End Enum
 
     Public Enum WdInformation
-        wdActiveEndPageNumber = 3
-        wdNumberOfPagesInDocument = 4
         wdWithInTable = 12
     End Enum
 
@@ -334,19 +303,8 @@ Namespace Microsoft.Office.Interop.Word
         wdAdjustNone = 0
     End Enum
 
-    Public Enum WdSaveFormat
-        wdFormatDocument = 0
-        wdFormatText = 2
-        wdFormatDOSText = 4
-        wdFormatUnicodeText = 7
-        wdFormatXMLDocument = 12
-        wdFormatDocumentDefault = 16
-    End Enum
-
     Public Enum WdSaveOptions
         wdDoNotSaveChanges = 0
-        wdSaveChanges = -1
-        wdPromptToSaveChanges = -2
     End Enum
 
     Public Enum WdTabAlignment
@@ -370,7 +328,6 @@ Namespace Microsoft.Office.Interop.Word
 
     Public Enum WdUnits
         wdCharacter = 1
-        wdWord = 2
         wdParagraph = 4
         wdLine = 5
         wdStory = 6

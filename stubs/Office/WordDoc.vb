@@ -153,32 +153,16 @@ Namespace Microsoft.Office.Interop.Word
             Select Case unit
                 Case WdUnits.wdCharacter : Return Math.Max(0, Math.Min(Len, p + count))
                 Case WdUnits.wdStory : Return If(count > 0, Len, If(count < 0, 0, p))
-                Case WdUnits.wdParagraph, WdUnits.wdWord
+                Case WdUnits.wdParagraph
                     For n = 1 To Math.Abs(count)
                         If count > 0 Then
-                            If unit = WdUnits.wdParagraph Then
-                                While p < Len AndAlso Not IsEnd(T(p))
-                                    p += 1
-                                End While
-                                p = Math.Min(p + 1, Len)
-                            Else
-                                Dim q = p
-                                While p < Len AndAlso Char.IsLetterOrDigit(T(p))
-                                    p += 1
-                                End While
-                                If p = q AndAlso p < Len Then p += 1
-                                While p < Len AndAlso T(p) = " "c
-                                    p += 1
-                                End While
-                            End If
+                            While p < Len AndAlso Not IsEnd(T(p))
+                                p += 1
+                            End While
+                            p = Math.Min(p + 1, Len)
                         ElseIf p > 0 Then
                             p -= 1
-                            If unit = WdUnits.wdWord Then
-                                While p > 0 AndAlso T(p) = " "c
-                                    p -= 1
-                                End While
-                            End If
-                            While p > 0 AndAlso If(unit = WdUnits.wdParagraph, Not IsEnd(T(p - 1)), Char.IsLetterOrDigit(T(p - 1)))
+                            While p > 0 AndAlso Not IsEnd(T(p - 1))
                                 p -= 1
                             End While
                         End If
@@ -400,7 +384,7 @@ Namespace Microsoft.Office.Interop.Word
         Friend ReadOnly Win As Window
         Friend ReadOnly HF As New Dictionary(Of String, HeaderFooter)
         Friend Ver As Integer
-        Private _full As String, _format As Integer = WdSaveFormat.wdFormatDocumentDefault
+        Private _full As String
 
         Friend Sub New(app As Application, fullName As String)
             Me.App = app
@@ -414,10 +398,8 @@ Namespace Microsoft.Office.Interop.Word
 
         Friend Sub Touch()
             Ver += 1
-            Saved = False
         End Sub
 
-        Public Property Saved As Boolean = True
         Public Property TrackRevisions As Boolean
         Public ReadOnly Property PageSetup As New PageSetup
         Public ReadOnly Property Sections As Sections
@@ -459,12 +441,6 @@ Namespace Microsoft.Office.Interop.Word
             Return Body.R(If(Start, 0), If([End], Body.Len))
         End Function
 
-        Public ReadOnly Property Paragraphs As Paragraphs
-            Get
-                Return Content.Paragraphs
-            End Get
-        End Property
-
         Public ReadOnly Property Tables As Tables
             Get
                 Return Content.Tables
@@ -505,31 +481,21 @@ Namespace Microsoft.Office.Interop.Word
             End If
         End Sub
 
-        ''' <summary>Saves under a new name; text formats write plain text, others this stand-in's XML.</summary>
-        Public Sub SaveAs2(Optional FileName As Object = Nothing, Optional FileFormat As Object = Nothing)
-            _format = CInt(If(FileFormat, WdSaveFormat.wdFormatDocumentDefault))
+        ''' <summary>Saves under a new name, as this stand-in's XML.</summary>
+        Public Sub SaveAs2(Optional FileName As Object = Nothing)
             Dim f = CStr(If(FileName, Name))
-            If IO.Path.GetExtension(f) = "" Then f &= If(IsText(), ".txt", ".docx")
+            If IO.Path.GetExtension(f) = "" Then f &= ".docx"
             _full = IO.Path.GetFullPath(f)
             Write()
         End Sub
 
-        Private Function IsText() As Boolean
-            Return {WdSaveFormat.wdFormatText, WdSaveFormat.wdFormatDOSText, WdSaveFormat.wdFormatUnicodeText}.Contains(CType(_format, WdSaveFormat))
-        End Function
-
         Private Sub Write()
-            If IsText() Then
-                File.WriteAllText(_full, Body.Display(0, Body.Len, False), If(_format = WdSaveFormat.wdFormatUnicodeText, Encoding.Unicode, Encoding.Default))
-            Else
-                ToXml().Save(_full)
-            End If
-            Saved = True
+            ToXml().Save(_full)
             App.ScreenRefresh()
         End Sub
 
-        Public Sub Close(Optional SaveChanges As Object = Nothing, Optional OriginalFormat As Object = Nothing, Optional RouteDocument As Object = Nothing)
-            If CInt(If(SaveChanges, 0)) = WdSaveOptions.wdSaveChanges AndAlso Not Saved Then Save()
+        ''' <summary>Closes the document without saving it.</summary>
+        Public Sub Close(Optional SaveChanges As Object = Nothing)
             App.Documents.L.Remove(Me)
             If App.Active Is Me Then
                 App.Active = App.Documents.L.LastOrDefault()

@@ -104,7 +104,7 @@ Namespace Microsoft.Office.Interop.Word
         Friend ReadOnly L As New List(Of Shape)
 
         ''' <summary>WordArt text; its size is the text's at that font.</summary>
-        Public Function AddTextEffect(PresetTextEffect As MsoPresetTextEffect, Text As String, FontName As String, FontSize As Single, FontBold As MsoTriState, FontItalic As MsoTriState, Left As Single, Top As Single, Optional Anchor As Object = Nothing) As Shape
+        Public Function AddTextEffect(PresetTextEffect As MsoPresetTextEffect, Text As String, FontName As String, FontSize As Single, FontBold As MsoTriState, FontItalic As MsoTriState, Left As Single, Top As Single) As Shape
             Dim s As New Shape(Me) With {.Left = Left, .Top = Top}
             With s.TextEffect
                 .PresetTextEffect = PresetTextEffect
@@ -295,17 +295,6 @@ Namespace Microsoft.Office.Interop.Word
     Public Class Variables
         Implements IEnumerable(Of Variable)
         Friend ReadOnly L As New List(Of Variable)
-
-        Friend Function Find(name As String) As Variable
-            Return L.FirstOrDefault(Function(v) String.Equals(v.Name, name, StringComparison.OrdinalIgnoreCase))
-        End Function
-
-        Public Function Add(Name As String, Optional Value As Object = Nothing) As Variable
-            If Find(Name) IsNot Nothing Then Throw New COMException("This variable name already exists.")
-            Dim v As New Variable(Name, CStr(If(Value, "")))
-            L.Add(v)
-            Return v
-        End Function
 
         Public Function GetEnumerator() As IEnumerator(Of Variable) Implements IEnumerable(Of Variable).GetEnumerator
             Return L.ToList().GetEnumerator()

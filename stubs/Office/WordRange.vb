@@ -1,5 +1,5 @@
 ' Stand-in for Word's ranges (Microsoft.Office.Interop.Word.Range and Selection): a start and end
-' position in a story that move with edits made elsewhere, with text, formatting, find and replace,
+' position in a story that move with edits made elsewhere, with text, formatting, find,
 ' paragraphs, inline pictures, fields and the clipboard.
 Imports System.Globalization
 Imports System.Runtime.InteropServices
@@ -114,18 +114,14 @@ Namespace Microsoft.Office.Interop.Word
             Return {p, p + St.Len - n}
         End Function
 
-        Public Sub InsertBefore(Text As String)
-            Dim a = Ins(_s, Text)
-            SetRange(a(0), Math.Max(_e, a(1)))
-        End Sub
-
         Public Sub InsertAfter(Text As String)
             Dim a = Ins(_e, Text)
             SetRange(Math.Min(_s, a(0)), a(1))
         End Sub
 
         Public Sub InsertParagraphBefore()
-            InsertBefore(vbCr)
+            Dim a = Ins(_s, vbCr)
+            SetRange(a(0), Math.Max(_e, a(1)))
         End Sub
 
         Public Sub InsertParagraphAfter()
@@ -133,7 +129,7 @@ Namespace Microsoft.Office.Interop.Word
         End Sub
 
         ''' <summary>Deletes the range, or the character after it when it is empty.</summary>
-        Public Function Delete(Optional Unit As Object = Nothing, Optional Count As Object = Nothing) As Integer
+        Public Function Delete() As Integer
             Dim n = St.Len
             St.Edit(_s, If(_e > _s, _e, _s + 1), "")
             _e = _s
@@ -240,8 +236,6 @@ Namespace Microsoft.Office.Interop.Word
         Public Function Information(Type As WdInformation) As Object
             Select Case Type
                 Case WdInformation.wdWithInTable : Return St.F(Math.Min(_s, St.Len - 1)).V("Tbl") IsNot Nothing
-                Case WdInformation.wdActiveEndPageNumber : Return St.Page(_e)
-                Case WdInformation.wdNumberOfPagesInDocument : Return St.Doc.Body.Page(St.Doc.Body.Len)
             End Select
             Throw New COMException("This information is not kept by the stand-in.")
         End Function
@@ -304,9 +298,9 @@ Namespace Microsoft.Office.Interop.Word
         End Property
 
         ''' <summary>To the start of the story, or of the paragraph (lines are not laid out).</summary>
-        Public Sub HomeKey(Optional Unit As WdUnits = WdUnits.wdLine, Optional Extend As Object = Nothing)
+        Public Sub HomeKey(Optional Unit As WdUnits = WdUnits.wdLine)
             Dim p = If(Unit = WdUnits.wdStory, 0, St.Paras(Start, Start)(0)(0))
-            SetRange(p, If(CInt(If(Extend, 0)) = 1, [End], p))
+            SetRange(p, p)
         End Sub
     End Class
 
@@ -374,8 +368,8 @@ Namespace Microsoft.Office.Interop.Word
             _r = r
         End Sub
 
-        Private Function G(k As String, d As Object, Optional mixed As Object = 9999999) As Object
-            Return _r.St.Val(_r.Idx(False), k, d, mixed)
+        Private Function G(k As String, d As Object) As Object
+            Return _r.St.Val(_r.Idx(False), k, d, 9999999)
         End Function
 
         Private Sub S(k As String, v As Object)
@@ -406,24 +400,6 @@ Namespace Microsoft.Office.Interop.Word
             End Get
             Set(value As Integer)
                 S("Hidden", value)
-            End Set
-        End Property
-
-        Public Property Size As Single
-            Get
-                Return G("Size", 11)
-            End Get
-            Set(value As Single)
-                S("Size", value)
-            End Set
-        End Property
-
-        Public Property Name As String
-            Get
-                Return G("Name", "Calibri", "")
-            End Get
-            Set(value As String)
-                S("Name", value)
             End Set
         End Property
     End Class
@@ -461,7 +437,8 @@ Namespace Microsoft.Office.Interop.Word
         Public Property Text As String = ""
     End Class
 
-    ''' <summary>Find and replace over a range: a find redefines the range to what it found.</summary>
+    ''' <summary>Find over a range, forward, case-insensitive and without wrapping: a find
+    ''' redefines the range to what it found.</summary>
     Public Class Find
         Private ReadOnly _r As Range
         Private _found As Boolean
@@ -473,8 +450,6 @@ Namespace Microsoft.Office.Interop.Word
         Public Property Text As String = ""
         Public Property Forward As Boolean = True
         Public Property Wrap As WdFindWrap = WdFindWrap.wdFindStop
-        Public Property MatchCase As Boolean
-        Public Property MatchWholeWord As Boolean
         Public ReadOnly Property Replacement As New Replacement
 
         Public ReadOnly Property Found As Boolean
@@ -487,49 +462,21 @@ Namespace Microsoft.Office.Interop.Word
         Public Sub ClearFormatting()
         End Sub
 
-        ''' <summary>Finds the next match after an empty range (before it when not Forward), or the
-        ''' first inside a range; Replace 1 replaces it, 2 every match.</summary>
-        Public Function Execute(Optional FindText As Object = Nothing, Optional MatchCase As Object = Nothing, Optional MatchWholeWord As Object = Nothing, Optional MatchWildcards As Object = Nothing, Optional MatchSoundsLike As Object = Nothing, Optional MatchAllWordForms As Object = Nothing, Optional Forward As Object = Nothing, Optional Wrap As Object = Nothing, Optional Format As Object = Nothing, Optional ReplaceWith As Object = Nothing, Optional Replace As Object = Nothing) As Boolean
-            If FindText IsNot Nothing Then Text = CStr(FindText)
-            If MatchCase IsNot Nothing Then Me.MatchCase = CBool(MatchCase)
-            If MatchWholeWord IsNot Nothing Then Me.MatchWholeWord = CBool(MatchWholeWord)
-            If Forward IsNot Nothing Then Me.Forward = CBool(Forward)
-            If Wrap IsNot Nothing Then Me.Wrap = CType(Wrap, WdFindWrap)
-            If ReplaceWith IsNot Nothing Then Replacement.Text = CStr(ReplaceWith)
-            If CBool(If(MatchWildcards, False)) OrElse CBool(If(MatchSoundsLike, False)) OrElse CBool(If(MatchAllWordForms, False)) Then Throw New COMException("Wildcard, sounds-like and word-form searches are not kept by the stand-in.")
-            Dim what = Code(Text), st = _r.St, mode = CInt(If(Replace, WdReplace.wdReplaceNone)), wrapped = False
-            Dim a = _r.Start, b = _r.End, a0 = a
-            If a = b AndAlso Me.Forward Then b = st.Len
+        ''' <summary>Finds the next match after an empty range, or the first inside a range.</summary>
+        Public Function Execute() As Boolean
+            Dim what = Code(Text), st = _r.St
+            Dim a = _r.Start, b = _r.End
+            If a = b Then b = st.Len
             If a = b Then a = 0
             _found = False
-            Do While what <> ""
-                Dim i = Seek(st.T.ToString(a, b - a), what)
-                If i < 0 Then
-                    If Me.Wrap <> WdFindWrap.wdFindContinue OrElse wrapped OrElse a0 = 0 Then Exit Do
-                    wrapped = True
-                    a = 0
-                    b = a0
-                    Continue Do
+            If what <> "" Then
+                Dim i = st.T.ToString(a, b - a).IndexOf(what, StringComparison.OrdinalIgnoreCase)
+                If i >= 0 Then
+                    _found = True
+                    _r.SetRange(a + i, a + i + what.Length)
                 End If
-                _found = True
-                _r.SetRange(a + i, a + i + what.Length)
-                If mode = WdReplace.wdReplaceNone Then Exit Do
-                Dim n = st.Len
-                _r.Text = Code(Replacement.Text)
-                If mode = WdReplace.wdReplaceOne Then Exit Do
-                b += st.Len - n
-                a = _r.End
-            Loop
+            End If
             Return _found
-        End Function
-
-        Private Function Seek(hay As String, what As String) As Integer
-            Dim cmp = If(MatchCase, StringComparison.Ordinal, StringComparison.OrdinalIgnoreCase)
-            Dim i = If(Forward, hay.IndexOf(what, cmp), hay.LastIndexOf(what, cmp))
-            While i >= 0 AndAlso MatchWholeWord AndAlso ((i > 0 AndAlso Char.IsLetterOrDigit(hay(i - 1))) OrElse (i + what.Length < hay.Length AndAlso Char.IsLetterOrDigit(hay(i + what.Length))))
-                i = If(Forward, hay.IndexOf(what, i + 1, cmp), If(i > 0, hay.LastIndexOf(what, i + what.Length - 2, cmp), -1))
-            End While
-            Return i
         End Function
 
         ''' <summary>Word's special characters: ^p paragraph, ^t tab, ^g picture, ^l line break, ^m page break.</summary>
@@ -573,9 +520,9 @@ Namespace Microsoft.Office.Interop.Word
             End Get
         End Property
 
-        ''' <summary>Puts the picture in at the start of this range, or in place of Range when given.</summary>
-        Public Function AddPicture(FileName As String, Optional LinkToFile As Object = Nothing, Optional SaveWithDocument As Object = Nothing, Optional Range As Object = Nothing) As InlineShape
-            Return Put(If(TryCast(Range, Range), _r.St.R(_r.Start, _r.Start)), Picture.FromFile(FileName), Range IsNot Nothing)
+        ''' <summary>Puts the picture in at the start of this range.</summary>
+        Public Function AddPicture(FileName As String) As InlineShape
+            Return Put(_r.St.R(_r.Start, _r.Start), Picture.FromFile(FileName), False)
         End Function
 
         Friend Shared Function Put(r As Range, pic As Picture, replace As Boolean) As InlineShape
@@ -603,9 +550,9 @@ Namespace Microsoft.Office.Interop.Word
         End Sub
 
         ''' <summary>Puts a field with its result in place of Range; Range then spans the field.</summary>
-        Public Function Add(Range As Range, Optional Type As Object = Nothing, Optional Text As Object = Nothing, Optional PreserveFormatting As Object = Nothing) As Field
+        Public Function Add(Range As Range, Optional Type As Object = Nothing) As Field
             Dim t = CType(CInt(If(Type, WdFieldType.wdFieldEmpty)), WdFieldType), st = Range.St
-            Dim f As New Field(st, (If(t = WdFieldType.wdFieldEmpty, "", t.ToString().Substring(7).ToUpperInvariant() & " ") & CStr(If(Text, ""))).Trim())
+            Dim f As New Field(st, If(t = WdFieldType.wdFieldEmpty, "", t.ToString().Substring(7).ToUpperInvariant()))
             Dim v = If(f.Eval(Range.Start), "Error! Not a valid field code.")
             Dim p = st.Edit(Range.Start, Range.End, v)
             st.SetVal(Enumerable.Range(p, v.Length), "Fld", f)
@@ -633,15 +580,9 @@ Namespace Microsoft.Office.Interop.Word
 
         ''' <summary>The result for a field at p, or Nothing for a code the stand-in does not work out.</summary>
         Friend Function Eval(p As Integer) As String
-            Dim w = _code.Split({" "c}, 2, StringSplitOptions.RemoveEmptyEntries), d = _st.Doc
+            Dim w = _code.Split({" "c}, 2, StringSplitOptions.RemoveEmptyEntries)
             Select Case If(w.Length = 0, "", w(0).ToUpperInvariant())
                 Case "PAGE" : Return CStr(_st.Page(p))
-                Case "NUMPAGES" : Return CStr(d.Body.Page(d.Body.Len))
-                Case "DATE" : Return Now.ToShortDateString()
-                Case "FILENAME" : Return d.Name
-                Case "DOCVARIABLE"
-                    Dim v = d.Variables.Find(If(w.Length > 1, w(1).Trim(" "c, """"c), ""))
-                    Return If(v Is Nothing OrElse v.Value = "", "Error! No document variable supplied.", v.Value)
             End Select
             Return Nothing
         End Function

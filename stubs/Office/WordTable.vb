@@ -35,7 +35,7 @@ Namespace Microsoft.Office.Interop.Word
         End Property
 
         ''' <summary>A table of empty cells in place of Range, starting a paragraph of its own.</summary>
-        Public Function Add(Range As Range, NumRows As Integer, NumColumns As Integer, Optional DefaultTableBehavior As Object = Nothing, Optional AutoFitBehavior As Object = Nothing) As Table
+        Public Function Add(Range As Range, NumRows As Integer, NumColumns As Integer) As Table
             Dim st = Range.St, s = st.Edit(Range.Start, Range.End, "")
             If s > 0 AndAlso Not Story.IsEnd(st.T(s - 1)) Then s = st.Edit(s, s, vbCr) + 1
             Dim t As New Table(st), txt = String.Concat(Enumerable.Repeat(New String(Story.CellMark, NumColumns) & Story.RowMark, NumRows))
@@ -148,11 +148,10 @@ Namespace Microsoft.Office.Interop.Word
             End Get
         End Property
 
-        ''' <summary>A row like its neighbour, at the end or before BeforeRow.</summary>
-        Public Function Add(Optional BeforeRow As Object = Nothing) As Row
-            Dim g = _t.Grid(), st = _t.St
-            Dim k = If(BeforeRow Is Nothing, g.Count, DirectCast(BeforeRow, Row).Index - 1)
-            Dim model = g(Math.Min(k, g.Count - 1)), at = If(k < g.Count, g(k)(0)(0), g.Last().Last()(1))
+        ''' <summary>A row like the last one, at the end.</summary>
+        Public Function Add() As Row
+            Dim g = _t.Grid(), st = _t.St, k = g.Count
+            Dim model = g(k - 1), at = g.Last().Last()(1)
             st.Edit(at, at, New String(Story.CellMark, model.Count - 1) & Story.RowMark, model.Select(Function(c) st.F(c(1) - 1)).ToList(), True)
             Return New Row(_t, k + 1)
         End Function
@@ -240,12 +239,6 @@ Namespace Microsoft.Office.Interop.Word
         Friend Sub New(l As List(Of Cell))
             _l = l
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _l.Count
-            End Get
-        End Property
 
         Default Public ReadOnly Property Item(Index As Integer) As Cell
             Get
