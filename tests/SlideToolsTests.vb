@@ -134,6 +134,16 @@ Public Class SlideToolsTests
     End Sub
 
     <Fact>
+    Public Sub SlideTitlesThatReadLikeMarkersStaySlideLines()
+        Dim p = Open("<slide><tag name='TopicsExist'>Yes</tag><tag name='Topic'>A</tag>" & Title("One") & "</slide><slide>" & Title(R.Doc_TopicName & " Two") & "</slide>")
+        Dim f = Markers()
+        Press(f.SaveChanges)
+        Assert.Equal("", Tags(p.Slides(2)))
+        Press(f.EraseTOCMarkers)
+        Assert.Equal({"." & R.cMsg_Slide & " 1: One", "." & R.cMsg_Slide & " 2: " & R.Doc_TopicName & " Two"}, Lines(f))
+    End Sub
+
+    <Fact>
     Public Sub TopicMarkersRefuseEditsOnTheWrongLineAndAskBeforeDroppingEdits()
         Open("<slide>" & Title("A") & "</slide><slide>" & Title("B") & "</slide>")
         Dim f = Markers()

@@ -47,19 +47,19 @@ Public Class frmTags
 
         Dim slideNotExtract As Boolean = False
 
-        'check is presentation has the tag (that means that topics have been instantiated)
-        oTag = Me.oPres.Slides(1).Tags(cTagTopicExists)
-
-        ' Slides is 1-based and this read sits outside the Try, so the presentation needs at least
-        ' one slide. Any non-empty value of this tag selects the tag-reading branch below.
-        If Me.oPres.Slides(1).Tags(cTagTopicExists) <> "" Then
-            slideNotExtract = True
-        End If
-
-        Dim slideNum As Integer
-        Dim tempCurrent As Integer = 0
-
         Try
+            'check is presentation has the tag (that means that topics have been instantiated)
+            oTag = Me.oPres.Slides(1).Tags(cTagTopicExists)
+
+            ' Slides is 1-based, so a presentation without slides ends in the Catch below. Any
+            ' non-empty value of this tag selects the tag-reading branch below.
+            If Me.oPres.Slides(1).Tags(cTagTopicExists) <> "" Then
+                slideNotExtract = True
+            End If
+
+            Dim slideNum As Integer
+            Dim tempCurrent As Integer = 0
+
             System.Windows.Forms.Cursor.Current = Windows.Forms.Cursors.WaitCursor
 
             If MsgText.Text = ResourceStrings.frmTags_InitialMsgText Then
@@ -287,6 +287,7 @@ Public Class frmTags
                 ListBox1.Items.Insert(idx, ResourceStrings.frmTags_AddTopic)
                 ListBox1.SetSelected(idx, True)
                 MsgText.Text = ResourceStrings.frmTags_ReplaceBothNames
+                IsChanged = True
                 Exit Sub
             Else
                 ListBox1.Items.Insert(idx, "." + ResourceStrings.frmTags_AddSubtopic)
@@ -310,7 +311,7 @@ Public Class frmTags
             MsgText.ForeColor = Color.Blue
             PrevItemText = ListBox1.Items(idx)
 
-            If PrevItemText.Contains(ResourceStrings.Doc_TopicName) Then
+            If PrevItemText.StartsWith(ResourceStrings.Doc_TopicName) Then
                 ListBox1.Items.RemoveAt(idx)
                 TopicName.Text = Nothing
             Else
@@ -338,6 +339,7 @@ Public Class frmTags
                 ListBox1.Items.Insert(idx, "." + ResourceStrings.frmTags_AddSubtopic)
                 ListBox1.SetSelected(idx, True)
                 MsgText.Text = ResourceStrings.frmTags_ReplaceSubtopicName
+                IsChanged = True
                 Exit Sub
             Else
                 ListBox1.Items.Insert(idx, "." + ResourceStrings.Doc_SubTopicName + " " + TopicName.Text)
@@ -359,7 +361,7 @@ Public Class frmTags
             MsgText.ForeColor = Color.Blue
             PrevItemText = ListBox1.Items(idx)
 
-            If PrevItemText.Contains(ResourceStrings.Doc_SubTopicName) Then
+            If PrevItemText.StartsWith("." + ResourceStrings.Doc_SubTopicName) Then
                 ListBox1.Items.RemoveAt(idx)
                 TopicName.Text = Nothing
             Else
@@ -421,7 +423,7 @@ Public Class frmTags
             MsgText.Text = Nothing
             MsgText.ForeColor = Color.Blue
             Dim idx As Integer = ListBox1.SelectedIndex
-            If idx < 1 Then 'Can't move the first line!
+            If idx < 0 Then 'No line selected
                 Beep()
                 MsgText.Text = ResourceStrings.frmTags_Invalid
                 MsgText.ForeColor = Color.Red
@@ -461,10 +463,10 @@ Public Class frmTags
                 Exit Sub
             End If
             PrevItemText = ListBox1.Items(idx)
-            If PrevItemText.Contains(ResourceStrings.Doc_TopicName) Then
+            If PrevItemText.StartsWith(ResourceStrings.Doc_TopicName) Then
                 ListBox1.Items(idx) = ResourceStrings.Doc_TopicName + " " + TopicName.Text
                 TopicName.Text = Nothing
-            ElseIf PrevItemText.Contains(ResourceStrings.Doc_SubTopicName) Then
+            ElseIf PrevItemText.StartsWith("." + ResourceStrings.Doc_SubTopicName) Then
                 ListBox1.Items(idx) = "." + ResourceStrings.Doc_SubTopicName + " " + TopicName.Text
                 TopicName.Text = Nothing
             End If
@@ -483,8 +485,8 @@ Public Class frmTags
         Try
 
             Dim idx As Integer = ListBox1.SelectedIndex
-            ' The first item and no selection are both rejected.
-            If idx < 1 Then
+            ' No selection is rejected.
+            If idx < 0 Then
                 Beep()
                 MsgText.Text = ResourceStrings.frmTags_Invalid
                 MsgText.ForeColor = Color.Red
@@ -550,12 +552,12 @@ Public Class frmTags
         For i = 0 To Me.ListBox1.Items.Count - 1
             PrevItemText = Me.ListBox1.Items(i)
 
-            If PrevItemText.Contains(ResourceStrings.Doc_TopicName) Then
+            If PrevItemText.StartsWith(ResourceStrings.Doc_TopicName) Then
                 PrevItemText = Trim(PrevItemText)
                 PrevItemText = Replace(PrevItemText, ResourceStrings.Doc_TopicName, "") 'take out the word tag
                 StoreTopName = Trim(PrevItemText)
 
-            ElseIf PrevItemText.Contains(ResourceStrings.Doc_SubTopicName) Then
+            ElseIf PrevItemText.StartsWith("." + ResourceStrings.Doc_SubTopicName) Then
 
                 PrevItemText = Trim(PrevItemText)
                 PrevItemText = Replace(PrevItemText, "." + ResourceStrings.Doc_SubTopicName, "") 'take out the word tag
@@ -618,7 +620,7 @@ Public Class frmTags
         ' changes here; slide tags change on the next save.
         For i = Me.ListBox1.Items.Count - 1 To 0 Step -1
             PrevItemText = Me.ListBox1.Items(i)
-            If PrevItemText.Contains(ResourceStrings.Doc_TopicName) Or PrevItemText.Contains(ResourceStrings.Doc_SubTopicName) Then Me.ListBox1.Items.RemoveAt(i)
+            If PrevItemText.StartsWith(ResourceStrings.Doc_TopicName) Or PrevItemText.StartsWith("." + ResourceStrings.Doc_SubTopicName) Then Me.ListBox1.Items.RemoveAt(i)
             If PrevItemText.Contains(ResourceStrings.Tags_DoNotExtract) Then
                 PrevItemText = LTrim(PrevItemText)
                 PrevItemText = Replace(PrevItemText, "." + ResourceStrings.Tags_DoNotExtract + " ", "")
