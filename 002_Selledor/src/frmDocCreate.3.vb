@@ -12,7 +12,7 @@ Partial Public Class frmDocCreate
    ''' placeholders and the controls' current states. Each value is also kept in _selectionItems at
    ''' a fixed index and listed as one line in ListBox1.
    ''' </summary>
-   Private Sub frmDocCreate_Load(sender As Object, e As EventArgs)
+   Private Sub frmDocCreate_Load(sender As Object, e As EventArgs) Handles MyBase.Load
       Try
          'load
          _flagA = True
@@ -233,8 +233,7 @@ Partial Public Class frmDocCreate
             Else
                'load title and subtitle
                For Each shape As PowerPoint.Shape In _presentation.Slides(1).Shapes
-                  ' If several title placeholders have text, the last one fills the textbox, and
-                  ' each adds its own line to ListBox1.
+                  ' If several title placeholders have text, the last one fills the textbox.
                   If shape.Type = Microsoft.Office.Core.MsoShapeType.msoPlaceholder Then
                      Select Case shape.PlaceholderFormat.Type
                         Case PpPlaceholderType.ppPlaceholderTitle, PpPlaceholderType.ppPlaceholderCenterTitle, PpPlaceholderType.ppPlaceholderVerticalTitle
@@ -253,7 +252,7 @@ Partial Public Class frmDocCreate
                                  ListBox1.Items.Add(ResourceStrings.Doc_CP_SubTitle & StringLookup.StringLookup.GetString(22244) & _selectionItems(1))
                               Else
                                  ' A subtitle placeholder without text still records the textbox's
-                                 ' current content, so the subtitle line is listed anyway.
+                                 ' current content.
                                  _selectionItems(1) = TextBox_Doc_Subtitle.Text
                                  ListBox1.Items.Add(ResourceStrings.Doc_CP_SubTitle & StringLookup.StringLookup.GetString(22244) & _selectionItems(1))
                               End If
@@ -262,6 +261,8 @@ Partial Public Class frmDocCreate
                   End If
                Next
             End If
+            ' Rows 0 and 1 are always the title and subtitle, so the fixed rows keep their slots.
+            ListBox1.Items.Clear() : ListBox1.Items.Add(ResourceStrings.Doc_CP_Title & StringLookup.StringLookup.GetString(22244) & _selectionItems(0)) : ListBox1.Items.Add(ResourceStrings.Doc_CP_SubTitle & StringLookup.StringLookup.GetString(22244) & _selectionItems(1))
             ' With no saved settings, the controls' current states supply the values from here on.
             If ChkBoxCoverPage.Checked = False Then
                _selectionItems(2) = ResourceStrings.cMsg_No
@@ -311,6 +312,7 @@ Partial Public Class frmDocCreate
             ' Label 0 goes with ListBox2 index 0, the same as LayoutDef 1 in the saved branch.
             _selectionItems(5) = _layoutLabels(0)
             ListBox2.SelectedIndex = 0
+            ListBox1.Items.Add(ResourceStrings.Doc_LayoutDefault & StringLookup.StringLookup.GetString(26944) & 1)
             _selectionItems(6) = ResourceStrings.cMsg_No
 
             ListBox1.Items.Add(ResourceStrings.Doc_Hide_Slide & StringLookup.StringLookup.GetString(22244) & _selectionItems(6))
@@ -352,6 +354,9 @@ Partial Public Class frmDocCreate
 
             _selectionItems(13) = ResourceStrings.cMsg_No
             ListBox1.Items.Add(ResourceStrings.Doc_PresenterTime & StringLookup.StringLookup.GetString(22244) & _selectionItems(13))
+
+            _selectionItems(14) = ResourceStrings.cMsg_No
+            ListBox1.Items.Add(ResourceStrings.Doc_ProducerOnly & StringLookup.StringLookup.GetString(22244) & _selectionItems(14))
          End If
 
          ' Repeated after the fill. When this tag does not match, it clears the checks restored

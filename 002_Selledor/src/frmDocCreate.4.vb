@@ -196,7 +196,7 @@ Partial Public Class frmDocCreate
             Button_Add_Selective.Enabled = False
             TextBox_Selective_Slides.Enabled = False
             TextBox_SelectiveLayout.Enabled = False
-            If IsNumeric(TextBox_DefaultLayout.Text) Then
+            If IsNumeric(TextBox_DefaultLayout.Text) AndAlso CDbl(TextBox_DefaultLayout.Text) >= 1 AndAlso CDbl(TextBox_DefaultLayout.Text) <= 18 Then
                 _intStateD = CInt(TextBox_DefaultLayout.Text)
                 _intStateD -= 1
                 ' Setting SelectedIndex raises UpdateLayoutPreview, which reads the index again.
@@ -217,7 +217,7 @@ Partial Public Class frmDocCreate
             Button_Add_Selective.Enabled = True
             TextBox_Selective_Slides.Enabled = True
             TextBox_SelectiveLayout.Enabled = True
-            If IsNumeric(TextBox_SelectiveLayout.Text) Then
+            If IsNumeric(TextBox_SelectiveLayout.Text) AndAlso CDbl(TextBox_SelectiveLayout.Text) >= 1 AndAlso CDbl(TextBox_SelectiveLayout.Text) <= 18 Then
                 _intStateD = CInt(TextBox_SelectiveLayout.Text)
                 _intStateD -= 1
                 ListBox2.SelectedIndex = _intStateD
@@ -315,7 +315,7 @@ Partial Public Class frmDocCreate
     Private Sub ApplyDefaultLayout(o As Object, s As EventArgs) Handles Button_Change_Default.Click
         MsgText.Text = Nothing
         MsgText.ForeColor = Color.Blue
-        TextBox_DefaultLayout.Text.Replace(StringLookup.StringLookup.GetString(28782), "")
+        TextBox_DefaultLayout.Text = TextBox_DefaultLayout.Text.Replace(StringLookup.StringLookup.GetString(28782), "")
         If TextBox_DefaultLayout.Text = Nothing Then
             Beep()
             MsgText.Text = ResourceStrings.Doc_LayoutMissing
@@ -355,7 +355,7 @@ Partial Public Class frmDocCreate
         MsgText.Text = Nothing
         MsgText.ForeColor = Color.Blue
 
-        TextBox_SelectiveLayout.Text.Replace(StringLookup.StringLookup.GetString(28782), "")
+        TextBox_SelectiveLayout.Text = TextBox_SelectiveLayout.Text.Replace(StringLookup.StringLookup.GetString(28782), "")
         If TextBox_SelectiveLayout.Text = Nothing Then
             Beep()
             MsgText.Text = ResourceStrings.Doc_LayoutMissing

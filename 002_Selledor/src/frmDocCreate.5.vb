@@ -27,6 +27,10 @@ Partial Public Class frmDocCreate
             Else
                 Me.MsgText.Text = Nothing
                 Me.MsgText.ForeColor = Color.Blue
+                ' Keeps the stored selective entries in line with the list.
+                For nShift As Integer = Me.ListBox1.SelectedIndex To _selectionItems.Length - 2
+                    _selectionItems(nShift) = _selectionItems(nShift + 1)
+                Next
                 Me.ListBox1.Items.Remove(Me.ListBox1.Items(Me.ListBox1.SelectedIndex))
                 Me.TextBox_SelectiveLayout.Text = ""
                 Me.MsgText.Text = ResourceStrings.cMsg_ActionSuccessful
@@ -237,6 +241,7 @@ Partial Public Class frmDocCreate
             ' These are reset before the checkboxes are read, so an unticked box does not leave a
             ' True from an earlier run.
             wrdDocs.ParticipantOnlyNotes = False
+            wrdDocs.ProducerOnlyNotes = False
             'Add presenter
             If Me.ChkBoxPresenter.Checked = True Then wrdDocs.PresenterOnlyNotes = True
             'Add participant
@@ -305,9 +310,9 @@ Partial Public Class frmDocCreate
                     _presentation.Slides(1).Tags.Add(REGSYS_SELECTIVE + _intStateA.ToString, _selectionItems(14 + _intStateA))
                     'Lets do the file rename
                     Dim selectives As String = _selectionItems(14 + _intStateA)
-                    ' Each selective entry is split at commas. The left part is the slide ranges
-                    ' before the first comma, and the right part is the text after the last comma.
-                    ' For "2-4,Intro" the left is "2-4" and the right is "Intro".
+                    ' Each selective entry is split at its last comma. The left part is the slide
+                    ' ranges before it, and the right part is the text after it.
+                    ' For "2-4,7,Intro" the left is "2-4,7" and the right is "Intro".
                     Dim StrLeft As String = Extract(selectives, True)
                     Dim StrRight As String = Extract(selectives, False)
                     ' Rewrites StrLeft in place through ByRef, so TagSlides gets the expanded
@@ -356,9 +361,9 @@ Partial Public Class frmDocCreate
         Dim str, str2 As String
         If fromLeft Then
             str2 = Replace(s, ResourceStrings.Doc_LayoutSelective, "", 1, -1, CompareMethod.Binary) 'remove layout selective text
-            ' With no comma, IndexOf gives -1 and Strings.Left raises an error for a negative
+            ' With no comma, LastIndexOf gives -1 and Strings.Left raises an error for a negative
             ' length. On Error Resume Next then leaves str2 as the whole label-stripped text.
-            str2 = Strings.Left(str2, str2.IndexOf(CHART_COMMA))
+            str2 = Strings.Left(str2, str2.LastIndexOf(CHART_COMMA))
             str = Trim(str2)
         Else
             ' Takes the length after the last comma: for "2-4,Intro", 9 - 3 - 1 = 5 gives "Intro".

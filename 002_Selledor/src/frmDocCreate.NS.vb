@@ -6,8 +6,8 @@ Partial Public Class frmDocCreate
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Tags each slide numbered in the semicolon-separated rng with rf under "docreference"; e.g.
-    ''' "2;5;0" on a three-slide deck tags only slide 2.
+    ''' Tags each slide numbered in the comma-separated rng with rf under "docreference"; e.g.
+    ''' "2,5,0" on a three-slide deck tags only slide 2.
     ''' </summary>
     Private Sub TagSlides(ByVal rng As String, ByRef rf As String)
 
@@ -15,7 +15,7 @@ Partial Public Class frmDocCreate
         Dim ItemArray As Array
 
         'Return one-dimensional Array containing strings
-        ItemArray = Split(rng, ";", -1, CompareMethod.Text)
+        ItemArray = Split(rng, ",", -1, CompareMethod.Text)
 
         Dim i As Integer
         Dim TheString As Integer = 1
