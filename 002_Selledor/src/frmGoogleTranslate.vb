@@ -76,7 +76,7 @@ ErrTrap:
                 Me.Show()
                 Exit Sub
             Else
-                objWordSource = WordApp.Documents.Open(.SelectedItems(0))
+                objWordSource = WordApp.Documents.Open(.SelectedItems(1))
                 TextBox_Source_Document.Text = objWordSource.Name
             End If
         End With
@@ -131,8 +131,8 @@ ErrTrap:
         Else
             ' Maps the chosen language name to its code in the [languages] section of
             ' Languages.ini, so every name in Languages.txt needs a key there.
-            IniFrom = WordApp.System(ThisAddin.LGPMasters & ThisAddin.LGPDefault & "Languages.ini", "languages", Me.ComboBox_From.Text)
-            IniTo = WordApp.System(ThisAddin.LGPMasters & ThisAddin.LGPDefault & "Languages.ini", "languages", Me.ComboBox_To.Text)
+            IniFrom = WordApp.System.PrivateProfileString(ThisAddin.LGPMasters & ThisAddin.LGPDefault & "Languages.ini", "languages", Me.ComboBox_From.Text)
+            IniTo = WordApp.System.PrivateProfileString(ThisAddin.LGPMasters & ThisAddin.LGPDefault & "Languages.ini", "languages", Me.ComboBox_To.Text)
             ' The source must be the active document, because the Save As dialog acts on the
             ' active document.
             WordApp.Activate()
@@ -209,7 +209,7 @@ ErrTrap:
                             If p.Text.StartsWith(IniTo) Then GoTo SkipTran
                             ' A failed request skips only this paragraph; the run goes on.
                             On Error GoTo SkipTran
-                            URL1 = "" & IniFrom & "%7c" & IniTo & "" & "&q=" & p.Text
+                            URL1 = "" & IniFrom & "%7c" & IniTo & "" & "&q=" & Uri.EscapeDataString(p.Text)
                             ie.Navigate(URL1)
                             ' Waits for ReadyState 4 (complete) before reading the page.
                             Do Until ie.ReadyState = 4
@@ -249,6 +249,8 @@ ErrTrap:
                     End Select
 SkipTran:
                     Err.Clear()
+                    ' Ends the handling of a failed request, so the next request is trapped again.
+                    On Error GoTo -1
                 Next i
             Next R
 

@@ -124,8 +124,21 @@ Namespace Microsoft.Office.Interop.Word
             End Get
         End Property
 
-        ''' <summary>Word's System.PrivateProfileString: a value from an INI file, "" when absent.</summary>
-        Public ReadOnly Property System(FileName As String, Section As String, Key As String) As String
+        ''' <summary>Word's System object.</summary>
+        Public ReadOnly Property System As New WordSystem
+
+        ''' <summary>The proofing languages: one for each specific culture the machine knows.</summary>
+        Public ReadOnly Property Languages As IEnumerable(Of Language)
+            Get
+                Return CultureInfo.GetCultures(CultureTypes.SpecificCultures).Where(Function(c) c.LCID <> 4096).GroupBy(Function(c) c.LCID).Select(Function(g) New Language(g.First()))
+            End Get
+        End Property
+    End Class
+
+    ''' <summary>Word's System object (Word.System).</summary>
+    Public Class WordSystem
+        ''' <summary>PrivateProfileString: a value from an INI file, "" when absent.</summary>
+        Public ReadOnly Property PrivateProfileString(FileName As String, Section As String, Key As String) As String
             Get
                 Dim inside = False
                 For Each l In IO.File.ReadAllLines(FileName).Select(Function(x) x.Trim())
@@ -136,13 +149,6 @@ Namespace Microsoft.Office.Interop.Word
                     End If
                 Next
                 Return ""
-            End Get
-        End Property
-
-        ''' <summary>The proofing languages: one for each specific culture the machine knows.</summary>
-        Public ReadOnly Property Languages As IEnumerable(Of Language)
-            Get
-                Return CultureInfo.GetCultures(CultureTypes.SpecificCultures).Where(Function(c) c.LCID <> 4096).GroupBy(Function(c) c.LCID).Select(Function(g) New Language(g.First()))
             End Get
         End Property
     End Class
