@@ -262,7 +262,9 @@ Partial Public Class frmDocCreate
                Next
             End If
             ' Rows 0 and 1 are always the title and subtitle, so the fixed rows keep their slots.
-            ListBox1.Items.Clear() : ListBox1.Items.Add(ResourceStrings.Doc_CP_Title & StringLookup.StringLookup.GetString(22244) & _selectionItems(0)) : ListBox1.Items.Add(ResourceStrings.Doc_CP_SubTitle & StringLookup.StringLookup.GetString(22244) & _selectionItems(1))
+            ListBox1.Items.Clear()
+            ListBox1.Items.Add(ResourceStrings.Doc_CP_Title & StringLookup.StringLookup.GetString(22244) & _selectionItems(0))
+            ListBox1.Items.Add(ResourceStrings.Doc_CP_SubTitle & StringLookup.StringLookup.GetString(22244) & _selectionItems(1))
             ' With no saved settings, the controls' current states supply the values from here on.
             If ChkBoxCoverPage.Checked = False Then
                _selectionItems(2) = ResourceStrings.cMsg_No
