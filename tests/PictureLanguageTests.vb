@@ -111,12 +111,17 @@ Public Class PictureLanguageTests
         FullDeck()
         Dim french = New Microsoft.Office.Interop.Word.Application().Languages.First(Function(l) l.ID = 1036).NameLocal
         Dim msg = ""
+        Dim word As Microsoft.Office.Interop.Word.Application = Nothing
         Run(Of frmSlideLanguage)(AddressOf AddIn.zAPPsChangeLanguage, Sub(f)
+                                                                          word = GetType(frmSlideLanguage).GetField("WordApplication", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)
+                                                                          word.Documents.Add()
                                                                           f.List_Languages.SelectedItem = french
                                                                           f.OK_Button.PerformClick()
                                                                           msg = f.MsgText.Text
                                                                       End Sub)
         Assert.Equal(RS.cMsg_ActionSuccessful, msg)
+        ' The hidden Word that the dialog started is quit when the dialog is closed from its title bar.
+        Assert.Empty(word.Documents)
         Assert.Equal(1036, CInt(Pres.DefaultLanguageID))
         Dim s1 = Pres.Slides(1).Shapes
         Assert.Equal(1036, CInt(s1(1).TextFrame.TextRange.LanguageID))
@@ -300,6 +305,8 @@ Public Class PictureLanguageTests
                                                               linkMsg = f.MsgText.Text
                                                           End Sub)
         Assert.Equal(RS.frmLinkLblText5, linkMsg)
+        ' The picture whose replacement could not be added is kept.
+        Assert.Single(Pres.Slides(1).Shapes.Cast(Of PP.Shape)().Where(Function(s) s.Type = MsoShapeType.msoLinkedPicture))
         ' Insert with no folder, or a folder without pictures.
         For Each folder In {"", Win & "\Missing"}
             Dim insertMsg = ""

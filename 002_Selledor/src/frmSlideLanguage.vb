@@ -106,11 +106,15 @@ Public Class frmSlideLanguage
 
 
     Private Sub Cancel_Button_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
-        ' Quits Word only if this dialog started it. An instance that was already running stays
-        ' open.
-        If CreatedApp Then WordApplication.Quit()
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
         Me.Close()
+    End Sub
+
+
+    Private Sub frmSlideLanguage_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        ' Quits Word only if this dialog started it, whether closed by its button or its title
+        ' bar. An instance that was already running stays open.
+        If CreatedApp Then WordApplication.Quit()
     End Sub
 
 

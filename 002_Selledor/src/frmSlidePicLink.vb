@@ -177,12 +177,12 @@ Public Class frmSlidePicLink
             shp.LinkFormat.Update()
 
             If CheckBox2.Checked = True Then
-                ' Position is read before Delete, since the old shape can't be used afterwards.
-                ' Width and height of -1 give the picture its own size, not the previous one.
+                ' The old picture is deleted only once its replacement has been added, so a failed
+                ' add keeps it. Width and height of -1 give the picture its own size, not the
+                ' previous one.
                 Larry = shp.Left
                 Moe = shp.Top
-
-                shp.Delete()
+                Dim oldShp As PowerPoint.Shape = shp
 
                 If EmbedButton.Checked = True Then
                     ' Embed: not linked, saved with the document.
@@ -196,6 +196,7 @@ Public Class frmSlidePicLink
                     shp = sld.Shapes.AddPicture(newFlNm, MsoTriState.msoTrue, MsoTriState.msoFalse, Larry, Moe, -1, -1)
                     shp.AlternativeText = ShortFileName
                 End If
+                If shp IsNot oldShp Then oldShp.Delete()
             End If
 
         Catch ex As Exception
