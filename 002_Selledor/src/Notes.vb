@@ -294,12 +294,13 @@ Module Notes
     End Function
 
     ''' <summary>
-    ''' A value of zero deletes the tag, which later reads as 0 minutes. Errors are suppressed and
-    ''' the function always returns True.
+    ''' A value of zero or an empty one deletes the tag, which later reads as 0 minutes. With no
+    ''' slide selected, or a value that is not a number, nothing changes and it returns False.
     ''' </summary>
     Public Function TagSlideTime(ByRef Timevalue As String) As Boolean
         On Error Resume Next
         sld = ppt.Slides(pApp.ActiveWindow.Selection.SlideRange.SlideIndex)
+        If Err.Number <> 0 OrElse (Timevalue <> "" AndAlso Not IsNumeric(Timevalue)) Then Return False
         If CDbl(Timevalue) = 0 Then
             If sld.Tags("Pririno_SlideTime") <> "" Then
                 sld.Tags.Delete("Pririno_SlideTime")

@@ -4,10 +4,13 @@ Namespace Global.SlideNotes
 Module SlideNotesTools
     Private pptApp As PowerPoint.Application = AddInHost.AddInHost.ThisAddin.Application
     ''' <summary>
-    ''' Read once, when the module is first used, so every later call works on this presentation
-    ''' even if another one becomes active.
+    ''' Read at each use, so every call works on the presentation that is active when it runs.
     ''' </summary>
-    Private presentation As PowerPoint.Presentation = pptApp.ActivePresentation
+    Private ReadOnly Property presentation As PowerPoint.Presentation
+        Get
+            Return pptApp.ActivePresentation
+        End Get
+    End Property
     Private currentSlide As PowerPoint.Slide
 
 
@@ -182,7 +185,7 @@ Module SlideNotesTools
                 ElseIf paragraphText.StartsWith(Resources.ResourceStrings.Notes_Time) Then
                     ' Validation rewrites any time paragraph to match the slide's tag, so the
                     ' notes themselves change during a run.
-                    paragraphText = Resources.ResourceStrings.Notes_Time & StringLookup.StringLookup.GetString(22244) & CStr(slideMinutes) & StringLookup.StringLookup.GetString(22244) & Resources.ResourceStrings.Notes_Minutes
+                    paragraphText = Resources.ResourceStrings.Notes_Time & StringLookup.StringLookup.GetString(22244) & CStr(slideMinutes) & StringLookup.StringLookup.GetString(22244) & Resources.ResourceStrings.Notes_Minutes & If(paragraphText.EndsWith(vbCr), vbCr, "")
                     notesRange.Paragraphs(paragraphNo, -1).Text = paragraphText
                 End If
             Next
@@ -311,12 +314,13 @@ Module SlideNotesTools
 
     'Set Slide Time as a Tag. Used Tag as InMaster Placeholder will not select as independent shape using context menu to delete or move in Master.
     Public Function SetSlideTimeTag(ByRef minutes As String) As Boolean
-        ' Errors are ignored, so this always returns True, even when no slide is selected or
-        ' minutes cannot be converted.
+        ' With no slide selected, or minutes that are not a number, nothing changes and this
+        ' returns False.
         On Error Resume Next
         currentSlide = presentation.Slides(pptApp.ActiveWindow.Selection.SlideRange.SlideIndex)
-        ' A value of zero deletes the tag instead of storing 0. Any other value is stored as
-        ' given, and ValidateSlideNotes later reads a non-numeric value as 0.
+        If Err.Number <> 0 OrElse (minutes <> "" AndAlso Not IsNumeric(minutes)) Then Return False
+        ' A value of zero, or an empty one, deletes the tag instead of storing 0. Any other value
+        ' is stored as given.
         If CDbl(minutes) = 0 Then
             If currentSlide.Tags(StringLookup.StringLookup.GetString(37878)) <> "" Then currentSlide.Tags.Delete(StringLookup.StringLookup.GetString(37878))
         Else 'Edit/Add
