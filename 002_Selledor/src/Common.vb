@@ -67,15 +67,19 @@ Module Common
     Public Sub UpdateAllFields(ByVal wApp As Microsoft.Office.Interop.Word.Application)
         Dim doc As Microsoft.Office.Interop.Word.Document = wApp.ActiveDocument
         TrkChgOff(doc)
-        doc.Fields.Update()
+        Try
+            doc.Fields.Update()
 
-        ' The leader is set after each Update so it applies to the rebuilt table.
-        For Each toc As Microsoft.Office.Interop.Word.TableOfContents In doc.TablesOfContents
-            toc.Update()
-            toc.TabLeader = Microsoft.Office.Interop.Word.WdTabLeader.wdTabLeaderSpaces
-        Next
-        ' Tracking is restored only after every update has run, so none of them is tracked.
-        TrkChgReset(doc)
+            ' The leader is set after each Update so it applies to the rebuilt table.
+            For Each toc As Microsoft.Office.Interop.Word.TableOfContents In doc.TablesOfContents
+                toc.Update()
+                toc.TabLeader = Microsoft.Office.Interop.Word.WdTabLeader.wdTabLeaderSpaces
+            Next
+        Finally
+            ' Tracking is restored only after every update has run, so none of them is tracked,
+            ' and also when an update fails.
+            TrkChgReset(doc)
+        End Try
         wApp.ScreenRefresh()
     End Sub
     ''' <summary>

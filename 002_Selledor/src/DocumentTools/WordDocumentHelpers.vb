@@ -55,21 +55,22 @@ Module WordDocumentHelpers
         'code to help prevent Word from Nagging
         Dim doc As Word.Document = o.ActiveDocument
         ' Tracking is paused so the field and table-of-contents refreshes below are not recorded
-        ' as tracked changes. There is no error handler here, so an exception from the updates
-        ' skips RestoreTrackRevisions. Tracking then stays off and TrackRevisionsWasOn stays True
-        ' until the next Restore.
+        ' as tracked changes. It is restored even when an update fails; the error still reaches
+        ' the caller.
         DisableTrackRevisions(doc)
 
-        doc.Fields.Update()
-        'Update Tables of Contents without tab leaders
-        For Each myTOC As TableOfContents In doc.TablesOfContents
-            myTOC.Update()
-            ' The leader is set after each Update, so every run reapplies spaces to every table of
-            ' contents.
-            myTOC.TabLeader = WdTabLeader.wdTabLeaderSpaces
-        Next
-
-        RestoreTrackRevisions(doc)
+        Try
+            doc.Fields.Update()
+            'Update Tables of Contents without tab leaders
+            For Each myTOC As TableOfContents In doc.TablesOfContents
+                myTOC.Update()
+                ' The leader is set after each Update, so every run reapplies spaces to every table of
+                ' contents.
+                myTOC.TabLeader = WdTabLeader.wdTabLeaderSpaces
+            Next
+        Finally
+            RestoreTrackRevisions(doc)
+        End Try
 
         ' The redraw comes after tracking is restored, so the screen shows the final state.
         o.ScreenRefresh()
