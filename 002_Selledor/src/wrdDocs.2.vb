@@ -649,7 +649,7 @@ Partial Module wrdDocs
                 cel = wApp.Selection.Cells(1)
                 cel.Select()
             End If
-            wApp.Selection.Range.InlineShapes(1).Range.Font.Hidden = True
+            wApp.Selection.Font.Hidden = True
         End If
 
     End Sub

@@ -668,8 +668,7 @@ Module OfficeDocumentHelper
             If CBool(_wordApp.Selection.Information(WdInformation.wdWithInTable)) Then
                 _wordApp.Selection.Cells(1).Select()
             End If
-            ' Hides only the first inline shape in the selection and fails if there is none.
-            _wordApp.Selection.Range.InlineShapes(1).Range.Font.Hidden = True
+            _wordApp.Selection.Font.Hidden = True
         End If
 
     End Sub
