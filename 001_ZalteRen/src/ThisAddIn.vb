@@ -113,16 +113,18 @@ Partial Public NotInheritable Class ThisAddIn
             For ctr = 0 To subKeys.Count - 1
                 If Not String.IsNullOrEmpty(subKeys(ctr)) Then
                     Me.ProductName = subKeys(ctr)
-                    Me.ProductNumber = addinsub.OpenSubKey(Me.ProductName).GetValue("Major Version")
+                    Dim productKey As Microsoft.Win32.RegistryKey = addinsub.OpenSubKey(Me.ProductName)
+                    Me.ProductNumber = productKey.GetValue("Major Version")
                     Me.ProductMajor = Me.ProductNumber.ToString & ".0"
-                    Me.ProductMinor = addinsub.OpenSubKey(Me.ProductName).GetValue("Minor Version")
+                    Me.ProductMinor = productKey.GetValue("Minor Version")
                     ' For Major Version 5, ProductMajor is "5.0" and ProductPriorMajor is "4.0". A
                     ' missing major gives "0.0" and "-1.0".
                     Me.ProductPriorMajor = (Me.ProductNumber - 1).ToString & ".0"
-                    Me.ProductAddin = addinsub.OpenSubKey(Me.ProductName).GetValue("ProductAddin")
-                    Me.LoadBehavior = addinsub.OpenSubKey(Me.ProductName).GetValue("LoadBehavior")
-                    Me.LoadMasters = addinsub.OpenSubKey(Me.ProductName).GetValue("ProductMasters")
-                    Me.ProductIcon = addinsub.OpenSubKey(Me.ProductName).GetValue("ProductIcon")
+                    Me.ProductAddin = productKey.GetValue("ProductAddin")
+                    Me.LoadBehavior = productKey.GetValue("LoadBehavior")
+                    Me.LoadMasters = productKey.GetValue("ProductMasters")
+                    Me.ProductIcon = productKey.GetValue("ProductIcon")
+                    productKey.Close()
 
                     Me.HKEY_CU_Prod = Me.HKEY_CU & "\" & Me.ProductName
                     ' Per-product settings live under the major version. A new major therefore
@@ -163,6 +165,7 @@ Partial Public NotInheritable Class ThisAddIn
                     End If
                 End If
             Next
+            addinsub.Close()
         End If
     End Sub
 
