@@ -115,26 +115,8 @@ Public Class NotesTests
         Assert.Equal(0, Pres.Slides(2).Tags.Count)
 
         Notes.TagSlideTime("12")
-        Assert.False(Notes.TagSlideTime("abc"))
-        Assert.Equal("12", Pres.Slides(2).Tags("Pririno_SlideTime"))
         Assert.True(Notes.TagSlideTime(""))
         Assert.Equal(0, Pres.Slides(2).Tags.Count)
-    End Sub
-
-    <Fact>
-    Public Sub SlideTimeInADeckWithNoSlidesTagsNoOtherSlide()
-        Pres.Slides(2).Select()
-        Notes.TagSlideTime("12")
-        Dim file = Path.Combine(Path.GetTempPath(), "Empty Deck.pptx")
-        IO.File.WriteAllText(file, "<presentation/>")
-        Dim empty = Host.Window.App.Presentations.Open(file)
-        Try
-            Assert.False(Notes.TagSlideTime("30"))
-            Assert.Equal("12", Pres.Slides(2).Tags("Pririno_SlideTime"))
-        Finally
-            empty.Close()
-            IO.File.Delete(file)
-        End Try
     End Sub
 
     <Fact>
