@@ -115,9 +115,12 @@ Public Class DocumentTests
         Assert.Empty(Host.Window.PaneArea.Controls)
     End Sub
 
+    ''' <summary>Slide 1 without a title: the rows keep their slots. Entries that are no slide number
+    ''' or range tag no slide.</summary>
     <Fact>
     Public Sub PaneChecksGiveTheirMessagesAndSelectiveEntryWithoutRangeTagsItsSlide()
         Deck()
+        Pres.Slides(1).Shapes(1).Delete()
         Dim p = Pane()
         p.Button_Change_Default.PerformClick()
         Assert.Equal(Resources.ResourceStrings.Doc_LayoutMissing, p.MsgText.Text)
@@ -130,12 +133,17 @@ Public Class DocumentTests
         Assert.Equal(Resources.ResourceStrings.Doc_CannotDelete, p.MsgText.Text)
         p.TextBox_Selective_Slides.Text = "5"
         p.Button_Add_Selective.PerformClick()
+        For Each entry In {(2, "3;4"), (7, "2-3,1-end")}
+            p.ListView1.Items(entry.Item1).Selected = True
+            p.TextBox_Selective_Slides.Text = entry.Item2
+            p.Button_Add_Selective.PerformClick()
+        Next
         ThisAddin.pfTemplates = Work
 
         Continue_(p)
 
         Assert.StartsWith("Documentation Style|" & Resources.ResourceStrings.cMsg_ActionFailed & "|", Dialogs.Seen.Single())
-        Assert.Equal({"Blank", "Blank", "Blank", "Blank", "Picture"}, Pres.Slides.Select(Function(s) s.Tags("Layout-Default")))
+        Assert.Equal({"Blank", "Section Header", "Section Header", "Blank", "Picture"}, Pres.Slides.Select(Function(s) s.Tags("Layout-Default")))
 
         ' A pane left by a presentation closed while another was active is removed when the next opens.
         p = Pane()

@@ -1214,8 +1214,8 @@ Public Class DocLayoutPane
         Dim LoArUb As Integer
         Dim OutputText As String
 
-        ' Example: "1-3, 5" becomes "1-3,5", then "1,2,3,5". A range whose start exceeds its end
-        ' adds nothing, and an empty input ends as an empty string.
+        ' Example: "1-3, 5" becomes "1-3,5", then "1,2,3,5". A range whose start exceeds its end,
+        ' or that holds no numbers, adds nothing, and an empty input ends as an empty string.
         text = Trim(text)
         text = Replace(text, " ", "")
 
@@ -1231,6 +1231,8 @@ Public Class DocLayoutPane
                 MyArrC = Split(anarray, "-", , vbTextCompare)
                 i = MyArrC(0)
                 lastvalue = MyArrC(1)
+                ' A start or end that is no number would keep the value of an earlier item.
+                If Not (IsNumeric(MyArrC(0)) AndAlso IsNumeric(MyArrC(1))) Then i = 1 : lastvalue = 0
 
                 While i <= lastvalue
                     OutputText = OutputText & i.ToString & ","
@@ -1261,7 +1263,7 @@ Public Class DocLayoutPane
 
     ''' <summary>
     ''' Tags each listed slide with layout under Layout-Default. The range check skips 0 and numbers
-    ''' above the slide count, and other failing items are passed over by On Error Resume Next.
+    ''' above the slide count. An item that is no number stays 0 under On Error Resume Next.
     ''' </summary>
     Private Sub performLayoutSelective(ByVal x As String, ByRef layout As String)
 
@@ -1279,6 +1281,7 @@ Public Class DocLayoutPane
 
         While value <> LoArUb
 
+            slidecountreal = 0
             slidecountreal = myArr(value)
 
             If Not (slidecountreal = 0) Then  ' slide 0 is not permitted in PPT
