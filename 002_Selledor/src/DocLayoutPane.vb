@@ -53,12 +53,12 @@ Public Class DocLayoutPane
         Dim value As Integer
 
         Try
-            value = 0
+            value = -1
             position = Nothing
             position = ListView1.SelectedItems
 
             ' MultiSelect is False, so at most one item is selected. With none selected, value
-            ' stays 0.
+            ' stays -1.
             For Each i As ListViewItem In position
                 value = i.Index
             Next
@@ -487,8 +487,6 @@ Public Class DocLayoutPane
             ' do not rewrite sDocAspects or list rows while loading.
             isLoading = False
             ListView1.SelectedItems.Clear()
-            ' Clearing the selection raises SelectedIndexChanged with no selected item, which sets
-            ' nChange to 0. The reset to -1 therefore has to come after the Clear.
             nChange = -1
 
         Catch ex As Exception
@@ -623,7 +621,6 @@ Public Class DocLayoutPane
         End If
 
         ListView1.SelectedItems.Clear()
-        ' Also reset after the Clear, for the same reason as in Load.
         nChange = -1
 
     End Sub
@@ -758,8 +755,6 @@ Public Class DocLayoutPane
         MsgText.Text = ResourceStrings.cMsg_ActionSuccessful
         MsgText.ForeColor = Color.Blue
         ListView1.SelectedItems.Clear()
-        ' Same order as in Load. The Clear above sets nChange to 0 through SelectedIndexChanged,
-        ' and only this reset makes the next click report a missing layout.
         nChange = -1
 
     End Sub
@@ -801,8 +796,6 @@ Public Class DocLayoutPane
         TextBox_Selective_Slides.Text = Nothing
         TextBox_Selective_Slides.Focus()
         nSlide = nSlide + 1
-        ' Must stay after the selection Clear above. Otherwise nChange is left at 0 and the next
-        ' Add would use sSLD_Layouts(0) without asking.
         nChange = -1
 
     End Sub
