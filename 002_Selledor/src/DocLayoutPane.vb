@@ -53,12 +53,12 @@ Public Class DocLayoutPane
         Dim value As Integer
 
         Try
-            value = 0
+            value = -1
             position = Nothing
             position = ListView1.SelectedItems
 
             ' MultiSelect is False, so at most one item is selected. With none selected, value
-            ' stays 0.
+            ' stays -1.
             For Each i As ListViewItem In position
                 value = i.Index
             Next
@@ -487,8 +487,6 @@ Public Class DocLayoutPane
             ' do not rewrite sDocAspects or list rows while loading.
             isLoading = False
             ListView1.SelectedItems.Clear()
-            ' Clearing the selection raises SelectedIndexChanged with no selected item, which sets
-            ' nChange to 0. The reset to -1 therefore has to come after the Clear.
             nChange = -1
 
         Catch ex As Exception
@@ -623,7 +621,6 @@ Public Class DocLayoutPane
         End If
 
         ListView1.SelectedItems.Clear()
-        ' Also reset after the Clear, for the same reason as in Load.
         nChange = -1
 
     End Sub
@@ -758,8 +755,6 @@ Public Class DocLayoutPane
         MsgText.Text = ResourceStrings.cMsg_ActionSuccessful
         MsgText.ForeColor = Color.Blue
         ListView1.SelectedItems.Clear()
-        ' Same order as in Load. The Clear above sets nChange to 0 through SelectedIndexChanged,
-        ' and only this reset makes the next click report a missing layout.
         nChange = -1
 
     End Sub
@@ -801,8 +796,6 @@ Public Class DocLayoutPane
         TextBox_Selective_Slides.Text = Nothing
         TextBox_Selective_Slides.Focus()
         nSlide = nSlide + 1
-        ' Must stay after the selection Clear above. Otherwise nChange is left at 0 and the next
-        ' Add would use sSLD_Layouts(0) without asking.
         nChange = -1
 
     End Sub
@@ -1214,8 +1207,8 @@ Public Class DocLayoutPane
         Dim LoArUb As Integer
         Dim OutputText As String
 
-        ' Example: "1-3, 5" becomes "1-3,5", then "1,2,3,5". A range whose start exceeds its end
-        ' adds nothing, and an empty input ends as an empty string.
+        ' Example: "1-3, 5" becomes "1-3,5", then "1,2,3,5". A range whose start exceeds its end,
+        ' or that holds no numbers, adds nothing, and an empty input ends as an empty string.
         text = Trim(text)
         text = Replace(text, " ", "")
 
@@ -1231,6 +1224,8 @@ Public Class DocLayoutPane
                 MyArrC = Split(anarray, "-", , vbTextCompare)
                 i = MyArrC(0)
                 lastvalue = MyArrC(1)
+                ' A start or end that is no number would keep the value of an earlier item.
+                If Not (IsNumeric(MyArrC(0)) AndAlso IsNumeric(MyArrC(1))) Then i = 1 : lastvalue = 0
 
                 While i <= lastvalue
                     OutputText = OutputText & i.ToString & ","
@@ -1261,7 +1256,7 @@ Public Class DocLayoutPane
 
     ''' <summary>
     ''' Tags each listed slide with layout under Layout-Default. The range check skips 0 and numbers
-    ''' above the slide count, and other failing items are passed over by On Error Resume Next.
+    ''' above the slide count. An item that is no number stays 0 under On Error Resume Next.
     ''' </summary>
     Private Sub performLayoutSelective(ByVal x As String, ByRef layout As String)
 
@@ -1279,6 +1274,7 @@ Public Class DocLayoutPane
 
         While value <> LoArUb
 
+            slidecountreal = 0
             slidecountreal = myArr(value)
 
             If Not (slidecountreal = 0) Then  ' slide 0 is not permitted in PPT
