@@ -266,6 +266,27 @@ Public Class SlideToolsTests
     End Sub
 
     <Fact>
+    Public Sub AccessibilityReviewPassesOtherShapesAndApplyAfterAnEmptyBackChangesNothing()
+        Dim p = Open("<slide>" & Title("A") & "<shape type='9' name='Line'/><shape type='1' name='Box' title='one'/><shape type='3' name='Chart'/><shape type='1' name='Box2' title='two'/></slide>" &
+             "<slide>" & Title("B") & "<shape type='1' name='Box3' title='three'/></slide>")
+        Dim seen As New List(Of String)
+        Accessibility(Sub(f)
+                          f.ObjListBox1.SelectedIndex = 1
+                          f.ReviewAndEdit.Checked = True
+                          f.Begin.PerformClick()
+                          f.Button_Next.PerformClick()
+                          seen.Add(f.TextBox_Title.Text)
+                          f.Button_Next.PerformClick()
+                          f.Button_Back.PerformClick()
+                          seen.Add(f.TextBox_Title.Text)
+                          f.Button_Back.PerformClick()
+                          f.Button_Apply.PerformClick()
+                      End Sub)
+        Assert.Equal({"two", "one"}, seen)
+        Assert.Equal("one", Shape(p, 1, "Box").Title)
+    End Sub
+
+    <Fact>
     Public Sub AccessibilityWithNoSlideSelectedSaysSoAndChangesNothing()
         Dim p = Host.Window.App.Presentations.Add()
         p.Slides.AddSlide(1)

@@ -593,13 +593,11 @@ Public Class frmAccessibility
 
                         TextBox_Title.Text = oTempShape.Title
                         TextBox_Description.Text = oTempShape.AlternativeText
+                        Button_Next.Focus()
+                        Button_Next.Select()
+                        Exit Sub
                     End If
-                    ' A shape of a listed type ends the scan here even when its type is unchecked.
-                    ' It is then neither selected nor shown, and the text boxes keep their
-                    ' previous values until Next is pressed again.
-                    Button_Next.Focus()
-                    Button_Next.Select()
-                    Exit Sub
+                    ' A shape whose type is unchecked is passed over, and the scan goes on.
                 Case MsoShapeType.msoLinkedPicture, MsoShapeType.msoPicture
                     If ObjListBox1.GetItemChecked(2) Then
                         oTempShape.Select(MsoTriState.msoTrue)
@@ -607,10 +605,10 @@ Public Class frmAccessibility
 
                         TextBox_Title.Text = oTempShape.Title
                         TextBox_Description.Text = oTempShape.AlternativeText
+                        Button_Next.Focus()
+                        Button_Next.Select()
+                        Exit Sub
                     End If
-                    Button_Next.Focus()
-                    Button_Next.Select()
-                    Exit Sub
                 Case MsoShapeType.msoAutoShape
                     If ObjListBox1.GetItemChecked(3) Then
                         oTempShape.Select(MsoTriState.msoTrue)
@@ -618,10 +616,10 @@ Public Class frmAccessibility
 
                         TextBox_Title.Text = oTempShape.Title
                         TextBox_Description.Text = oTempShape.AlternativeText
+                        Button_Next.Focus()
+                        Button_Next.Select()
+                        Exit Sub
                     End If
-                    Button_Next.Focus()
-                    Button_Next.Select()
-                    Exit Sub
                 Case MsoShapeType.msoGroup
                     If ObjListBox1.GetItemChecked(4) Then
                         oTempShape.Select(MsoTriState.msoTrue)
@@ -629,40 +627,40 @@ Public Class frmAccessibility
 
                         TextBox_Title.Text = oTempShape.Title
                         TextBox_Description.Text = oTempShape.AlternativeText
+                        Button_Next.Focus()
+                        Button_Next.Select()
+                        Exit Sub
                     End If
-                    Button_Next.Focus()
-                    Button_Next.Select()
-                    Exit Sub
-                Case MsoShapeType.msoSmartArt
+                Case MsoShapeType.msoSmartArt, MsoShapeType.msoDiagram
                     If ObjListBox1.GetItemChecked(5) Then
                         oTempShape.Select(MsoTriState.msoTrue)
                         oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                         TextBox_Title.Text = oTempShape.Title
                         TextBox_Description.Text = oTempShape.AlternativeText
+                        Button_Next.Focus()
+                        Button_Next.Select()
+                        Exit Sub
                     End If
-                    Button_Next.Focus()
-                    Button_Next.Select()
-                    Exit Sub
                 Case MsoShapeType.msoTable
                     If ObjListBox1.GetItemChecked(6) Then
                         oTempShape.Select(MsoTriState.msoTrue)
                         oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                         TextBox_Title.Text = oTempShape.Title
                         TextBox_Description.Text = oTempShape.AlternativeText
+                        Button_Next.Focus()
+                        Button_Next.Select()
+                        Exit Sub
                     End If
-                    Button_Next.Focus()
-                    Button_Next.Select()
-                    Exit Sub
                 Case MsoShapeType.msoTextBox
                     If ObjListBox1.GetItemChecked(7) Then
                         oTempShape.Select(MsoTriState.msoTrue)
                         oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                         TextBox_Title.Text = oTempShape.Title
                         TextBox_Description.Text = oTempShape.AlternativeText
+                        Button_Next.Focus()
+                        Button_Next.Select()
+                        Exit Sub
                     End If
-                    Button_Next.Focus()
-                    Button_Next.Select()
-                    Exit Sub
                 Case MsoShapeType.msoMedia
                     If ObjListBox1.GetItemChecked(8) Then
                         oTempShape.Select(MsoTriState.msoTrue)
@@ -670,10 +668,10 @@ Public Class frmAccessibility
 
                         TextBox_Title.Text = oTempShape.Title
                         TextBox_Description.Text = oTempShape.AlternativeText
+                        Button_Next.Focus()
+                        Button_Next.Select()
+                        Exit Sub
                     End If
-                    Button_Next.Focus()
-                    Button_Next.Select()
-                    Exit Sub
                 Case MsoShapeType.msoPlaceholder
                     ' A placeholder whose contained type is not listed falls through to the index
                     ' step below, so the scan goes on within the same click.
@@ -684,50 +682,50 @@ Public Class frmAccessibility
                                 oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                                 TextBox_Title.Text = oTempShape.Title
                                 TextBox_Description.Text = oTempShape.AlternativeText
+                                Button_Next.Focus()
+                                Button_Next.Select()
+                                Exit Sub
                             End If
-                            Button_Next.Focus()
-                            Button_Next.Select()
-                            Exit Sub
                         Case MsoShapeType.msoPicture, MsoShapeType.msoLinkedPicture
                             If ObjListBox1.GetItemChecked(2) Then
                                 oTempShape.Select(MsoTriState.msoTrue)
                                 oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                                 TextBox_Title.Text = oTempShape.Title
                                 TextBox_Description.Text = oTempShape.AlternativeText
+                                Button_Next.Focus()
+                                Button_Next.Select()
+                                Exit Sub
                             End If
-                            Button_Next.Focus()
-                            Button_Next.Select()
-                            Exit Sub
                         Case MsoShapeType.msoSmartArt, MsoShapeType.msoDiagram
                             If ObjListBox1.GetItemChecked(5) Then
                                 oTempShape.Select(MsoTriState.msoTrue)
                                 oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                                 TextBox_Title.Text = oTempShape.Title
                                 TextBox_Description.Text = oTempShape.AlternativeText
+                                Button_Next.Focus()
+                                Button_Next.Select()
+                                Exit Sub
                             End If
-                            Button_Next.Focus()
-                            Button_Next.Select()
-                            Exit Sub
                         Case MsoShapeType.msoTable
                             If ObjListBox1.GetItemChecked(6) Then
                                 oTempShape.Select(MsoTriState.msoTrue)
                                 oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                                 TextBox_Title.Text = oTempShape.Title
                                 TextBox_Description.Text = oTempShape.AlternativeText
+                                Button_Next.Focus()
+                                Button_Next.Select()
+                                Exit Sub
                             End If
-                            Button_Next.Focus()
-                            Button_Next.Select()
-                            Exit Sub
                         Case MsoShapeType.msoTextBox
                             If ObjListBox1.GetItemChecked(7) Then
                                 oTempShape.Select(MsoTriState.msoTrue)
                                 oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                                 TextBox_Title.Text = oTempShape.Title
                                 TextBox_Description.Text = oTempShape.AlternativeText
+                                Button_Next.Focus()
+                                Button_Next.Select()
+                                Exit Sub
                             End If
-                            Button_Next.Focus()
-                            Button_Next.Select()
-                            Exit Sub
                         Case MsoShapeType.msoMedia
                             If ObjListBox1.GetItemChecked(8) Then
                                 oTempShape.Select(MsoTriState.msoTrue)
@@ -735,10 +733,10 @@ Public Class frmAccessibility
 
                                 TextBox_Title.Text = oTempShape.Title
                                 TextBox_Description.Text = oTempShape.AlternativeText
+                                Button_Next.Focus()
+                                Button_Next.Select()
+                                Exit Sub
                             End If
-                            Button_Next.Focus()
-                            Button_Next.Select()
-                            Exit Sub
                         Case MsoShapeType.msoOLEControlObject, MsoShapeType.msoTextEffect, MsoShapeType.msoCanvas, MsoShapeType.msoScriptAnchor, MsoShapeType.msoPlaceholder
 
                         Case Else
@@ -770,9 +768,11 @@ Public Class frmAccessibility
     ''' </summary>
     Private Sub Button_Back_Click(sender As Object, e As EventArgs) Handles Button_Back.Click
 
-        ' The boxes are cleared first so they stay empty when no matching shape is found.
+        ' The boxes and the shape Apply writes to are cleared first, so the boxes stay empty and
+        ' Apply changes nothing when no matching shape is found.
         TextBox_Description.Text = ""
         TextBox_Title.Text = ""
+        oShape = Nothing
 
         ' After Back, iShapeIndex points at the shape shown, so Next carries on from that shape on
         ' that slide.
@@ -799,50 +799,50 @@ Public Class frmAccessibility
 
                         TextBox_Title.Text = oTempShape.Title
                         TextBox_Description.Text = oTempShape.AlternativeText
+                        Button_Back.Focus()
+                        Button_Back.Select()
+                        Exit Sub
                     End If
-                    Button_Back.Focus()
-                    Button_Back.Select()
-                    Exit Sub
                 Case MsoShapeType.msoLinkedPicture, MsoShapeType.msoPicture
                     If ObjListBox1.GetItemChecked(2) Then
                         oTempShape.Select(MsoTriState.msoTrue)
                         oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                         TextBox_Title.Text = oTempShape.Title
                         TextBox_Description.Text = oTempShape.AlternativeText
+                        Button_Back.Focus()
+                        Button_Back.Select()
+                        Exit Sub
                     End If
-                    Button_Back.Focus()
-                    Button_Back.Select()
-                    Exit Sub
                 Case MsoShapeType.msoAutoShape
                     If ObjListBox1.GetItemChecked(3) Then
                         oTempShape.Select(MsoTriState.msoTrue)
                         oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                         TextBox_Title.Text = oTempShape.Title
                         TextBox_Description.Text = oTempShape.AlternativeText
+                        Button_Back.Focus()
+                        Button_Back.Select()
+                        Exit Sub
                     End If
-                    Button_Back.Focus()
-                    Button_Back.Select()
-                    Exit Sub
                 Case MsoShapeType.msoGroup
                     If ObjListBox1.GetItemChecked(4) Then
                         oTempShape.Select(MsoTriState.msoTrue)
                         oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                         TextBox_Title.Text = oTempShape.Title
                         TextBox_Description.Text = oTempShape.AlternativeText
+                        Button_Back.Focus()
+                        Button_Back.Select()
+                        Exit Sub
                     End If
-                    Button_Back.Focus()
-                    Button_Back.Select()
-                    Exit Sub
-                Case MsoShapeType.msoSmartArt
+                Case MsoShapeType.msoSmartArt, MsoShapeType.msoDiagram
                     If ObjListBox1.GetItemChecked(5) Then
                         oTempShape.Select(MsoTriState.msoTrue)
                         oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                         TextBox_Title.Text = oTempShape.Title
                         TextBox_Description.Text = oTempShape.AlternativeText
+                        Button_Back.Focus()
+                        Button_Back.Select()
+                        Exit Sub
                     End If
-                    Button_Back.Focus()
-                    Button_Back.Select()
-                    Exit Sub
 
 
                 Case MsoShapeType.msoTable
@@ -851,20 +851,20 @@ Public Class frmAccessibility
                         oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                         TextBox_Title.Text = oTempShape.Title
                         TextBox_Description.Text = oTempShape.AlternativeText
+                        Button_Back.Focus()
+                        Button_Back.Select()
+                        Exit Sub
                     End If
-                    Button_Back.Focus()
-                    Button_Back.Select()
-                    Exit Sub
                 Case MsoShapeType.msoTextBox
                     If ObjListBox1.GetItemChecked(7) Then
                         oTempShape.Select(MsoTriState.msoTrue)
                         oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                         TextBox_Title.Text = oTempShape.Title
                         TextBox_Description.Text = oTempShape.AlternativeText
+                        Button_Back.Focus()
+                        Button_Back.Select()
+                        Exit Sub
                     End If
-                    Button_Back.Focus()
-                    Button_Back.Select()
-                    Exit Sub
                 Case MsoShapeType.msoMedia
                     If ObjListBox1.GetItemChecked(8) Then
                         oTempShape.Select(MsoTriState.msoTrue)
@@ -872,10 +872,10 @@ Public Class frmAccessibility
 
                         TextBox_Title.Text = oTempShape.Title
                         TextBox_Description.Text = oTempShape.AlternativeText
+                        Button_Back.Focus()
+                        Button_Back.Select()
+                        Exit Sub
                     End If
-                    Button_Back.Focus()
-                    Button_Back.Select()
-                    Exit Sub
                 Case MsoShapeType.msoPlaceholder
                     Select Case oTempShape.PlaceholderFormat.ContainedType
                         Case MsoShapeType.msoChart
@@ -885,20 +885,20 @@ Public Class frmAccessibility
 
                                 TextBox_Title.Text = oTempShape.Title
                                 TextBox_Description.Text = oTempShape.AlternativeText
+                                Button_Back.Focus()
+                                Button_Back.Select()
+                                Exit Sub
                             End If
-                            Button_Back.Focus()
-                            Button_Back.Select()
-                            Exit Sub
                         Case MsoShapeType.msoPicture, MsoShapeType.msoLinkedPicture
                             If ObjListBox1.GetItemChecked(2) Then
                                 oTempShape.Select(MsoTriState.msoTrue)
                                 oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                                 TextBox_Title.Text = oTempShape.Title
                                 TextBox_Description.Text = oTempShape.AlternativeText
+                                Button_Back.Focus()
+                                Button_Back.Select()
+                                Exit Sub
                             End If
-                            Button_Back.Focus()
-                            Button_Back.Select()
-                            Exit Sub
                         Case MsoShapeType.msoSmartArt, MsoShapeType.msoDiagram
                             If ObjListBox1.GetItemChecked(5) Then
                                 oTempShape.Select(MsoTriState.msoTrue)
@@ -906,50 +906,46 @@ Public Class frmAccessibility
 
                                 TextBox_Title.Text = oTempShape.Title
                                 TextBox_Description.Text = oTempShape.AlternativeText
+                                Button_Back.Focus()
+                                Button_Back.Select()
+                                Exit Sub
                             End If
-                            Button_Back.Focus()
-                            Button_Back.Select()
-                            Exit Sub
                         Case MsoShapeType.msoTable
                             If ObjListBox1.GetItemChecked(6) Then
                                 oTempShape.Select(MsoTriState.msoTrue)
                                 oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                                 TextBox_Title.Text = oTempShape.Title
                                 TextBox_Description.Text = oTempShape.AlternativeText
+                                Button_Back.Focus()
+                                Button_Back.Select()
+                                Exit Sub
                             End If
-                            Button_Back.Focus()
-                            Button_Back.Select()
-                            Exit Sub
                         Case MsoShapeType.msoTextBox
                             If ObjListBox1.GetItemChecked(7) Then
                                 oTempShape.Select(MsoTriState.msoTrue)
                                 oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                                 TextBox_Title.Text = oTempShape.Title
                                 TextBox_Description.Text = oTempShape.AlternativeText
+                                Button_Back.Focus()
+                                Button_Back.Select()
+                                Exit Sub
                             End If
-                            Button_Back.Focus()
-                            Button_Back.Select()
-                            Exit Sub
                         Case MsoShapeType.msoMedia
                             If ObjListBox1.GetItemChecked(8) Then
                                 oTempShape.Select(MsoTriState.msoTrue)
                                 oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                                 TextBox_Title.Text = oTempShape.Title
                                 TextBox_Description.Text = oTempShape.AlternativeText
+                                Button_Back.Focus()
+                                Button_Back.Select()
+                                Exit Sub
                             End If
-                            Button_Back.Focus()
-                            Button_Back.Select()
-                            Exit Sub
                         Case MsoShapeType.msoOLEControlObject, MsoShapeType.msoTextEffect, MsoShapeType.msoCanvas, MsoShapeType.msoScriptAnchor, MsoShapeType.msoPlaceholder
                         Case Else
                     End Select
-                ' An unsupported shape met before any listed type re-runs Back, which steps one
-                ' more slide back.
                 Case Else
 
                     ' skip it
-                    Button_Back.PerformClick()
-                    Exit Sub
             End Select
 
             iShapeIndex = iShapeIndex + 1
