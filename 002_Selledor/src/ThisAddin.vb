@@ -365,6 +365,9 @@ Err_Handle:
 
         Cursor.Current = Cursors.Default
         If NoMessage Then
+        ElseIf Err.Number <> 0 Then
+            ' A failed save is reported in place of the success message.
+            MessageBox.Show(Err.Description, ResourceStrings.cMsg_ActionFailed, MessageBoxButtons.OK, MessageBoxIcon.Warning)
         Else
             MessageBox.Show(ResourceStrings.TagReset_OutlineRemoved, ProductName, Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Information)
         End If

@@ -114,16 +114,20 @@ Public Class frmAccessibility
         If AutoGenerate.Checked = True Then
             ' Only AutoGenerate does its work here. In review mode OK is disabled, and the work
             ' goes through Begin, Next, Back and Apply.
-            RunActions()
-            Beep()
-            MsgText.Text = Resources.ResourceStrings.cMsg_ActionSuccessful
-            MsgText.ForeColor = Color.Blue
+            If RunActions() Then
+                Beep()
+                MsgText.Text = Resources.ResourceStrings.cMsg_ActionSuccessful
+                MsgText.ForeColor = Color.Blue
+            Else
+                MsgText.Text = Resources.ResourceStrings.cMsg_ActionFailed
+                MsgText.ForeColor = Color.Red
+            End If
         End If
     End Sub
 
     ''' <summary>
     ''' Labels every shape of a checked type on each slide of oSlideSrg. Titles take the slide's
-    ''' title text as a prefix. The presentation is saved at the end.
+    ''' title text as a prefix. The presentation is saved at the end; False means the save failed.
     ''' </summary>
     Function RunActions() As Boolean
 
@@ -132,8 +136,8 @@ Public Class frmAccessibility
         Dim iCount As Integer = 1
 
         ' With Resume Next in force, a failing COM call skips to the next statement, and the loop
-        ' carries on with the remaining shapes and slides. No failure here is reported to the
-        ' user.
+        ' carries on with the remaining shapes and slides. Only a failed save, at the end, is
+        ' reported to the user.
         On Error Resume Next ' ignore all errors that don't set parameters that the subroutines use
 
         ' Get shapes to label depending upon settings
@@ -145,6 +149,9 @@ Public Class frmAccessibility
             ' Step 1. make a list of all titles on each slide and make tags (to be used if
             ' there is no alternative text and when making smartart, grouped shapes, charts)
             '
+            ' The tag of an earlier run is dropped first, so a slide whose title text was deleted
+            ' since gets no stale prefix.
+            oSlide.Tags.Delete("Accessibility_TempTitle")
             For Each oShape In oSlide.Shapes
                 ' This pass covers every shape before Step 2 starts. That way the tag is in place
                 ' before any shape on the slide is labelled, whatever its position in Shapes.
@@ -156,10 +163,8 @@ Public Class frmAccessibility
                             If oShape.HasTextFrame = MsoTriState.msoTrue Then
                                 If oShape.TextFrame.HasText = MsoTriState.msoTrue Then
                                     tempString = oShape.TextFrame.TextRange.Text
-                                    ' The tag is stored on the slide and never removed here, so
-                                    ' the Save below writes it into the file. A slide whose title
-                                    ' text is later deleted keeps the old title as its prefix on
-                                    ' the next run.
+                                    ' The tag is stored on the slide, so the Save below writes
+                                    ' it into the file.
                                     oSlide.Tags.Add("Accessibility_TempTitle", tempString)
                                 End If
                             End If
@@ -518,9 +523,8 @@ Public Class frmAccessibility
         ' written to its file in this same run.
         oActivePres.Save()
         Cursor.Current = Cursors.Default
-        ' Nothing converted to Boolean is False, so this function always returns False.
-        ' OK_Button_Click ignores the result.
-        Return Nothing
+        ' Err was cleared before the save, so this is False only when the save failed.
+        Return Err.Number = 0
     End Function
 
     ''' <summary>
