@@ -114,16 +114,20 @@ Public Class frmAccessibility
         If AutoGenerate.Checked = True Then
             ' Only AutoGenerate does its work here. In review mode OK is disabled, and the work
             ' goes through Begin, Next, Back and Apply.
-            RunActions()
-            Beep()
-            MsgText.Text = Resources.ResourceStrings.cMsg_ActionSuccessful
-            MsgText.ForeColor = Color.Blue
+            If RunActions() Then
+                Beep()
+                MsgText.Text = Resources.ResourceStrings.cMsg_ActionSuccessful
+                MsgText.ForeColor = Color.Blue
+            Else
+                MsgText.Text = Resources.ResourceStrings.cMsg_ActionFailed
+                MsgText.ForeColor = Color.Red
+            End If
         End If
     End Sub
 
     ''' <summary>
     ''' Labels every shape of a checked type on each slide of oSlideSrg. Titles take the slide's
-    ''' title text as a prefix. The presentation is saved at the end.
+    ''' title text as a prefix. The presentation is saved at the end; False means the save failed.
     ''' </summary>
     Function RunActions() As Boolean
 
@@ -132,8 +136,8 @@ Public Class frmAccessibility
         Dim iCount As Integer = 1
 
         ' With Resume Next in force, a failing COM call skips to the next statement, and the loop
-        ' carries on with the remaining shapes and slides. No failure here is reported to the
-        ' user.
+        ' carries on with the remaining shapes and slides. Only a failed save, at the end, is
+        ' reported to the user.
         On Error Resume Next ' ignore all errors that don't set parameters that the subroutines use
 
         ' Get shapes to label depending upon settings
@@ -145,6 +149,9 @@ Public Class frmAccessibility
             ' Step 1. make a list of all titles on each slide and make tags (to be used if
             ' there is no alternative text and when making smartart, grouped shapes, charts)
             '
+            ' The tag of an earlier run is dropped first, so a slide whose title text was deleted
+            ' since gets no stale prefix.
+            oSlide.Tags.Delete("Accessibility_TempTitle")
             For Each oShape In oSlide.Shapes
                 ' This pass covers every shape before Step 2 starts. That way the tag is in place
                 ' before any shape on the slide is labelled, whatever its position in Shapes.
@@ -156,10 +163,8 @@ Public Class frmAccessibility
                             If oShape.HasTextFrame = MsoTriState.msoTrue Then
                                 If oShape.TextFrame.HasText = MsoTriState.msoTrue Then
                                     tempString = oShape.TextFrame.TextRange.Text
-                                    ' The tag is stored on the slide and never removed here, so
-                                    ' the Save below writes it into the file. A slide whose title
-                                    ' text is later deleted keeps the old title as its prefix on
-                                    ' the next run.
+                                    ' The tag is stored on the slide, so the Save below writes
+                                    ' it into the file.
                                     oSlide.Tags.Add("Accessibility_TempTitle", tempString)
                                 End If
                             End If
@@ -518,9 +523,8 @@ Public Class frmAccessibility
         ' written to its file in this same run.
         oActivePres.Save()
         Cursor.Current = Cursors.Default
-        ' Nothing converted to Boolean is False, so this function always returns False.
-        ' OK_Button_Click ignores the result.
-        Return Nothing
+        ' Err was cleared before the save, so this is False only when the save failed.
+        Return Err.Number = 0
     End Function
 
     ''' <summary>
@@ -593,13 +597,11 @@ Public Class frmAccessibility
 
                         TextBox_Title.Text = oTempShape.Title
                         TextBox_Description.Text = oTempShape.AlternativeText
+                        Button_Next.Focus()
+                        Button_Next.Select()
+                        Exit Sub
                     End If
-                    ' A shape of a listed type ends the scan here even when its type is unchecked.
-                    ' It is then neither selected nor shown, and the text boxes keep their
-                    ' previous values until Next is pressed again.
-                    Button_Next.Focus()
-                    Button_Next.Select()
-                    Exit Sub
+                    ' A shape whose type is unchecked is passed over, and the scan goes on.
                 Case MsoShapeType.msoLinkedPicture, MsoShapeType.msoPicture
                     If ObjListBox1.GetItemChecked(2) Then
                         oTempShape.Select(MsoTriState.msoTrue)
@@ -607,10 +609,10 @@ Public Class frmAccessibility
 
                         TextBox_Title.Text = oTempShape.Title
                         TextBox_Description.Text = oTempShape.AlternativeText
+                        Button_Next.Focus()
+                        Button_Next.Select()
+                        Exit Sub
                     End If
-                    Button_Next.Focus()
-                    Button_Next.Select()
-                    Exit Sub
                 Case MsoShapeType.msoAutoShape
                     If ObjListBox1.GetItemChecked(3) Then
                         oTempShape.Select(MsoTriState.msoTrue)
@@ -618,10 +620,10 @@ Public Class frmAccessibility
 
                         TextBox_Title.Text = oTempShape.Title
                         TextBox_Description.Text = oTempShape.AlternativeText
+                        Button_Next.Focus()
+                        Button_Next.Select()
+                        Exit Sub
                     End If
-                    Button_Next.Focus()
-                    Button_Next.Select()
-                    Exit Sub
                 Case MsoShapeType.msoGroup
                     If ObjListBox1.GetItemChecked(4) Then
                         oTempShape.Select(MsoTriState.msoTrue)
@@ -629,40 +631,40 @@ Public Class frmAccessibility
 
                         TextBox_Title.Text = oTempShape.Title
                         TextBox_Description.Text = oTempShape.AlternativeText
+                        Button_Next.Focus()
+                        Button_Next.Select()
+                        Exit Sub
                     End If
-                    Button_Next.Focus()
-                    Button_Next.Select()
-                    Exit Sub
-                Case MsoShapeType.msoSmartArt
+                Case MsoShapeType.msoSmartArt, MsoShapeType.msoDiagram
                     If ObjListBox1.GetItemChecked(5) Then
                         oTempShape.Select(MsoTriState.msoTrue)
                         oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                         TextBox_Title.Text = oTempShape.Title
                         TextBox_Description.Text = oTempShape.AlternativeText
+                        Button_Next.Focus()
+                        Button_Next.Select()
+                        Exit Sub
                     End If
-                    Button_Next.Focus()
-                    Button_Next.Select()
-                    Exit Sub
                 Case MsoShapeType.msoTable
                     If ObjListBox1.GetItemChecked(6) Then
                         oTempShape.Select(MsoTriState.msoTrue)
                         oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                         TextBox_Title.Text = oTempShape.Title
                         TextBox_Description.Text = oTempShape.AlternativeText
+                        Button_Next.Focus()
+                        Button_Next.Select()
+                        Exit Sub
                     End If
-                    Button_Next.Focus()
-                    Button_Next.Select()
-                    Exit Sub
                 Case MsoShapeType.msoTextBox
                     If ObjListBox1.GetItemChecked(7) Then
                         oTempShape.Select(MsoTriState.msoTrue)
                         oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                         TextBox_Title.Text = oTempShape.Title
                         TextBox_Description.Text = oTempShape.AlternativeText
+                        Button_Next.Focus()
+                        Button_Next.Select()
+                        Exit Sub
                     End If
-                    Button_Next.Focus()
-                    Button_Next.Select()
-                    Exit Sub
                 Case MsoShapeType.msoMedia
                     If ObjListBox1.GetItemChecked(8) Then
                         oTempShape.Select(MsoTriState.msoTrue)
@@ -670,10 +672,10 @@ Public Class frmAccessibility
 
                         TextBox_Title.Text = oTempShape.Title
                         TextBox_Description.Text = oTempShape.AlternativeText
+                        Button_Next.Focus()
+                        Button_Next.Select()
+                        Exit Sub
                     End If
-                    Button_Next.Focus()
-                    Button_Next.Select()
-                    Exit Sub
                 Case MsoShapeType.msoPlaceholder
                     ' A placeholder whose contained type is not listed falls through to the index
                     ' step below, so the scan goes on within the same click.
@@ -684,50 +686,50 @@ Public Class frmAccessibility
                                 oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                                 TextBox_Title.Text = oTempShape.Title
                                 TextBox_Description.Text = oTempShape.AlternativeText
+                                Button_Next.Focus()
+                                Button_Next.Select()
+                                Exit Sub
                             End If
-                            Button_Next.Focus()
-                            Button_Next.Select()
-                            Exit Sub
                         Case MsoShapeType.msoPicture, MsoShapeType.msoLinkedPicture
                             If ObjListBox1.GetItemChecked(2) Then
                                 oTempShape.Select(MsoTriState.msoTrue)
                                 oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                                 TextBox_Title.Text = oTempShape.Title
                                 TextBox_Description.Text = oTempShape.AlternativeText
+                                Button_Next.Focus()
+                                Button_Next.Select()
+                                Exit Sub
                             End If
-                            Button_Next.Focus()
-                            Button_Next.Select()
-                            Exit Sub
                         Case MsoShapeType.msoSmartArt, MsoShapeType.msoDiagram
                             If ObjListBox1.GetItemChecked(5) Then
                                 oTempShape.Select(MsoTriState.msoTrue)
                                 oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                                 TextBox_Title.Text = oTempShape.Title
                                 TextBox_Description.Text = oTempShape.AlternativeText
+                                Button_Next.Focus()
+                                Button_Next.Select()
+                                Exit Sub
                             End If
-                            Button_Next.Focus()
-                            Button_Next.Select()
-                            Exit Sub
                         Case MsoShapeType.msoTable
                             If ObjListBox1.GetItemChecked(6) Then
                                 oTempShape.Select(MsoTriState.msoTrue)
                                 oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                                 TextBox_Title.Text = oTempShape.Title
                                 TextBox_Description.Text = oTempShape.AlternativeText
+                                Button_Next.Focus()
+                                Button_Next.Select()
+                                Exit Sub
                             End If
-                            Button_Next.Focus()
-                            Button_Next.Select()
-                            Exit Sub
                         Case MsoShapeType.msoTextBox
                             If ObjListBox1.GetItemChecked(7) Then
                                 oTempShape.Select(MsoTriState.msoTrue)
                                 oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                                 TextBox_Title.Text = oTempShape.Title
                                 TextBox_Description.Text = oTempShape.AlternativeText
+                                Button_Next.Focus()
+                                Button_Next.Select()
+                                Exit Sub
                             End If
-                            Button_Next.Focus()
-                            Button_Next.Select()
-                            Exit Sub
                         Case MsoShapeType.msoMedia
                             If ObjListBox1.GetItemChecked(8) Then
                                 oTempShape.Select(MsoTriState.msoTrue)
@@ -735,10 +737,10 @@ Public Class frmAccessibility
 
                                 TextBox_Title.Text = oTempShape.Title
                                 TextBox_Description.Text = oTempShape.AlternativeText
+                                Button_Next.Focus()
+                                Button_Next.Select()
+                                Exit Sub
                             End If
-                            Button_Next.Focus()
-                            Button_Next.Select()
-                            Exit Sub
                         Case MsoShapeType.msoOLEControlObject, MsoShapeType.msoTextEffect, MsoShapeType.msoCanvas, MsoShapeType.msoScriptAnchor, MsoShapeType.msoPlaceholder
 
                         Case Else
@@ -770,9 +772,11 @@ Public Class frmAccessibility
     ''' </summary>
     Private Sub Button_Back_Click(sender As Object, e As EventArgs) Handles Button_Back.Click
 
-        ' The boxes are cleared first so they stay empty when no matching shape is found.
+        ' The boxes and the shape Apply writes to are cleared first, so the boxes stay empty and
+        ' Apply changes nothing when no matching shape is found.
         TextBox_Description.Text = ""
         TextBox_Title.Text = ""
+        oShape = Nothing
 
         ' After Back, iShapeIndex points at the shape shown, so Next carries on from that shape on
         ' that slide.
@@ -799,50 +803,50 @@ Public Class frmAccessibility
 
                         TextBox_Title.Text = oTempShape.Title
                         TextBox_Description.Text = oTempShape.AlternativeText
+                        Button_Back.Focus()
+                        Button_Back.Select()
+                        Exit Sub
                     End If
-                    Button_Back.Focus()
-                    Button_Back.Select()
-                    Exit Sub
                 Case MsoShapeType.msoLinkedPicture, MsoShapeType.msoPicture
                     If ObjListBox1.GetItemChecked(2) Then
                         oTempShape.Select(MsoTriState.msoTrue)
                         oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                         TextBox_Title.Text = oTempShape.Title
                         TextBox_Description.Text = oTempShape.AlternativeText
+                        Button_Back.Focus()
+                        Button_Back.Select()
+                        Exit Sub
                     End If
-                    Button_Back.Focus()
-                    Button_Back.Select()
-                    Exit Sub
                 Case MsoShapeType.msoAutoShape
                     If ObjListBox1.GetItemChecked(3) Then
                         oTempShape.Select(MsoTriState.msoTrue)
                         oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                         TextBox_Title.Text = oTempShape.Title
                         TextBox_Description.Text = oTempShape.AlternativeText
+                        Button_Back.Focus()
+                        Button_Back.Select()
+                        Exit Sub
                     End If
-                    Button_Back.Focus()
-                    Button_Back.Select()
-                    Exit Sub
                 Case MsoShapeType.msoGroup
                     If ObjListBox1.GetItemChecked(4) Then
                         oTempShape.Select(MsoTriState.msoTrue)
                         oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                         TextBox_Title.Text = oTempShape.Title
                         TextBox_Description.Text = oTempShape.AlternativeText
+                        Button_Back.Focus()
+                        Button_Back.Select()
+                        Exit Sub
                     End If
-                    Button_Back.Focus()
-                    Button_Back.Select()
-                    Exit Sub
-                Case MsoShapeType.msoSmartArt
+                Case MsoShapeType.msoSmartArt, MsoShapeType.msoDiagram
                     If ObjListBox1.GetItemChecked(5) Then
                         oTempShape.Select(MsoTriState.msoTrue)
                         oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                         TextBox_Title.Text = oTempShape.Title
                         TextBox_Description.Text = oTempShape.AlternativeText
+                        Button_Back.Focus()
+                        Button_Back.Select()
+                        Exit Sub
                     End If
-                    Button_Back.Focus()
-                    Button_Back.Select()
-                    Exit Sub
 
 
                 Case MsoShapeType.msoTable
@@ -851,20 +855,20 @@ Public Class frmAccessibility
                         oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                         TextBox_Title.Text = oTempShape.Title
                         TextBox_Description.Text = oTempShape.AlternativeText
+                        Button_Back.Focus()
+                        Button_Back.Select()
+                        Exit Sub
                     End If
-                    Button_Back.Focus()
-                    Button_Back.Select()
-                    Exit Sub
                 Case MsoShapeType.msoTextBox
                     If ObjListBox1.GetItemChecked(7) Then
                         oTempShape.Select(MsoTriState.msoTrue)
                         oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                         TextBox_Title.Text = oTempShape.Title
                         TextBox_Description.Text = oTempShape.AlternativeText
+                        Button_Back.Focus()
+                        Button_Back.Select()
+                        Exit Sub
                     End If
-                    Button_Back.Focus()
-                    Button_Back.Select()
-                    Exit Sub
                 Case MsoShapeType.msoMedia
                     If ObjListBox1.GetItemChecked(8) Then
                         oTempShape.Select(MsoTriState.msoTrue)
@@ -872,10 +876,10 @@ Public Class frmAccessibility
 
                         TextBox_Title.Text = oTempShape.Title
                         TextBox_Description.Text = oTempShape.AlternativeText
+                        Button_Back.Focus()
+                        Button_Back.Select()
+                        Exit Sub
                     End If
-                    Button_Back.Focus()
-                    Button_Back.Select()
-                    Exit Sub
                 Case MsoShapeType.msoPlaceholder
                     Select Case oTempShape.PlaceholderFormat.ContainedType
                         Case MsoShapeType.msoChart
@@ -885,20 +889,20 @@ Public Class frmAccessibility
 
                                 TextBox_Title.Text = oTempShape.Title
                                 TextBox_Description.Text = oTempShape.AlternativeText
+                                Button_Back.Focus()
+                                Button_Back.Select()
+                                Exit Sub
                             End If
-                            Button_Back.Focus()
-                            Button_Back.Select()
-                            Exit Sub
                         Case MsoShapeType.msoPicture, MsoShapeType.msoLinkedPicture
                             If ObjListBox1.GetItemChecked(2) Then
                                 oTempShape.Select(MsoTriState.msoTrue)
                                 oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                                 TextBox_Title.Text = oTempShape.Title
                                 TextBox_Description.Text = oTempShape.AlternativeText
+                                Button_Back.Focus()
+                                Button_Back.Select()
+                                Exit Sub
                             End If
-                            Button_Back.Focus()
-                            Button_Back.Select()
-                            Exit Sub
                         Case MsoShapeType.msoSmartArt, MsoShapeType.msoDiagram
                             If ObjListBox1.GetItemChecked(5) Then
                                 oTempShape.Select(MsoTriState.msoTrue)
@@ -906,50 +910,46 @@ Public Class frmAccessibility
 
                                 TextBox_Title.Text = oTempShape.Title
                                 TextBox_Description.Text = oTempShape.AlternativeText
+                                Button_Back.Focus()
+                                Button_Back.Select()
+                                Exit Sub
                             End If
-                            Button_Back.Focus()
-                            Button_Back.Select()
-                            Exit Sub
                         Case MsoShapeType.msoTable
                             If ObjListBox1.GetItemChecked(6) Then
                                 oTempShape.Select(MsoTriState.msoTrue)
                                 oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                                 TextBox_Title.Text = oTempShape.Title
                                 TextBox_Description.Text = oTempShape.AlternativeText
+                                Button_Back.Focus()
+                                Button_Back.Select()
+                                Exit Sub
                             End If
-                            Button_Back.Focus()
-                            Button_Back.Select()
-                            Exit Sub
                         Case MsoShapeType.msoTextBox
                             If ObjListBox1.GetItemChecked(7) Then
                                 oTempShape.Select(MsoTriState.msoTrue)
                                 oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                                 TextBox_Title.Text = oTempShape.Title
                                 TextBox_Description.Text = oTempShape.AlternativeText
+                                Button_Back.Focus()
+                                Button_Back.Select()
+                                Exit Sub
                             End If
-                            Button_Back.Focus()
-                            Button_Back.Select()
-                            Exit Sub
                         Case MsoShapeType.msoMedia
                             If ObjListBox1.GetItemChecked(8) Then
                                 oTempShape.Select(MsoTriState.msoTrue)
                                 oShape = PPT.ActiveWindow.Selection.ShapeRange.Item(1)
                                 TextBox_Title.Text = oTempShape.Title
                                 TextBox_Description.Text = oTempShape.AlternativeText
+                                Button_Back.Focus()
+                                Button_Back.Select()
+                                Exit Sub
                             End If
-                            Button_Back.Focus()
-                            Button_Back.Select()
-                            Exit Sub
                         Case MsoShapeType.msoOLEControlObject, MsoShapeType.msoTextEffect, MsoShapeType.msoCanvas, MsoShapeType.msoScriptAnchor, MsoShapeType.msoPlaceholder
                         Case Else
                     End Select
-                ' An unsupported shape met before any listed type re-runs Back, which steps one
-                ' more slide back.
                 Case Else
 
                     ' skip it
-                    Button_Back.PerformClick()
-                    Exit Sub
             End Select
 
             iShapeIndex = iShapeIndex + 1
