@@ -375,7 +375,8 @@ Partial Public Class frmDocCreate
     End Function
     ''' <summary>
     ''' Expands a comma list of slide numbers and ranges into single numbers, so "1,3-5,8" becomes
-    ''' "1,3,4,5,8". A range whose start is above its end, like "5-3", adds nothing.
+    ''' "1,3,4,5,8". A range whose start is above its end, like "5-3", or that
+    ''' holds no numbers, adds nothing.
     ''' </summary>
     Private Sub NormalizeSlideRanges(ByRef s As String)
         'Clean up a string from various inputs from the user
@@ -407,6 +408,8 @@ Partial Public Class frmDocCreate
                 str3Arr = Split(s2, "-", , CompareMethod.Text)
                 k = CType(str3Arr(0), Integer)
                 l = CType(str3Arr(1), Integer)
+                ' A start or end that is no number would keep the value of an earlier item.
+                If Not (IsNumeric(str3Arr(0)) AndAlso IsNumeric(str3Arr(1))) Then k = 1 : l = 0
                 Do Until k > l
                     Sloaded = Sloaded & k.ToString & ","
                     k = k + 1

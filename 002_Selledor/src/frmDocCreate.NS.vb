@@ -27,6 +27,8 @@ Partial Public Class frmDocCreate
 
         Do Until i = L
 
+            ' An item that is no number stays 0 and tags nothing.
+            TheString = 0
             TheString = (ItemArray(i))
 
             If TheString <> 0 Then
