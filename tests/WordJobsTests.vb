@@ -33,7 +33,7 @@ Public Class WordJobsTests
     End Sub
 
     ''' <summary>Three slides: a title, a two-paragraph text box, a comment and notes; a title, a table, a
-    ''' chart, a picture and a slide number; SmartArt, a video, SmartArt in a placeholder and notes.</summary>
+    ''' chart, a picture and a slide number; SmartArt, a video, SmartArt and a video in placeholders and notes.</summary>
     Private Sub Deck()
         Dim png As New MemoryStream
         Using b As New Drawing.Bitmap(8, 8)
@@ -57,6 +57,7 @@ Public Class WordJobsTests
                         <shape type="24" name="Diagram 1"><shape><text>Plan</text></shape><shape><text>Do</text></shape><shape><text>Check</text></shape></shape>
                         <shape type="16" name="Video 2" w="100" h="60"/>
                         <shape type="14" ph="2" holds="24" name="Content Placeholder 3"><shape><text>Aim</text></shape><shape><text><%= "Step one" & vbLf & "Step two" %></text></shape></shape>
+                        <shape type="14" ph="7" holds="16" name="Content Placeholder 4" w="100" h="60"/>
                         <notes><text>Notes three</text></notes>
                     </slide>
                 </presentation>
@@ -167,8 +168,8 @@ Public Class WordJobsTests
                        "Welcome", "First line" & vbCr & "Second line", "Figures", "A1", "B1", "A2", "Plan", "Do", "Check", "Notes one", "Notes three", "Ann " & CStr(#1/2/2026 10:00:00 AM#) & " -> Check this"}
             Assert.Contains(s, t)
         Next
-        ' Slide images (3) and pasted chart, picture, table, two SmartArt and video (6).
-        Assert.Equal(9, t.Count(Function(c) c = ChrW(1)))
+        ' Slide images (3) and pasted chart, picture, table, two SmartArt and two videos (7).
+        Assert.Equal(10, t.Count(Function(c) c = ChrW(1)))
         d.SaveAs2(Path.Combine(Work, "extract.docx"))
         Dim pics = XDocument.Load(Path.Combine(Work, "extract.docx")).Descendants("pic").Where(Function(p) p.@name.StartsWith("slide", StringComparison.OrdinalIgnoreCase)).ToList()
         Assert.Equal(3, pics.Count)

@@ -600,13 +600,11 @@ Public Class frmSlideExtract
                 Else
                     If oshp.Type = MsoShapeType.msoPlaceholder Then
                         If oshp.PlaceholderFormat.ContainedType = MsoShapeType.msoMedia Then
-                            If oshp.Type = MsoShapeType.msoMedia Then
-                                oshp.Copy()
-                                mywordr.InsertParagraphBefore()
-                                mywordr.MoveStart(Word.WdUnits.wdParagraph, 1)
-                                mywordr.Paste()
-                                mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
-                            End If
+                            oshp.Copy()
+                            mywordr.InsertParagraphBefore()
+                            mywordr.MoveStart(Word.WdUnits.wdParagraph, 1)
+                            mywordr.Paste()
+                            mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
                         End If
                     End If
                 End If
