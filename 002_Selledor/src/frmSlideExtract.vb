@@ -50,9 +50,9 @@ Public Class frmSlideExtract
         Dim totalslides As Integer = 0
         Dim slidecount As Integer = 0
         Dim slidecounter As Integer = 0
-        ' From here on, any failing statement in this handler falls through to the next one
-        ' without a message. This includes the registry writes, starting Word and the final folder
-        ' delete.
+        ' From here on, any failing statement in this handler falls through to the next one. A
+        ' failure up to starting Word (the registry writes, the folder, Word) stops the run with
+        ' its message once Word is reached; later ones, such as the final folder delete, give none.
         On Error Resume Next
 
         If objPres.Slides.Count = 0 Then
@@ -84,19 +84,19 @@ Public Class frmSlideExtract
             Exit Sub
         End If
         If Button96.Checked Then
-            ' The chosen resolution is written to the user's PowerPoint registry key before any
-            ' slide is exported, so Export in ImportImages runs after it. The value stays in the
-            ' registry after the dialog closes.
-            Global.Selledor.My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & AddInHost.AddInHost.ThisAddin.Application.Version & ThisAddin.HKEY_CU_PPT, "ImprovedImageQuality", 96, Microsoft.Win32.RegistryValueKind.DWord)
+            ' The chosen resolution is written to the user's PowerPoint Options key, where slide
+            ' Export reads it, before any slide is exported, so Export in ImportImages runs after
+            ' it. The value stays in the registry after the dialog closes.
+            Global.Selledor.My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & AddInHost.AddInHost.ThisAddin.Application.Version & "\PowerPoint\Options", "ExportBitmapResolution", 96, Microsoft.Win32.RegistryValueKind.DWord)
         End If
         If Button150.Checked Then
-            Global.Selledor.My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & AddInHost.AddInHost.ThisAddin.Application.Version & ThisAddin.HKEY_CU_PPT, "ImprovedImageQuality", 150, Microsoft.Win32.RegistryValueKind.DWord)
+            Global.Selledor.My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & AddInHost.AddInHost.ThisAddin.Application.Version & "\PowerPoint\Options", "ExportBitmapResolution", 150, Microsoft.Win32.RegistryValueKind.DWord)
         End If
         If Button220.Checked Then
-            Global.Selledor.My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & AddInHost.AddInHost.ThisAddin.Application.Version & ThisAddin.HKEY_CU_PPT, "ImprovedImageQuality", 220, Microsoft.Win32.RegistryValueKind.DWord)
+            Global.Selledor.My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & AddInHost.AddInHost.ThisAddin.Application.Version & "\PowerPoint\Options", "ExportBitmapResolution", 220, Microsoft.Win32.RegistryValueKind.DWord)
         End If
         If Button300.Checked Then
-            Global.Selledor.My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & AddInHost.AddInHost.ThisAddin.Application.Version & ThisAddin.HKEY_CU_PPT, "ImprovedImageQuality", 300, Microsoft.Win32.RegistryValueKind.DWord)
+            Global.Selledor.My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & AddInHost.AddInHost.ThisAddin.Application.Version & "\PowerPoint\Options", "ExportBitmapResolution", 300, Microsoft.Win32.RegistryValueKind.DWord)
         End If
 
         ' Exactly one format button is checked, because TIF is checked at design time and the
@@ -143,6 +143,12 @@ Public Class frmSlideExtract
         ' writes at it and collapses it to the end, so the next section follows the previous one.
         mywordr = WordApp.Selection.Range
         Me.Show()
+        If Err.Number <> 0 Then
+            Beep()
+            MsgText.Text = Resources.ResourceStrings.cMsg_ActionFailed & " " & Err.Description
+            MsgText.ForeColor = Color.Red
+            Exit Sub
+        End If
         totalSlides = objPres.Slides.Count
         If totalSlides > 10 Then
             ' Assigning the Double quotient to an Integer rounds half to even, so 25 slides give a
