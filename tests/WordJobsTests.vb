@@ -263,5 +263,8 @@ Public Class WordJobsTests
         Import(Path.Combine(Work, "plain.docx"))
         Assert.Equal(R.cMsg_ActionFailed, Msg)
         Assert.Contains(Dialogs.Seen, Function(m) m.Contains(R.frmSlideTranslation_InvalidDoc))
+        ' The rejected document is not kept: the next import may pick another.
+        Import(Doc({"Slide 1|x"}))
+        Assert.Equal(R.cMsg_ActionSuccessful, Msg)
     End Sub
 End Class

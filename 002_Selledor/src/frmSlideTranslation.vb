@@ -35,8 +35,8 @@ Public Class frmSlideTranslation
 
     ''' <summary>
     ''' Shared fields keep their values across instances of this form. ImportSW selects import
-    ''' instead of export, and existingDoc, once set, is opened on later imports without showing the
-    ''' file picker.
+    ''' instead of export, and existingDoc, once set and not rejected, is opened on later imports
+    ''' without showing the file picker.
     ''' </summary>
     Public Shared ImportSW As Boolean = False
     ''' <summary>
@@ -50,7 +50,8 @@ Public Class frmSlideTranslation
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
 
         ' Every failing statement in this handler is skipped and execution continues with the next
-        ' one, so later steps can run on objects that were never assigned.
+        ' one, so later steps can run on objects that were never assigned. A failure to start Word
+        ' or add the export document stops the run with its message.
         On Error Resume Next
 
         If mPP.Slides.Count = 0 Then
@@ -107,6 +108,12 @@ Public Class frmSlideTranslation
         mDoc = appWD.Documents.Add  'blank document
 
         mDoc.Activate()
+        If Err.Number <> 0 Then
+            Beep()
+            MsgText.Text = ResourceStrings.cMsg_ActionFailed & " " & Err.Description
+            MsgText.ForeColor = Color.Red
+            Exit Sub
+        End If
 
         'screen margins
         mDoc.PageSetup.LeftMargin = appWD.InchesToPoints(0.5)
@@ -146,7 +153,8 @@ Public Class frmSlideTranslation
             tagSlides(sldRange)
         End If
 
-        ' The view is put back to normal at s1, which both export and import reach.
+        ' The view is put back to normal at s1, which both export and import reach, and when
+        ' Save As is cancelled.
         appPP.ActiveWindow.ViewType = PowerPoint.PpViewType.ppViewSlide
 
         ' Walking mPP.Slides and checking the tag, instead of walking sldRange, writes tables in
@@ -181,6 +189,7 @@ Public Class frmSlideTranslation
                     MsgText.Text = ResourceStrings.frmTranslate_DocCancel
                     MsgText.ForeColor = Color.Red
                     Beep() 'provide audible warning
+                    appPP.ActiveWindow.ViewType = PowerPoint.PpViewType.ppViewNormal
                     Me.Show()
                     Exit Sub
                 End If
@@ -239,6 +248,7 @@ s1:
                         Next
                     Next
                 Else
+                    shpg = Nothing
                     shpg = shp.GroupItems
                     If shpg Is Nothing Then
                         shp.TextFrame.TextRange.LanguageID = lang
@@ -379,7 +389,7 @@ s1:
                     wRange2.MoveEnd(Word.WdUnits.wdCharacter, -1)
                 End If
 
-                strI = "http://translate.google.com/m?hl=en&sl=auto&ie=UTF-8&prev=_m&q=" & wRange.Text
+                strI = "http://translate.google.com/m?hl=en&sl=auto&ie=UTF-8&prev=_m&q=" & Uri.EscapeDataString(wRange.Text)
 
                 wApp.navigate(strI)
 
@@ -392,7 +402,7 @@ s1:
                 For k As Integer = 0 To UBound(strOut)
                     If InStr(1, strOut(k), "dir=ltr>", vbTextCompare) > 0 Then
                         strSplit = Split(strOut(k), "dir=ltr>")
-                        s = s & " " & strSplit(0)
+                        s = s & " " & Split(strSplit(1), "<")(0)
                     End If
                 Next
 
@@ -493,9 +503,10 @@ myErrHand:
             mDoc = appWD.ActiveDocument
 
             ' A document without tables cannot hold any slide tables, so it is rejected before any
-            ' slide is changed.
+            ' slide is changed, and forgotten so the next import offers the picker again.
             If mDoc.Tables.Count = 0 Then
                 bErr = True
+                existingDoc = Nothing
                 MessageBox.Show(ResourceStrings.frmSlideTranslation_InvalidDoc, ThisAddin.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 MsgText.Text = ResourceStrings.cMsg_ActionFailed
                 Me.Refresh()
