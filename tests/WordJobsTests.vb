@@ -32,7 +32,7 @@ Public Class WordJobsTests
         Directory.Delete(Work, True)
     End Sub
 
-    ''' <summary>Three slides: a title, a two-paragraph text box, a comment and notes; a title, a table, a
+    ''' <summary>Three slides: a title, a two-paragraph text box, a comment and notes with a text box; a title, a table, a
     ''' chart, a picture and a slide number; SmartArt, a video, SmartArt and a video in placeholders and notes.</summary>
     Private Sub Deck()
         Dim png As New MemoryStream
@@ -44,7 +44,7 @@ Public Class WordJobsTests
                         <shape type="14" ph="1" name="Title 1"><text>Welcome</text></shape>
                         <shape type="17" name="TextBox 2" w="300" h="80"><text><%= "First line" & vbLf & "Second line" %></text></shape>
                         <comment author="Ann" date="2026-01-02T10:00:00">Check this</comment>
-                        <notes><text>Notes one</text></notes>
+                        <notes><text>Notes one</text><shape type="17" name="TextBox 3"><text>Aside</text></shape></notes>
                     </slide>
                     <slide>
                         <shape type="14" ph="1" name="Title 1"><text>Figures</text></shape>
@@ -206,7 +206,7 @@ Public Class WordJobsTests
         Import(file)
         Assert.Equal(R.cMsg_ActionSuccessful, Msg)
         Dim s = Pres.Slides
-        Assert.Equal({"Bien" & vbCr & "venue", "Ligne un" & vbCr & "Ligne deux", "Notes un"}, {Text(Shape(s(1), "Title 1")), Text(Shape(s(1), "TextBox 2")), Text(s(1).NotesPage.Shapes.Placeholders(2))})
+        Assert.Equal({"Bien" & vbCr & "venue", "Ligne un" & vbCr & "Ligne deux", "Notes un", "Aside"}, {Text(Shape(s(1), "Title 1")), Text(Shape(s(1), "TextBox 2")), Text(s(1).NotesPage.Shapes.Placeholders(2)), Text(Shape(s(1).NotesPage(1), "TextBox 3"))})
         Dim tb = Shape(s(2), "Table 3").Table
         Assert.Equal({"Figures", "Un", "B1", "Deux" & vbCr & "Trois", "", "2"}, {Text(Shape(s(2), "Title 1")), Text(tb.Cell(1, 1).Shape), Text(tb.Cell(1, 2).Shape), Text(tb.Cell(2, 1).Shape), Text(tb.Cell(2, 2).Shape), Text(Shape(s(2), "Slide Number Placeholder 6"))})
         Assert.Equal({"Plan", "Faire", "Check", "Aim", "Etape un" & vbCr & "Etape deux", "Notes trois"}, {"Diagram 1", "Content Placeholder 3"}.SelectMany(Function(n) Shape(s(3), n).GroupItems.Select(Function(x) Text(x))).Concat({Text(s(3).NotesPage.Shapes.Placeholders(2))}))

@@ -838,7 +838,7 @@ myErrHand:
                     If oshape.HasTextFrame Then
                         'FIND CORRESPONDING SHAPE ROW IN THE TABLE
                         For rowIndex = 2 To oTable.Rows.Count
-                            If oTable.Rows(rowIndex).Cells(1).Range.Text.StartsWith(ResourceStrings.sldNotes + vbCr) Then
+                            If oTable.Rows(rowIndex).Cells(1).Range.Text.StartsWith(oshape.Name + vbCr) Then
                                 oRange = oTable.Rows(rowIndex).Cells(2).Range
                                 If Asc(oRange.Characters.Last.Text) = 13 Then
                                     oRange.MoveEnd(Word.WdUnits.wdCharacter, -1)
