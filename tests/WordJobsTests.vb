@@ -32,8 +32,9 @@ Public Class WordJobsTests
         Directory.Delete(Work, True)
     End Sub
 
-    ''' <summary>Three slides: a title, a two-paragraph text box, a comment and notes with a text box; a title, a table, a
-    ''' chart, a picture and a slide number; SmartArt, a video, SmartArt and a video in placeholders and notes.</summary>
+    ''' <summary>Three slides: a title, a two-paragraph text box, a comment and notes with a text box; a
+    ''' title, a table, a chart, a picture and a slide number; SmartArt, a video, SmartArt and a video in
+    ''' placeholders and notes.</summary>
     Private Sub Deck()
         Dim png As New MemoryStream
         Using b As New Drawing.Bitmap(8, 8)
