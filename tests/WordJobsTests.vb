@@ -32,8 +32,9 @@ Public Class WordJobsTests
         Directory.Delete(Work, True)
     End Sub
 
-    ''' <summary>Three slides: a title, a two-paragraph text box, a comment and notes; a title, a table, a
-    ''' chart, a picture and a slide number; SmartArt, a video, SmartArt in a placeholder and notes.</summary>
+    ''' <summary>Three slides: a title, a two-paragraph text box, a comment and notes with a text box; a
+    ''' title, a table, a chart, a picture and a slide number; SmartArt, a video, SmartArt and a video in
+    ''' placeholders and notes.</summary>
     Private Sub Deck()
         Dim png As New MemoryStream
         Using b As New Drawing.Bitmap(8, 8)
@@ -44,7 +45,7 @@ Public Class WordJobsTests
                         <shape type="14" ph="1" name="Title 1"><text>Welcome</text></shape>
                         <shape type="17" name="TextBox 2" w="300" h="80"><text><%= "First line" & vbLf & "Second line" %></text></shape>
                         <comment author="Ann" date="2026-01-02T10:00:00">Check this</comment>
-                        <notes><text>Notes one</text></notes>
+                        <notes><text>Notes one</text><shape type="17" name="TextBox 3"><text>Aside</text></shape></notes>
                     </slide>
                     <slide>
                         <shape type="14" ph="1" name="Title 1"><text>Figures</text></shape>
@@ -57,6 +58,7 @@ Public Class WordJobsTests
                         <shape type="24" name="Diagram 1"><shape><text>Plan</text></shape><shape><text>Do</text></shape><shape><text>Check</text></shape></shape>
                         <shape type="16" name="Video 2" w="100" h="60"/>
                         <shape type="14" ph="2" holds="24" name="Content Placeholder 3"><shape><text>Aim</text></shape><shape><text><%= "Step one" & vbLf & "Step two" %></text></shape></shape>
+                        <shape type="14" ph="7" holds="16" name="Content Placeholder 4" w="100" h="60"/>
                         <notes><text>Notes three</text></notes>
                     </slide>
                 </presentation>
@@ -167,8 +169,8 @@ Public Class WordJobsTests
                        "Welcome", "First line" & vbCr & "Second line", "Figures", "A1", "B1", "A2", "Plan", "Do", "Check", "Notes one", "Notes three", "Ann " & CStr(#1/2/2026 10:00:00 AM#) & " -> Check this"}
             Assert.Contains(s, t)
         Next
-        ' Slide images (3) and pasted chart, picture, table, two SmartArt and video (6).
-        Assert.Equal(9, t.Count(Function(c) c = ChrW(1)))
+        ' Slide images (3) and pasted chart, picture, table, two SmartArt and two videos (7).
+        Assert.Equal(10, t.Count(Function(c) c = ChrW(1)))
         d.SaveAs2(Path.Combine(Work, "extract.docx"))
         Dim pics = XDocument.Load(Path.Combine(Work, "extract.docx")).Descendants("pic").Where(Function(p) p.@name.StartsWith("slide", StringComparison.OrdinalIgnoreCase)).ToList()
         Assert.Equal(3, pics.Count)
@@ -205,7 +207,7 @@ Public Class WordJobsTests
         Import(file)
         Assert.Equal(R.cMsg_ActionSuccessful, Msg)
         Dim s = Pres.Slides
-        Assert.Equal({"Bien" & vbCr & "venue", "Ligne un" & vbCr & "Ligne deux", "Notes un"}, {Text(Shape(s(1), "Title 1")), Text(Shape(s(1), "TextBox 2")), Text(s(1).NotesPage.Shapes.Placeholders(2))})
+        Assert.Equal({"Bien" & vbCr & "venue", "Ligne un" & vbCr & "Ligne deux", "Notes un", "Aside"}, {Text(Shape(s(1), "Title 1")), Text(Shape(s(1), "TextBox 2")), Text(s(1).NotesPage.Shapes.Placeholders(2)), Text(Shape(s(1).NotesPage(1), "TextBox 3"))})
         Dim tb = Shape(s(2), "Table 3").Table
         Assert.Equal({"Figures", "Un", "B1", "Deux" & vbCr & "Trois", "", "2"}, {Text(Shape(s(2), "Title 1")), Text(tb.Cell(1, 1).Shape), Text(tb.Cell(1, 2).Shape), Text(tb.Cell(2, 1).Shape), Text(tb.Cell(2, 2).Shape), Text(Shape(s(2), "Slide Number Placeholder 6"))})
         Assert.Equal({"Plan", "Faire", "Check", "Aim", "Etape un" & vbCr & "Etape deux", "Notes trois"}, {"Diagram 1", "Content Placeholder 3"}.SelectMany(Function(n) Shape(s(3), n).GroupItems.Select(Function(x) Text(x))).Concat({Text(s(3).NotesPage.Shapes.Placeholders(2))}))
@@ -262,5 +264,8 @@ Public Class WordJobsTests
         Import(Path.Combine(Work, "plain.docx"))
         Assert.Equal(R.cMsg_ActionFailed, Msg)
         Assert.Contains(Dialogs.Seen, Function(m) m.Contains(R.frmSlideTranslation_InvalidDoc))
+        ' The rejected document is not kept: the next import may pick another.
+        Import(Doc({"Slide 1|x"}))
+        Assert.Equal(R.cMsg_ActionSuccessful, Msg)
     End Sub
 End Class
