@@ -229,7 +229,8 @@ ErrTrap:
                                 For StartPos As Integer = 0 To UBound(value)
                                     If InStr(1, value(StartPos), ">", CompareMethod.Text) > 0 Then
                                         value_Split = Split(value(StartPos), ">")
-                                        TCount = TCount & " " & value_Split(0)
+                                        ' The text follows the tag's closing '>'.
+                                        TCount = TCount & " " & value_Split(1)
                                     End If
                                 Next
                                 TCount = Trim(TCount)
