@@ -160,6 +160,7 @@ Public Class WordJobsTests
                                                                                          c.Checked = True
                                                                                      Next
                                                                                      .ButtonPNG.Checked = True
+                                                                                     .Button150.Checked = True
                                                                                  End With
                                                                              End Sub)
         Assert.Equal(R.cMsg_ActionSuccessful, Msg)
@@ -176,7 +177,8 @@ Public Class WordJobsTests
         Assert.Equal(3, pics.Count)
         Assert.Equal({"Slide1.png", "Slide2.png", "Slide3.png"}, pics.Select(Function(p) p.@name))
         Using img = Drawing.Image.FromStream(New MemoryStream(Convert.FromBase64String(pics(0).@data)))
-            Assert.Equal(1280, img.Width)
+            ' 13.33 inches at the chosen 150 dpi.
+            Assert.Equal(2000, img.Width)
         End Using
         Assert.False(Directory.Exists(Path.Combine(Work, "slideExtract")))
     End Sub

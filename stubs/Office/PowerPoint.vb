@@ -550,9 +550,13 @@ Namespace Microsoft.Office.Interop.PowerPoint
             Presentation.Window.Selection.SetTo({Main})
         End Sub
 
-        ''' <summary>Writes a picture of the slide (1280 x 720 unless scaled) in the format the filter or extension names.</summary>
+        ''' <summary>
+        ''' Writes a picture of the slide in the format the filter or extension names: scaled, or else at the
+        ''' user's ExportBitmapResolution (96 dpi, 1280 x 720, when unset).
+        ''' </summary>
         Public Sub Export(Path As String, FilterName As String, Optional ScaleWidth As Integer = 0, Optional ScaleHeight As Integer = 0)
-            Dim w = If(ScaleWidth > 0, ScaleWidth, 1280)
+            Dim dpi = CInt(If(Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Office\" & Presentation.Application.Version & "\PowerPoint\Options", "ExportBitmapResolution", Nothing), 96))
+            Dim w = If(ScaleWidth > 0, ScaleWidth, CInt(SlideWidth * dpi / 72))
             SavePicture(Path, FilterName, w, If(ScaleHeight > 0, ScaleHeight, w * 9 \ 16), Sub(g) Shapes.L.ForEach(Sub(s) s.Draw(g, w / SlideWidth, 0, 0)))
         End Sub
 
