@@ -22,7 +22,7 @@ Public Class DocumentTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        AddInHost.AddInHost.ThisAddin.RemoveDocLayoutTaskPane()
+        Selledor.Globals.ThisAddin.RemoveDocLayoutTaskPane()
         Application.OpenForms.Cast(Of Form).Where(Function(f) f IsNot Host.Window).ToList().ForEach(Sub(f) f.Dispose())
         Words.ForEach(Sub(a) a.Quit(W.WdSaveOptions.wdDoNotSaveChanges))
         Pres?.Close()
@@ -53,7 +53,7 @@ Public Class DocumentTests
     ''' <summary>Opens the pane as the ribbon's Create document does, and closes the topic marker
     ''' window it opens.</summary>
     Private Function Pane() As DocLayoutPane
-        Dialogs.Answering(Sub(f) Dialogs.Click(f, "OK"), Sub() AddInHost.AddInHost.ThisAddin.ShowDocLayoutTaskPane())
+        Dialogs.Answering(Sub(f) Dialogs.Click(f, "OK"), Sub() Selledor.Globals.ThisAddin.ShowDocLayoutTaskPane())
         Application.OpenForms.OfType(Of frmTags).ToList().ForEach(Sub(f) f.Dispose())
         Return Host.Window.PaneArea.Controls.OfType(Of DocLayoutPane).Single()
     End Function

@@ -15,7 +15,7 @@ Public Class NotesPresentation
         Dim unused = Host.Window
         Setup.InstallSelledor()
         Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\SOFTWARE\Selrirex", "LGPFilesDir", Path.GetTempPath())
-        Assert.True(AddInHost.AddInHost.ThisAddin.LoadVariables())
+        Assert.True(Selledor.Globals.ThisAddin.LoadVariables())
         Dim file = Path.Combine(Path.GetTempPath(), "Notes Script.pptx")
         IO.File.WriteAllText(file, "<presentation first=""5""><slide/><slide/><slide/></presentation>")
         Pres = Host.Window.App.Presentations.Open(file)

@@ -28,7 +28,7 @@ Public Class PictureLanguageTests
 
     Private ReadOnly Property AddIn As ThisAddin
         Get
-            Return AddInHost.AddInHost.ThisAddin
+            Return Selledor.Globals.ThisAddin
         End Get
     End Property
 

@@ -25,7 +25,7 @@ Public Class SlideToolsTests
 
     Private ReadOnly Property Addin As Selledor.ThisAddin
         Get
-            Return AddInHost.AddInHost.ThisAddin
+            Return Selledor.Globals.ThisAddin
         End Get
     End Property
 

@@ -67,12 +67,12 @@ Public Class StartupTests
     Public Sub LoadVariablesTakesPreferenceFileOrWorkingFolder()
         Dim prefs = Value("LGPMastersDir") & ThisAddin.gPrefFile
         File.WriteAllLines(prefs, {"SlideFrame|False", "ControlCopyright|(c) Us", "ControlRevDate|1 May", "ControlLogoFile|logo.png", "ControlSaveLoc|" & Work & "/Out", "ControlUpdates|Never"})
-        Assert.True(AddInHost.AddInHost.ThisAddin.LoadVariables())
+        Assert.True(Selledor.Globals.ThisAddin.LoadVariables())
         Assert.Equal({"False", "(c) Us", "1 May", "logo.png", "Never"}, {ThisAddin.uPrefSlideFrame, ThisAddin.uPrefCopyright, ThisAddin.uPrefRevDate, ThisAddin.uPrefLogoFile, ThisAddin.uPrefUpdates})
         Assert.Equal(Work & "/Out\", ThisAddin.selledorDirectory)
 
         File.Delete(prefs)
-        Assert.True(AddInHost.AddInHost.ThisAddin.LoadVariables())
+        Assert.True(Selledor.Globals.ThisAddin.LoadVariables())
         Assert.Equal(Work & "\Selledor\", ThisAddin.selledorDirectory)
         Assert.True(Directory.Exists(ThisAddin.zPfMstr))
         Assert.Empty(Dialogs.Seen)
@@ -82,7 +82,7 @@ Public Class StartupTests
     Public Sub LoadVariablesFailsWithoutTemplatesFolder()
         Delete("SOFTWARE\Selrirex", "LGPTemplatesDir")
         Dim ok = True
-        Answer(Sub() ok = AddInHost.AddInHost.ThisAddin.LoadVariables())
+        Answer(Sub() ok = Selledor.Globals.ThisAddin.LoadVariables())
         Assert.False(ok)
         Assert.StartsWith("Selledor|Unexpected Error during initialization", Dialogs.Seen.Single())
     End Sub
@@ -90,7 +90,7 @@ Public Class StartupTests
     <Fact>
     Public Sub FirstCheckShowsHelpRunsWizardAndRefuses()
         Delete(Key, "Reg", "RegFirst", "Date")
-        Assert.True(AddInHost.AddInHost.ThisAddin.LoadVariables())
+        Assert.True(Selledor.Globals.ThisAddin.LoadVariables())
         Dim ok = True
         Answer(Sub() ok = ProductInit())
         Assert.False(ok)
@@ -104,7 +104,7 @@ Public Class StartupTests
     Public Sub LaterCheckRunsWizardAndRefusesWithoutDate()
         Delete(Key, "Reg", "Date")
         Registry.SetValue(Product, "RegFirst", 1)
-        Assert.True(AddInHost.AddInHost.ThisAddin.LoadVariables())
+        Assert.True(Selledor.Globals.ThisAddin.LoadVariables())
         Dim ok = True
         Answer(Sub() ok = ProductInit())
         Assert.False(ok)
@@ -135,14 +135,14 @@ Public Class StartupTests
 
     <Fact>
     Public Sub PreferencesSavedInTheirWindowAreReadByLoadVariables()
-        Assert.True(AddInHost.AddInHost.ThisAddin.LoadVariables())
-        AddInHost.AddInHost.ThisAddin.SetUserPref()
+        Assert.True(Selledor.Globals.ThisAddin.LoadVariables())
+        Selledor.Globals.ThisAddin.SetUserPref()
         Dim f = Application.OpenForms.OfType(Of frmUserPref)().Single()
         Dim boxes = Dialogs.All(f).OfType(Of TextBox)().ToList()
         boxes(1).Text = "(c) Us"
         boxes(5).Text = "Never"
         Dialogs.Click(f, "Save")
-        Assert.True(AddInHost.AddInHost.ThisAddin.LoadVariables())
+        Assert.True(Selledor.Globals.ThisAddin.LoadVariables())
         Assert.Equal({"(c) Us", "Never"}, {ThisAddin.uPrefCopyright, ThisAddin.uPrefUpdates})
         Assert.Empty(Application.OpenForms.OfType(Of frmUserPref)())
     End Sub
@@ -159,7 +159,7 @@ Public Class StartupTests
 
     <Fact>
     Public Sub EachFormOpensWithoutResourceError()
-        Assert.True(AddInHost.AddInHost.ThisAddin.LoadVariables())
+        Assert.True(Selledor.Globals.ThisAddin.LoadVariables())
         Dim forms As Func(Of Form)() = {Function() New frmHelp(), Function() New frmAbout(), Function() New frmUserPref(), Function() New frmDemoMsg(),
             Function() New frmWordExists(), Function() New frmProgress(), Function() New frmSlidePicInsert(), Function() New frmAccessibility(),
             Function() New frmCounts(), Function() New frmSlideExtract(), Function() New frmSlideLanguage(), Function() New frmSlidePicLink(),

@@ -97,7 +97,7 @@ Public Class WordJobsTests
     Private Function Export(Optional notes As Boolean = True, Optional selective As Boolean = False) As String
         Dim file = Path.Combine(Work, "deck.docx")
         FileDialog.Chooser = Function(d) If(d.DialogType = msoFileDialogSaveAs, {file}, Nothing)
-        Run(AddressOf AddInHost.AddInHost.ThisAddin.zAPPsExportText, Sub(f)
+        Run(AddressOf Selledor.Globals.ThisAddin.zAPPsExportText, Sub(f)
                                                                           DirectCast(f, frmSlideTranslation).CheckBox1.Checked = notes
                                                                           DirectCast(f, frmSlideTranslation).Button_Selective.Checked = selective
                                                                       End Sub)
@@ -106,7 +106,7 @@ Public Class WordJobsTests
 
     Private Function Import(file As String, Optional notes As Boolean = True) As W.Application
         FileDialog.Chooser = Function(d) If(d.DialogType = msoFileDialogFilePicker, {file}, Nothing)
-        Return Run(AddressOf AddInHost.AddInHost.ThisAddin.zAPPsImportText, Sub(f) DirectCast(f, frmSlideTranslation).CheckBox1.Checked = notes)
+        Return Run(AddressOf Selledor.Globals.ThisAddin.zAPPsImportText, Sub(f) DirectCast(f, frmSlideTranslation).CheckBox1.Checked = notes)
     End Function
 
     Private Function Open(file As String) As W.Document
@@ -154,7 +154,7 @@ Public Class WordJobsTests
     <Fact>
     Public Sub ExtractWritesEveryTickedPartOfEverySlide()
         Deck()
-        Dim word = Run(AddressOf AddInHost.AddInHost.ThisAddin.zAPPsExtract, Sub(f)
+        Dim word = Run(AddressOf Selledor.Globals.ThisAddin.zAPPsExtract, Sub(f)
                                                                                  With DirectCast(f, frmSlideExtract)
                                                                                      For Each c In {.extImages, .extText, .extNotes, .extPictures, .extCharts, .extSmartArt, .extTables, .extVideo, .extComments}
                                                                                          c.Checked = True
@@ -235,7 +235,7 @@ Public Class WordJobsTests
         Dim d = Open(Export(selective:=True))
         Assert.Equal({"Slide 2"}, d.Tables.Select(Function(x) Cell(x, 1, 1)))
         Pres.Slides.Range(3).Select()
-        Dim word = Run(AddressOf AddInHost.AddInHost.ThisAddin.zAPPsExtract, Sub(f)
+        Dim word = Run(AddressOf Selledor.Globals.ThisAddin.zAPPsExtract, Sub(f)
                                                                                  DirectCast(f, frmSlideExtract).extSelective.Checked = True
                                                                                  DirectCast(f, frmSlideExtract).extText.Checked = True
                                                                              End Sub)
@@ -250,9 +250,9 @@ Public Class WordJobsTests
     Public Sub NothingSelectedNothingTickedAndNoTablesGiveTheCodesMessages()
         Pres = Host.Window.App.Presentations.Add()
         Pres.Slides.AddSlide(1)
-        Run(AddressOf AddInHost.AddInHost.ThisAddin.zAPPsExtract, Sub(f) DirectCast(f, frmSlideExtract).extText.Checked = False)
+        Run(AddressOf Selledor.Globals.ThisAddin.zAPPsExtract, Sub(f) DirectCast(f, frmSlideExtract).extText.Checked = False)
         Assert.Equal(R.Error_NoSelectionsMarked, Msg)
-        Run(AddressOf AddInHost.AddInHost.ThisAddin.zAPPsExtract, Sub(f)
+        Run(AddressOf Selledor.Globals.ThisAddin.zAPPsExtract, Sub(f)
                                                                       DirectCast(f, frmSlideExtract).extSelective.Checked = True
                                                                       DirectCast(f, frmSlideExtract).extText.Checked = True
                                                                   End Sub)

@@ -15,7 +15,7 @@ Public Class AddInUtilities
     Implements IAddInUtilities
     Public Sub ImportData() Implements IAddInUtilities.ImportData
 
-        AddInHost.AddInHost.ThisAddin.Application.ActiveWindow.Activate()
+        Globals.ThisAddin.Application.ActiveWindow.Activate()
         Ribbon2.ribbon.ActivateTab("SelledorSolo")
 
     End Sub

@@ -22,7 +22,7 @@ Public Class DocLayoutPane
     ''' Field initializers run at construction, so PPT_Doc stays the presentation that was active
     ''' when the pane was created.
     ''' </summary>
-    Private PPT_App As PowerPoint.Application = AddInHost.AddInHost.ThisAddin.Application
+    Private PPT_App As PowerPoint.Application = Globals.ThisAddin.Application
     Private PPT_Doc As PowerPoint.Presentation = PPT_App.ActivePresentation
     Private isLoading As Boolean
     Private isVerifying As Boolean
@@ -101,7 +101,7 @@ Public Class DocLayoutPane
         Dim sStringToCheck As String
 
         Try
-            Call AddInHost.AddInHost.ThisAddin.RemoveOrphanedTaskPanes()
+            Call Globals.ThisAddin.RemoveOrphanedTaskPanes()
 
             ' Must be set before any control value changes below, because the change handlers test
             ' it and return early.
@@ -1077,16 +1077,16 @@ Public Class DocLayoutPane
 
 
         If Button96.Checked Then
-            My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & AddInHost.AddInHost.ThisAddin.Application.Version & ThisAddin.HKEY_CU_PPT, "Img-Quality", 96, RegistryValueKind.DWord)
+            My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & Globals.ThisAddin.Application.Version & ThisAddin.HKEY_CU_PPT, "Img-Quality", 96, RegistryValueKind.DWord)
         End If
         If Button150.Checked Then
-            My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & AddInHost.AddInHost.ThisAddin.Application.Version & ThisAddin.HKEY_CU_PPT, "Img-Quality", 150, RegistryValueKind.DWord)
+            My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & Globals.ThisAddin.Application.Version & ThisAddin.HKEY_CU_PPT, "Img-Quality", 150, RegistryValueKind.DWord)
         End If
         If Button220.Checked Then
-            My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & AddInHost.AddInHost.ThisAddin.Application.Version & ThisAddin.HKEY_CU_PPT, "Img-Quality", 220, RegistryValueKind.DWord)
+            My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & Globals.ThisAddin.Application.Version & ThisAddin.HKEY_CU_PPT, "Img-Quality", 220, RegistryValueKind.DWord)
         End If
         If Button300.Checked Then
-            My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & AddInHost.AddInHost.ThisAddin.Application.Version & ThisAddin.HKEY_CU_PPT, "Img-Quality", 300, RegistryValueKind.DWord)
+            My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & Globals.ThisAddin.Application.Version & ThisAddin.HKEY_CU_PPT, "Img-Quality", 300, RegistryValueKind.DWord)
         End If
 
         ' Exactly one of these three blocks applies while one format button is checked. If none
@@ -1154,14 +1154,14 @@ Public Class DocLayoutPane
         End If
 
         ' Runs whether or not PPTDoc_New succeeded.
-        Call AddInHost.AddInHost.ThisAddin.RemoveDocLayoutTaskPane()
+        Call Globals.ThisAddin.RemoveDocLayoutTaskPane()
 
 
     End Sub
 
     Private Sub Button_Close_TaskPane_Click(sender As Object, e As EventArgs) Handles Button_Close_TaskPane.Click
 
-        Call AddInHost.AddInHost.ThisAddin.RemoveDocLayoutTaskPane()
+        Call Globals.ThisAddin.RemoveDocLayoutTaskPane()
 
     End Sub
 

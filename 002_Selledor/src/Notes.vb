@@ -7,7 +7,7 @@ Imports Microsoft.Office.Interop
 ''' </summary>
 Module Notes
     Dim sld As PowerPoint.Slide
-    Dim pApp As PowerPoint.Application = AddInHost.AddInHost.ThisAddin.Application
+    Dim pApp As PowerPoint.Application = Globals.ThisAddin.Application
 
     Private ReadOnly Property ppt As PowerPoint.Presentation
         Get

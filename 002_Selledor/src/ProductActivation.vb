@@ -36,7 +36,7 @@ Module ProductActivation
                     Ribbon2.addinRegisteredOk = True
             End Select
             If xDate = My.Computer.Registry.GetValue(ThisAddin.HKEY_CU_LicPath, "Date", Nothing) Then Return True
-            If AddInHost.AddInHost.ThisAddin.AccessPrivilegeOK() = False Then Return False
+            If Globals.ThisAddin.AccessPrivilegeOK() = False Then Return False
             'Write No's as they were requested, but 1on just once!
             If My.Computer.Registry.GetValue(ThisAddin.HKEY_CU_Path, "Q3", Nothing) = vbNullString Then
                 fso = CreateObject("Scripting.FileSystemObject")

@@ -29,7 +29,7 @@ Public Class Ribbon2
 
     Private Shared ReadOnly Property Addin As ThisAddin
         Get
-            Return AddInHost.AddInHost.ThisAddin
+            Return Globals.ThisAddin
         End Get
     End Property
 

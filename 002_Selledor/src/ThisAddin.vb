@@ -447,7 +447,7 @@ Err_Handle:
     ''' come before the title in the shapes collection.
     ''' </summary>
     Public Sub zAPPs508Titler()
-        Dim myPresentation As PP.Presentation = AddInHost.AddInHost.ThisAddin.Application.ActivePresentation
+        Dim myPresentation As PP.Presentation = Globals.ThisAddin.Application.ActivePresentation
         Dim Slide As PP.Slide
         Dim Shape As PP.Shape
         Dim Title As String = Nothing
@@ -669,7 +669,7 @@ Err_Handle:
      System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never)>
     Public Sub New(ByVal factory As Microsoft.Office.Tools.Factory, ByVal serviceProvider As System.IServiceProvider)
         MyBase.New(factory, serviceProvider, "AddIn", "ThisAddin")
-        AddInHost.AddInHost.Factory = factory
+        Globals.Factory = factory
     End Sub
 
     <System.Diagnostics.DebuggerNonUserCode(),
@@ -679,8 +679,8 @@ Err_Handle:
         MyBase.Initialize()
         Me.Application = Me.GetHostItem(Of Microsoft.Office.Interop.PowerPoint.Application)(GetType(Microsoft.Office.Interop.PowerPoint.Application), "")
         ' This is set before OnStartup runs, so code reached from Startup, and zAPPs508Titler, can
-        ' reach this add-in through AddInHost.
-        AddInHost.AddInHost.ThisAddin = Me
+        ' reach this add-in through Globals.
+        Globals.ThisAddin = Me
         Global.System.Windows.Forms.Application.EnableVisualStyles()
         Me.InitializeCachedData()
         Me.InitializeControls()
@@ -763,7 +763,7 @@ Err_Handle:
      System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never),
      System.Diagnostics.DebuggerNonUserCode()>
     Private Sub InitializeControls()
-        Me.CustomTaskPanes = AddInHost.AddInHost.Factory.CreateCustomTaskPaneCollection(Nothing, Nothing, "", "", Me)
+        Me.CustomTaskPanes = Globals.Factory.CreateCustomTaskPaneCollection(Nothing, Nothing, "", "", Me)
     End Sub
 
     <System.ComponentModel.EditorBrowsable(System.ComponentModel.EditorBrowsableState.Never),

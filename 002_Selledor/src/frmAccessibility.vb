@@ -11,7 +11,7 @@ Imports PowerPoint = Microsoft.Office.Interop.PowerPoint
 Public Class frmAccessibility
 
     ' Declare PowerPoint objects for use in this code.
-    Dim PPT As PowerPoint.Application = AddInHost.AddInHost.ThisAddin.Application
+    Dim PPT As PowerPoint.Application = Globals.ThisAddin.Application
 
     ''' <summary>
     ''' Both fields are read when the form is created, so the dialog works on the presentation that

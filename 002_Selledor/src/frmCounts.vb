@@ -7,7 +7,7 @@ Imports Resources
 ''' </summary>
 Public Class frmCounts
   'Version 10.0
-  Dim ppt As Microsoft.Office.Interop.PowerPoint.Application = Global.AddInHost.AddInHost.ThisAddin.Application
+  Dim ppt As Microsoft.Office.Interop.PowerPoint.Application = Globals.ThisAddin.Application
 
   Private Sub Cancel_Button_Click(sender As Object, e As EventArgs) Handles Cancel_Button.Click
     Me.DialogResult = DialogResult.OK

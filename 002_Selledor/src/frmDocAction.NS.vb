@@ -7,7 +7,7 @@ Imports Microsoft.Win32
 
 Partial Public Class frmDocAction
 
-    Private ppApp As PowerPoint.Application = AddInHost.AddInHost.ThisAddin.Application
+    Private ppApp As PowerPoint.Application = Globals.ThisAddin.Application
     Private wdApp As Word.Application
     ''' <summary>
     ''' Field initializers run on construction, so this holds the presentation active when the

@@ -259,12 +259,12 @@ Partial Public Class frmDocCreate
             _presentation.Slides(1).Tags.Add(REGSYS_IMGTYPE, _selectionItems(10))
 
             'Add to registry for next time to suggest same value (although file based)
-            If Me.Button96.Checked = True Then My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & AddInHost.AddInHost.ThisAddin.Application.Version & ThisAddin.HKEY_CU_PPT, REG_ImageQuality, 96, RegistryValueKind.DWord)
+            If Me.Button96.Checked = True Then My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & Globals.ThisAddin.Application.Version & ThisAddin.HKEY_CU_PPT, REG_ImageQuality, 96, RegistryValueKind.DWord)
             ' Uses the same registry key as the option handlers. The key is built from the
             ' PowerPoint version, so each Office version keeps its own preference.
-            If Me.Button150.Checked = True Then My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & AddInHost.AddInHost.ThisAddin.Application.Version & ThisAddin.HKEY_CU_PPT, REG_ImageQuality, 150, RegistryValueKind.DWord)
-            If Me.Button220.Checked = True Then My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & AddInHost.AddInHost.ThisAddin.Application.Version & ThisAddin.HKEY_CU_PPT, REG_ImageQuality, 220, RegistryValueKind.DWord)
-            If Me.Button300.Checked = True Then My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & AddInHost.AddInHost.ThisAddin.Application.Version & ThisAddin.HKEY_CU_PPT, REG_ImageQuality, 300, RegistryValueKind.DWord)
+            If Me.Button150.Checked = True Then My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & Globals.ThisAddin.Application.Version & ThisAddin.HKEY_CU_PPT, REG_ImageQuality, 150, RegistryValueKind.DWord)
+            If Me.Button220.Checked = True Then My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & Globals.ThisAddin.Application.Version & ThisAddin.HKEY_CU_PPT, REG_ImageQuality, 220, RegistryValueKind.DWord)
+            If Me.Button300.Checked = True Then My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & Globals.ThisAddin.Application.Version & ThisAddin.HKEY_CU_PPT, REG_ImageQuality, 300, RegistryValueKind.DWord)
 
             ' These three checks run in turn, so if more than one format were checked, the last
             ' one, TIF, would decide. With none checked, the helper keeps its earlier values.

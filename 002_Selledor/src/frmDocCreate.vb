@@ -24,7 +24,7 @@ Partial Public Class frmDocCreate
     ''' form is created. If ThisAddin is not yet set at that moment, construction fails with a
     ''' NullReferenceException.
     ''' </summary>
-    Private _powerPointApp As Microsoft.Office.Interop.PowerPoint.Application = Global.AddInHost.AddInHost.ThisAddin.Application     'Reference to the active instance of the PowerPoint
+    Private _powerPointApp As Microsoft.Office.Interop.PowerPoint.Application = Globals.ThisAddin.Application     'Reference to the active instance of the PowerPoint
     'application.
     Private _presentation As Microsoft.Office.Interop.PowerPoint.Presentation   'Reference to the active presentation.
 #End Region

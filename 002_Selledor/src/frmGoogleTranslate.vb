@@ -4,7 +4,7 @@ Imports System.IO
 Imports System.Runtime.InteropServices
 
 Public Class frmGoogleTranslate
-    Dim PPTapp As PowerPoint.Application = AddInHost.AddInHost.ThisAddin.Application
+    Dim PPTapp As PowerPoint.Application = Globals.ThisAddin.Application
     Dim WordApp As Word.Application
     Dim WordPPT As PowerPoint.Presentation = PPTapp.ActivePresentation
     ''' <summary>

@@ -14,7 +14,7 @@ Public Class frmSlideExtract
     ''' These fields are evaluated when the form is constructed, so the form stays bound to the
     ''' presentation that was active at that moment.
     ''' </summary>
-    Dim objPPT As PowerPoint.Application = AddInHost.AddInHost.ThisAddin.Application
+    Dim objPPT As PowerPoint.Application = Globals.ThisAddin.Application
     Dim objPres As PowerPoint.Presentation = objPPT.ActivePresentation
     Dim currSlide As PowerPoint.Slide
     Dim mywordr As Word.Range = Nothing
@@ -87,16 +87,16 @@ Public Class frmSlideExtract
             ' The chosen resolution is written to the user's PowerPoint Options key, where slide
             ' Export reads it, before any slide is exported, so Export in ImportImages runs after
             ' it. The value stays in the registry after the dialog closes.
-            Global.Selledor.My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & AddInHost.AddInHost.ThisAddin.Application.Version & "\PowerPoint\Options", "ExportBitmapResolution", 96, Microsoft.Win32.RegistryValueKind.DWord)
+            Global.Selledor.My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & Globals.ThisAddin.Application.Version & "\PowerPoint\Options", "ExportBitmapResolution", 96, Microsoft.Win32.RegistryValueKind.DWord)
         End If
         If Button150.Checked Then
-            Global.Selledor.My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & AddInHost.AddInHost.ThisAddin.Application.Version & "\PowerPoint\Options", "ExportBitmapResolution", 150, Microsoft.Win32.RegistryValueKind.DWord)
+            Global.Selledor.My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & Globals.ThisAddin.Application.Version & "\PowerPoint\Options", "ExportBitmapResolution", 150, Microsoft.Win32.RegistryValueKind.DWord)
         End If
         If Button220.Checked Then
-            Global.Selledor.My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & AddInHost.AddInHost.ThisAddin.Application.Version & "\PowerPoint\Options", "ExportBitmapResolution", 220, Microsoft.Win32.RegistryValueKind.DWord)
+            Global.Selledor.My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & Globals.ThisAddin.Application.Version & "\PowerPoint\Options", "ExportBitmapResolution", 220, Microsoft.Win32.RegistryValueKind.DWord)
         End If
         If Button300.Checked Then
-            Global.Selledor.My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & AddInHost.AddInHost.ThisAddin.Application.Version & "\PowerPoint\Options", "ExportBitmapResolution", 300, Microsoft.Win32.RegistryValueKind.DWord)
+            Global.Selledor.My.Computer.Registry.SetValue(ThisAddin.HKEY_CU_Office & Globals.ThisAddin.Application.Version & "\PowerPoint\Options", "ExportBitmapResolution", 300, Microsoft.Win32.RegistryValueKind.DWord)
         End If
 
         ' Exactly one format button is checked, because TIF is checked at design time and the

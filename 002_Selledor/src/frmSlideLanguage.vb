@@ -11,7 +11,7 @@ Public Class frmSlideLanguage
     ' Adjusted languages on individual slides to current default language
 
     ' Local variables
-    Dim PPApp As PowerPoint.Application = AddInHost.AddInHost.ThisAddin.Application
+    Dim PPApp As PowerPoint.Application = Globals.ThisAddin.Application
     Dim WordApplication As Word.Application
     Dim Pres As PowerPoint.Presentation = PPApp.ActivePresentation
     Dim CreatedApp As Boolean

@@ -9,7 +9,7 @@ Imports Resources.ResourceStrings
 Public Class frmSlidePicInsert
     Inherits PlainDialog
 
-    Dim app As PowerPoint.Application = AddInHost.AddInHost.ThisAddin.Application
+    Dim app As PowerPoint.Application = Globals.ThisAddin.Application
     Dim pre As PowerPoint.Presentation = app.ActivePresentation
     Friend TextBox3 As New TextBox With {.Location = New Point(12, 28), .Width = 300}
     Friend WithEvents Button1 As New Button With {.Text = "Browse...", .Location = New Point(320, 26), .AutoSize = True}

@@ -12,8 +12,8 @@ Imports System.Windows.Forms
 
 Public Class frmSlidePicLink
 
-    Dim app As PowerPoint.Application = Global.AddInHost.AddInHost.ThisAddin.Application
-    Dim pre As PowerPoint.Presentation = Global.AddInHost.AddInHost.ThisAddin.Application.ActivePresentation
+    Dim app As PowerPoint.Application = Globals.ThisAddin.Application
+    Dim pre As PowerPoint.Presentation = Globals.ThisAddin.Application.ActivePresentation
 
     Dim LinkedPicNumber As Integer = 0
     Dim AddInEnd As Integer = 0

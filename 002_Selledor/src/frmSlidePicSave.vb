@@ -10,7 +10,7 @@ Public Class frmSlidePicSave
     ''' presentation are read once when the form is created. Switching presentations afterwards does
     ''' not change the target.
     ''' </summary>
-    Private PowerPointApp As PowerPoint.Application = AddInHost.AddInHost.ThisAddin.Application
+    Private PowerPointApp As PowerPoint.Application = Globals.ThisAddin.Application
     Private tPresentation As PowerPoint.Presentation = PowerPointApp.ActivePresentation
     Private PresSave As PowerPoint.Presentation
     Private CellPosY As Integer = 0

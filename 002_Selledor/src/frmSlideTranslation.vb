@@ -9,7 +9,7 @@ Public Class frmSlideTranslation
     ''' Field initializers run when the form is constructed, so mPP is the presentation active at
     ''' that moment, and every export or import in this dialog works on it.
     ''' </summary>
-    Dim appPP As PowerPoint.Application = AddInHost.AddInHost.ThisAddin.Application
+    Dim appPP As PowerPoint.Application = Globals.ThisAddin.Application
     Dim appWD As Word.Application
     Dim mPP As PowerPoint.Presentation = appPP.ActivePresentation
     Dim sld As PowerPoint.Slide

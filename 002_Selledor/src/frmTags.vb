@@ -9,7 +9,7 @@ Imports Resources
 ''' </summary>
 Public Class frmTags
     'Setting up access to PowerPoint presentation
-    Dim oPres As PowerPoint.Presentation = AddInHost.AddInHost.ThisAddin.Application.ActivePresentation
+    Dim oPres As PowerPoint.Presentation = Globals.ThisAddin.Application.ActivePresentation
     Dim thisSlide As PowerPoint.Slide
     Dim PrevItemText As String
     Dim currentSect As Integer
@@ -544,7 +544,7 @@ Public Class frmTags
         StoreTopName = Nothing
         StoreSTopName = Nothing
 
-        AddInHost.AddInHost.ThisAddin.TagReset(True)
+        Globals.ThisAddin.TagReset(True)
         For Each s As PowerPoint.Slide In oPres.Slides
             s.Tags.Delete(cTagPPTTopic) : s.Tags.Delete(cTagPPTSubTopic) : s.Tags.Delete(cTagDoNotExtract)
         Next

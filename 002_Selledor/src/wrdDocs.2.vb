@@ -9,7 +9,7 @@ Partial Module wrdDocs
 
     Private wApp As Word.Application
     Private notesDoc As Word.Document
-    Private pApp As PPT.Application = AddInHost.AddInHost.ThisAddin.Application
+    Private pApp As PPT.Application = Globals.ThisAddin.Application
     Private uSlides As String = Nothing
     Private strCurDoc As String = Nothing
     Private wrkDir As String = Nothing

@@ -71,7 +71,7 @@ Module LicenseChecker
                 Exit Function
             End If
             'first login of the day
-            If AddInHost.AddInHost.ThisAddin.AccessPrivilegeOK() = False Then
+            If Globals.ThisAddin.AccessPrivilegeOK() = False Then
                 CheckLicense = False
                 Exit Function
             End If

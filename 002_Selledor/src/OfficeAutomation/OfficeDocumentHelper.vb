@@ -37,7 +37,7 @@ Module OfficeDocumentHelper
     ''' <summary>
     ''' Read once when the module is first used; the same application object is used from then on.
     ''' </summary>
-    Private _powerPointApp As PowerPoint.Application = AddInHost.AddInHost.ThisAddin.Application
+    Private _powerPointApp As PowerPoint.Application = Globals.ThisAddin.Application
 
     Private _isInitialized As Boolean
     Private _isUpdating As Boolean

@@ -2,7 +2,7 @@ Imports Selledor
 Imports PowerPoint = Microsoft.Office.Interop.PowerPoint
 Namespace Global.SlideNotes
 Module SlideNotesTools
-    Private pptApp As PowerPoint.Application = AddInHost.AddInHost.ThisAddin.Application
+    Private pptApp As PowerPoint.Application = Globals.ThisAddin.Application
     ''' <summary>
     ''' Read at each use, so every call works on the presentation that is active when it runs.
     ''' </summary>
