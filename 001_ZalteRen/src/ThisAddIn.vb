@@ -20,7 +20,7 @@ Partial Public NotInheritable Class ThisAddIn
     Dim ProductIcon As String = String.Empty
     Dim ProductFiles As String = String.Empty
     Dim ProductPriorMajor As String = String.Empty
-    Dim ProductNumber As Integer = 0
+    Dim ProductMajorNumber As Integer = 0
     Dim HKEY_CU As String = String.Empty
     Dim HKEY_CU_Prod As String = String.Empty
     Dim HKEY_CU_Path As String = String.Empty
@@ -52,11 +52,11 @@ Partial Public NotInheritable Class ThisAddIn
     ''' empty, so values a user or an installer has already set survive every later start.
     ''' </summary>
     Private Sub PerformManagerDuties()
-        Dim UIculture As Integer = Application.LanguageSettings.LanguageID(MsoAppLanguageID.msoLanguageIDUI)
-        Dim pResource As New Globalization.CultureInfo(UIculture)
+        Dim UILanguageID As Integer = Application.LanguageSettings.LanguageID(MsoAppLanguageID.msoLanguageIDUI)
+        Dim UICulture As New Globalization.CultureInfo(UILanguageID)
         ' Resources are looked up in the Office UI language from here on, so the collection folder
         ' names taken from My.Resources below follow that language.
-        System.Threading.Thread.CurrentThread.CurrentUICulture() = pResource
+        System.Threading.Thread.CurrentThread.CurrentUICulture = UICulture
 
         Dim addinsub As Microsoft.Win32.RegistryKey
         ' Products are listed under the machine-wide key. When that key is absent, nothing is
@@ -66,12 +66,12 @@ Partial Public NotInheritable Class ThisAddIn
         If addinsub IsNot Nothing Then
             pApp = Globals.ThisAddIn.Application
             Me.OfficeVersion = pApp.Version
-            Dim ba As String() = Split(pApp.Build, ".")
+            Dim buildParts As String() = Split(pApp.Build, ".")
             Me.ActualVersion = pApp.Version
             ' And evaluates both sides, so the first build segment is converted to a number on
             ' every host version and must be numeric. A 16.0 host with a build below 10827 is
             ' recorded as 17.0, while OfficeVersion keeps the reported value.
-            If Me.ActualVersion = "16.0" And ba(0) < 10827 Then Me.ActualVersion = "17.0" 'Adjust for September 2020 misnamed release
+            If Me.ActualVersion = "16.0" And buildParts(0) < 10827 Then Me.ActualVersion = "17.0" 'Adjust for September 2020 misnamed release
 
             Me.HKEY_CU = "HKEY_CURRENT_USER\" & PubRegHive
             ' Set only when empty, so the version recorded on the first run is kept on later
@@ -114,12 +114,12 @@ Partial Public NotInheritable Class ThisAddIn
                 If Not String.IsNullOrEmpty(subKeys(ctr)) Then
                     Me.ProductName = subKeys(ctr)
                     Dim productKey As Microsoft.Win32.RegistryKey = addinsub.OpenSubKey(Me.ProductName)
-                    Me.ProductNumber = productKey.GetValue("Major Version")
-                    Me.ProductMajor = Me.ProductNumber.ToString & ".0"
+                    Me.ProductMajorNumber = productKey.GetValue("Major Version")
+                    Me.ProductMajor = Me.ProductMajorNumber.ToString & ".0"
                     Me.ProductMinor = productKey.GetValue("Minor Version")
                     ' For Major Version 5, ProductMajor is "5.0" and ProductPriorMajor is "4.0". A
                     ' missing major gives "0.0" and "-1.0".
-                    Me.ProductPriorMajor = (Me.ProductNumber - 1).ToString & ".0"
+                    Me.ProductPriorMajor = (Me.ProductMajorNumber - 1).ToString & ".0"
                     Me.ProductAddin = productKey.GetValue("ProductAddin")
                     Me.LoadBehavior = productKey.GetValue("LoadBehavior")
                     Me.LoadMasters = productKey.GetValue("ProductMasters")
