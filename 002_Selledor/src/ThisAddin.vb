@@ -321,8 +321,8 @@ Err_Handle:
     End Sub
 
     Public Sub TagAdd()
-        Dim newtag As frmTags = New frmTags()
-        newtag.Show()
+        Dim tags As frmTags = New frmTags()
+        tags.Show()
     End Sub
     ''' <summary>
     ''' With NoMessage True, both the confirmation and the completion message are skipped, so
@@ -379,27 +379,27 @@ Err_Handle:
     End Sub
 
     Public Sub zAPPsExportText()
-        Dim mExtract As frmSlideTranslation = New frmSlideTranslation
+        Dim translation As frmSlideTranslation = New frmSlideTranslation
         ' ImportSW is shared, so it is set through the class and must be assigned before
         ' ShowDialog. False selects export; zAPPsImportText sets True.
         frmSlideTranslation.ImportSW = False
-        mExtract.ShowDialog()
+        translation.ShowDialog()
     End Sub
     Public Sub zAPPsImportText()
-        Dim mExtract As frmSlideTranslation = New frmSlideTranslation
-        mExtract.GroupBox1.Text = ResourceStrings.frmSlideTranslation_Import
+        Dim translation As frmSlideTranslation = New frmSlideTranslation
+        translation.GroupBox1.Text = ResourceStrings.frmSlideTranslation_Import
         frmSlideTranslation.ImportSW = True
-        mExtract.ShowDialog()
+        translation.ShowDialog()
     End Sub
 
     Public Sub zAPPsChangeLanguage()
-        Dim mExtract As frmSlideLanguage = New frmSlideLanguage
-        mExtract.ShowDialog()
+        Dim language As frmSlideLanguage = New frmSlideLanguage
+        language.ShowDialog()
     End Sub
 
     Public Sub zAPPsCount()
-        Dim mExtract As frmCounts = New frmCounts
-        mExtract.ShowDialog()
+        Dim counts As frmCounts = New frmCounts
+        counts.ShowDialog()
     End Sub
 
     Public Sub zAPPsImport()
