@@ -450,7 +450,6 @@ Err_Handle:
         Dim myPresentation As PP.Presentation = Globals.ThisAddin.Application.ActivePresentation
         Dim Slide As PP.Slide
         Dim Shape As PP.Shape
-        Dim Title As String = Nothing
 
         Dim i As Integer = 1
         Try
@@ -468,8 +467,7 @@ Err_Handle:
                                         ' If a slide has several title placeholders with text, the
                                         ' last one wins. A slide with no title text keeps whatever
                                         ' "Outline" tag it already had.
-                                        Title = Shape.TextFrame.TextRange.Text
-                                        Slide.Tags.Add("Outline", Title)
+                                        Slide.Tags.Add("Outline", Shape.TextFrame.TextRange.Text)
                                     End If
                                 End If
                         End Select
