@@ -21,16 +21,16 @@ Module Notes
     ''' new marker lines.
     ''' </summary>
     Public Function MarkNotes(ByRef atMarker As String) As Boolean
-        Dim aBlock As Boolean = False
+        Dim hasSelection As Boolean = False
         If Not pApp.ActiveWindow.ActivePane.ViewType = PowerPoint.PpViewType.ppViewNotesPage Then
             Call ValidationError(Resources.ResourceStrings.Notes_Error)
             Return False
         End If
 
         If pApp.ActiveWindow.Selection.TextRange2.Length = 0 Then
-            aBlock = False
+            hasSelection = False
         Else
-            aBlock = True
+            hasSelection = True
             pApp.ActiveWindow.Selection.Copy()
         End If
 
@@ -58,7 +58,7 @@ Module Notes
         End With
         ' Paragraph 2 is selected above, so the copied text replaces it and sits between the
         ' markers.
-        If aBlock Then pApp.ActiveWindow.Selection.TextRange2.Paste()
+        If hasSelection Then pApp.ActiveWindow.Selection.TextRange2.Paste()
 
         Return True
 
