@@ -11,12 +11,12 @@ Imports OfficeAutomation
 Public Class DocLayoutPane
 
     ''' <summary>
-    ''' nSelected and nCount serve as loop counters. nSlide counts selective entries, and nChange
+    ''' nSelected and nCount serve as loop counters. nSelective counts selective entries, and nChange
     ''' holds the picked ListView1 index, or -1 for none.
     ''' </summary>
     Private nSelected As Integer
     Private nCount As Integer
-    Private nSlide As Integer
+    Private nSelective As Integer
     Private nChange As Integer
     ''' <summary>
     ''' Field initializers run at construction, so PPT_Doc stays the presentation that was active
@@ -286,19 +286,19 @@ Public Class DocLayoutPane
                 ' catch.
                 If (PPT_Doc.Slides(1).Tags.Item("Layout-CntSelective") = Nothing) Then
 
-                    nSlide = 0
+                    nSelective = 0
 
                 Else
 
-                    nSlide = PPT_Doc.Slides(1).Tags.Item("Layout-CntSelective")
+                    nSelective = PPT_Doc.Slides(1).Tags.Item("Layout-CntSelective")
 
                 End If
 
-                If (nSlide > 0) Then
+                If (nSelective > 0) Then
 
                     ' Entries land in slots 13 onward and are appended after row 12, which keeps
                     ' slot and row indexes equal.
-                    For nCount = 1 To nSlide
+                    For nCount = 1 To nSelective
 
                         sDocAspects(12 + nCount) = PPT_Doc.Slides(1).Tags.Item("Layout-Selective_" & nCount.ToString)
                         ListBox1.Items.Add(sDocAspects(12 + nCount))
@@ -786,7 +786,7 @@ Public Class DocLayoutPane
 
         sHelp = TextBox_Selective_Slides.Text
         ' The slot is taken from the row count before the Add, so the entry lands at the same
-        ' index as its new row. Continue reads sDocAspects(13) to sDocAspects(12 + nSlide), which
+        ' index as its new row. Continue reads sDocAspects(13) to sDocAspects(12 + nSelective), which
         ' matches only while rows 0 to 12 are the fixed settings.
         sDocAspects(ListBox1.Items.Count) = ResourceStrings.Doc_LayoutSelective & " : " & sHelp & " : " & ResourceStrings.Doc_Layout & " : " & sSLD_Layouts(nChange)
         ListBox1.Items.Add(ResourceStrings.Doc_LayoutSelective & " : " & sHelp & " : " & ResourceStrings.Doc_Layout & " : " & sSLD_Layouts(nChange))
@@ -795,7 +795,7 @@ Public Class DocLayoutPane
         MsgText.ForeColor = Color.Blue
         TextBox_Selective_Slides.Text = Nothing
         TextBox_Selective_Slides.Focus()
-        nSlide = nSlide + 1
+        nSelective = nSelective + 1
         nChange = -1
 
     End Sub
@@ -830,7 +830,7 @@ Public Class DocLayoutPane
                 ListBox1.Items.Remove(ListBox1.Items(ListBox1.SelectedIndex))
                 MsgText.Text = ResourceStrings.cMsg_ActionSuccessful
                 MsgText.ForeColor = Color.Blue
-                nSlide = nSlide - 1
+                nSelective = nSelective - 1
 
             End If
 
@@ -1125,11 +1125,11 @@ Public Class DocLayoutPane
         Next
 
         ' Count of selective entries. Load reads back Layout-Selective_1 up to this number.
-        PPT_Doc.Slides(1).Tags.Add("Layout-CntSelective", nSlide.ToString)
+        PPT_Doc.Slides(1).Tags.Add("Layout-CntSelective", nSelective.ToString)
 
-        If (nSlide > 0) Then
+        If (nSelective > 0) Then
 
-            For nCount = 1 To nSlide
+            For nCount = 1 To nSelective
 
                 PPT_Doc.Slides(1).Tags.Add("Layout-Selective_" & nCount.ToString, sDocAspects(12 + nCount))
 
