@@ -11,13 +11,13 @@ Imports OfficeAutomation
 Public Class DocLayoutPane
 
     ''' <summary>
-    ''' nSelected and nCount serve as loop counters. nSelective counts selective entries, and nChange
-    ''' holds the picked ListView1 index, or -1 for none.
+    ''' nSelected and nCount serve as loop counters. nSelective counts selective entries, and
+    ''' nPickedLayout holds the picked ListView1 index, or -1 for none.
     ''' </summary>
     Private nSelected As Integer
     Private nCount As Integer
     Private nSelective As Integer
-    Private nChange As Integer
+    Private nPickedLayout As Integer
     ''' <summary>
     ''' Field initializers run at construction, so PPT_Doc stays the presentation that was active
     ''' when the pane was created.
@@ -64,12 +64,12 @@ Public Class DocLayoutPane
             Next
 
             ' During load a selection only adds the default-layout row to the summary. Afterwards
-            ' it records the picked layout index in nChange for the Change and Add buttons.
+            ' it records the picked layout index in nPickedLayout for the Change and Add buttons.
             If isLoading = True Then
                 ListBox1.Items.Add("Slide Layout default: " & sSLD_Layouts(value))
 
             Else
-                nChange = value
+                nPickedLayout = value
 
             End If
 
@@ -119,7 +119,7 @@ Public Class DocLayoutPane
                 ListView1.Items.Add(sSLD_Layouts(nSelected), nSelected)
             Next
 
-            nChange = -1
+            nPickedLayout = -1
 
             ' Needs at least one slide, otherwise the call throws and the catch reports the error.
             ' The value "A" is what Continue writes, so it marks a presentation already configured
@@ -487,7 +487,7 @@ Public Class DocLayoutPane
             ' do not rewrite sDocAspects or list rows while loading.
             isLoading = False
             ListView1.SelectedItems.Clear()
-            nChange = -1
+            nPickedLayout = -1
 
         Catch ex As Exception
             Err.Clear()
@@ -621,7 +621,7 @@ Public Class DocLayoutPane
         End If
 
         ListView1.SelectedItems.Clear()
-        nChange = -1
+        nPickedLayout = -1
 
     End Sub
 
@@ -640,7 +640,7 @@ Public Class DocLayoutPane
         End If
 
         ListView1.SelectedItems.Clear()
-        nChange = -1
+        nPickedLayout = -1
 
     End Sub
 
@@ -740,7 +740,7 @@ Public Class DocLayoutPane
         MsgText.ForeColor = Color.Blue
 
         ' -1 means no layout was picked since the last reset.
-        If nChange = -1 Then
+        If nPickedLayout = -1 Then
             Beep()
             MsgText.Text = ResourceStrings.Doc_LayoutMissing
             MsgText.ForeColor = Color.Red
@@ -750,12 +750,12 @@ Public Class DocLayoutPane
 
         ' The layout name is stored, not the index. Load shows it as text without selecting a list
         ' item.
-        sDocAspects(5) = sSLD_Layouts(nChange)
-        ListBox1.Items(5) = ResourceStrings.Doc_LayoutDefault & " : " & sSLD_Layouts(nChange)
+        sDocAspects(5) = sSLD_Layouts(nPickedLayout)
+        ListBox1.Items(5) = ResourceStrings.Doc_LayoutDefault & " : " & sSLD_Layouts(nPickedLayout)
         MsgText.Text = ResourceStrings.cMsg_ActionSuccessful
         MsgText.ForeColor = Color.Blue
         ListView1.SelectedItems.Clear()
-        nChange = -1
+        nPickedLayout = -1
 
     End Sub
 
@@ -766,7 +766,7 @@ Public Class DocLayoutPane
         MsgText.Text = Nothing
         MsgText.ForeColor = Color.Blue
 
-        If nChange = -1 Then
+        If nPickedLayout = -1 Then
             Beep()
             MsgText.Text = ResourceStrings.Doc_LayoutMissing
             MsgText.ForeColor = Color.Red
@@ -788,15 +788,15 @@ Public Class DocLayoutPane
         ' The slot is taken from the row count before the Add, so the entry lands at the same
         ' index as its new row. Continue reads sDocAspects(13) to sDocAspects(12 + nSelective), which
         ' matches only while rows 0 to 12 are the fixed settings.
-        sDocAspects(ListBox1.Items.Count) = ResourceStrings.Doc_LayoutSelective & " : " & sHelp & " : " & ResourceStrings.Doc_Layout & " : " & sSLD_Layouts(nChange)
-        ListBox1.Items.Add(ResourceStrings.Doc_LayoutSelective & " : " & sHelp & " : " & ResourceStrings.Doc_Layout & " : " & sSLD_Layouts(nChange))
+        sDocAspects(ListBox1.Items.Count) = ResourceStrings.Doc_LayoutSelective & " : " & sHelp & " : " & ResourceStrings.Doc_Layout & " : " & sSLD_Layouts(nPickedLayout)
+        ListBox1.Items.Add(ResourceStrings.Doc_LayoutSelective & " : " & sHelp & " : " & ResourceStrings.Doc_Layout & " : " & sSLD_Layouts(nPickedLayout))
         ListView1.SelectedItems.Clear()
         MsgText.Text = ResourceStrings.cMsg_ActionSuccessful
         MsgText.ForeColor = Color.Blue
         TextBox_Selective_Slides.Text = Nothing
         TextBox_Selective_Slides.Focus()
         nSelective = nSelective + 1
-        nChange = -1
+        nPickedLayout = -1
 
     End Sub
 
