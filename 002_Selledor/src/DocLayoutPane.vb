@@ -11,10 +11,10 @@ Imports OfficeAutomation
 Public Class DocLayoutPane
 
     ''' <summary>
-    ''' nSelected and nCount serve as loop counters. nSelective counts selective entries, and
+    ''' nImage and nCount serve as loop counters. nSelective counts selective entries, and
     ''' nPickedLayout holds the picked ListView1 index, or -1 for none.
     ''' </summary>
-    Private nSelected As Integer
+    Private nImage As Integer
     Private nCount As Integer
     Private nSelective As Integer
     Private nPickedLayout As Integer
@@ -113,10 +113,10 @@ Public Class DocLayoutPane
 
             ' hier wird die Anzahl der Images geprüft - in der Listview die Zeilen eingefügt und die Bilder zugeordnet
 
-            For nSelected = 0 To ImageList1.Images.Count - 1
+            For nImage = 0 To ImageList1.Images.Count - 1
                 ' Item text index and image index are the same. More images than entries in
                 ' sSLD_Layouts would throw here.
-                ListView1.Items.Add(sSLD_Layouts(nSelected), nSelected)
+                ListView1.Items.Add(sSLD_Layouts(nImage), nImage)
             Next
 
             nPickedLayout = -1
@@ -761,7 +761,7 @@ Public Class DocLayoutPane
 
     Private Sub Button_Add_Selective_Click(sender As Object, e As EventArgs) Handles Button_Add_Selective.Click
 
-        Dim sHelp As String
+        Dim sSlides As String
 
         MsgText.Text = Nothing
         MsgText.ForeColor = Color.Blue
@@ -784,12 +784,12 @@ Public Class DocLayoutPane
 
         End If
 
-        sHelp = TextBox_Selective_Slides.Text
+        sSlides = TextBox_Selective_Slides.Text
         ' The slot is taken from the row count before the Add, so the entry lands at the same
         ' index as its new row. Continue reads sDocAspects(13) to sDocAspects(12 + nSelective), which
         ' matches only while rows 0 to 12 are the fixed settings.
-        sDocAspects(ListBox1.Items.Count) = ResourceStrings.Doc_LayoutSelective & " : " & sHelp & " : " & ResourceStrings.Doc_Layout & " : " & sSLD_Layouts(nPickedLayout)
-        ListBox1.Items.Add(ResourceStrings.Doc_LayoutSelective & " : " & sHelp & " : " & ResourceStrings.Doc_Layout & " : " & sSLD_Layouts(nPickedLayout))
+        sDocAspects(ListBox1.Items.Count) = ResourceStrings.Doc_LayoutSelective & " : " & sSlides & " : " & ResourceStrings.Doc_Layout & " : " & sSLD_Layouts(nPickedLayout)
+        ListBox1.Items.Add(ResourceStrings.Doc_LayoutSelective & " : " & sSlides & " : " & ResourceStrings.Doc_Layout & " : " & sSLD_Layouts(nPickedLayout))
         ListView1.SelectedItems.Clear()
         MsgText.Text = ResourceStrings.cMsg_ActionSuccessful
         MsgText.ForeColor = Color.Blue
