@@ -962,8 +962,8 @@ Public Class DocLayoutPane
 
     Private Sub Button_Continue_Settings_Click(sender As Object, e As EventArgs) Handles Button_Continue_Settings.Click
 
-        Dim sTextToRange As String
-        Dim sTextFromRange As String
+        Dim sSlideList As String
+        Dim sEntry As String
         Dim sLayoutSelective As String
         Dim nCpyTags As Integer
 
@@ -1134,13 +1134,13 @@ Public Class DocLayoutPane
                 PPT_Doc.Slides(1).Tags.Add("Layout-Selective_" & nCount.ToString, sDocAspects(12 + nCount))
 
                 ' this is the code part to identify the given slides and to fix this layout as new layout info
-                sTextFromRange = sDocAspects(12 + nCount)
-                sTextToRange = nPageSelect(sTextFromRange, True)
-                sLayoutSelective = nPageSelect(sTextFromRange, False)
-                ' text is passed ByRef, so sTextToRange is replaced by the expanded number list
+                sEntry = sDocAspects(12 + nCount)
+                sSlideList = SelectiveEntryPart(sEntry, True)
+                sLayoutSelective = SelectiveEntryPart(sEntry, False)
+                ' text is passed ByRef, so sSlideList is replaced by the expanded number list
                 ' before performLayoutSelective reads it.
-                ExtractSelNumbers(sTextToRange)
-                performLayoutSelective(sTextToRange, sLayoutSelective)        ' (page, I want to change, layout I want to set for)
+                ExtractSelNumbers(sSlideList)
+                performLayoutSelective(sSlideList, sLayoutSelective)        ' (page, I want to change, layout I want to set for)
 
             Next
 
@@ -1174,7 +1174,7 @@ Public Class DocLayoutPane
 
     End Sub
 
-    Private Function nPageSelect(ByRef text As String, bBefore As Boolean) As String
+    Private Function SelectiveEntryPart(ByRef text As String, bBefore As Boolean) As String
         Dim textOut As String
 
         ' An entry is "Doc_LayoutSelective : slides : Doc_Layout : layout name". True removes the
@@ -1202,7 +1202,7 @@ Public Class DocLayoutPane
         Dim myArr As Array
         Dim MyArrC As Array
         Dim x As Integer = 0
-        Dim anarray As String
+        Dim sItem As String
         Dim LoAr As Long
         Dim LoArUb As Integer
         Dim OutputText As String
@@ -1219,9 +1219,9 @@ Public Class DocLayoutPane
 
         LoArUb = myArr.Length
         While x <> LoArUb
-            anarray = myArr(x)
-            If (anarray.Contains("-")) Then
-                MyArrC = Split(anarray, "-", , vbTextCompare)
+            sItem = myArr(x)
+            If (sItem.Contains("-")) Then
+                MyArrC = Split(sItem, "-", , vbTextCompare)
                 i = MyArrC(0)
                 lastvalue = MyArrC(1)
                 ' A start or end that is no number would keep the value of an earlier item.
@@ -1234,7 +1234,7 @@ Public Class DocLayoutPane
                 End While
 
             Else
-                OutputText = OutputText & anarray & ","
+                OutputText = OutputText & sItem & ","
 
             End If
 
@@ -1265,7 +1265,7 @@ Public Class DocLayoutPane
         myArr = Split(x, ",", , vbTextCompare)
 
         Dim value As Integer = 0
-        Dim slidecountreal As Integer = 1
+        Dim slideNumber As Integer = 1
         Dim LoArUb As Integer
 
         LoArUb = myArr.Length
@@ -1274,14 +1274,14 @@ Public Class DocLayoutPane
 
         While value <> LoArUb
 
-            slidecountreal = 0
-            slidecountreal = myArr(value)
+            slideNumber = 0
+            slideNumber = myArr(value)
 
-            If Not (slidecountreal = 0) Then  ' slide 0 is not permitted in PPT
+            If Not (slideNumber = 0) Then  ' slide 0 is not permitted in PPT
 
-                If (slidecountreal < PPT_Doc.Slides.Count + 1) Then 'prevent out of Range
+                If (slideNumber < PPT_Doc.Slides.Count + 1) Then 'prevent out of Range
 
-                    PPT_Doc.Slides(slidecountreal).Tags.Add("Layout-Default", layout)
+                    PPT_Doc.Slides(slideNumber).Tags.Add("Layout-Default", layout)
 
                 End If
 
