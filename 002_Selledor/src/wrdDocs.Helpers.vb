@@ -25,7 +25,7 @@ Partial Module wrdDocs
     Private slideUstring, notesUstring As String
     Private i, SlideCount, NetSlideCt, SlideSize As Integer
     Private myDoc, myPPT As Object
-    Private iStrN, iSlideCt, scaleSize, slideTitle As String
+    Private slotsPerPage, iSlideCt, scaleSize, slideTitle As String
     Private strCopyrightInfo, strRevDate As String
     Private BmkNbr As Integer
     Public Const LGPassword As String = "CT2969"
@@ -61,7 +61,7 @@ Partial Module wrdDocs
     Public CoverPage As Boolean
     Public docLayout As String
     Public docBlock As String
-    Public DefaultPage As String
+    Public DefaultLayout As String
     Public HideSlide As Boolean
     Public HideNotes As Boolean
     Public HideCapture As Boolean
@@ -638,11 +638,11 @@ Partial Module wrdDocs
     ''' </summary>
     Private Sub FindandHide(ByVal StyleName As String)
 
-        Dim L1 As Boolean
+        Dim isIcon As Boolean
         Dim cel As Word.Cell
 
-        VerifyLGPIcon(L1, StyleName)
-        If L1 = True Then
+        VerifyLGPIcon(isIcon, StyleName)
+        If isIcon = True Then
             ' Inside a table the whole cell is selected, so the cell's content is affected and not
             ' just the found graphic.
             If CBool(wApp.Selection.Information(Word.WdInformation.wdWithInTable)) Then
@@ -656,11 +656,11 @@ Partial Module wrdDocs
 
     Private Sub FindandShow(ByVal StyleName As String)
 
-        Dim L1 As Boolean
+        Dim isIcon As Boolean
         Dim cel As Word.Cell
 
-        VerifyLGPIcon(L1, StyleName)
-        If L1 = True Then
+        VerifyLGPIcon(isIcon, StyleName)
+        If isIcon = True Then
             If CBool(wApp.Selection.Information(Word.WdInformation.wdWithInTable)) Then
                 cel = wApp.Selection.Cells(1)
                 cel.Select()

@@ -59,17 +59,17 @@ Partial Module wrdDocs
 
             ' Each slide's layout (its own, else slide 1's default) and the slots per page the
             ' template gives it, for SetBookmarkValues.
-            DefaultPage = pres.Slides(1).Tags("Layout-Default")
+            DefaultLayout = pres.Slides(1).Tags("Layout-Default")
             For Each sld As PPT.Slide In pres.Slides
                 n = sld.Tags("Layout-Default")
                 If n = "" Then
-                    n = DefaultPage
+                    n = DefaultLayout
                 End If
-                iStrN = getDocVar(n, tDoc)
-                If iStrN = "" Then
-                    iStrN = "1"
+                slotsPerPage = getDocVar(n, tDoc)
+                If slotsPerPage = "" Then
+                    slotsPerPage = "1"
                 End If
-                sld.Tags.Add("gPGLayout", "Lay" & iStrN & n)
+                sld.Tags.Add("gPGLayout", "Lay" & slotsPerPage & n)
             Next
             SetBookmarkValues(pres)
             tDoc.Close(WdSaveOptions.wdDoNotSaveChanges)
@@ -97,7 +97,7 @@ Partial Module wrdDocs
             For Each sld As PPT.Slide In pres.Slides
                 If sld.Tags("Skip") <> "Y" Then
                     If done AndAlso sld.Tags("gPGBmkNbr") = "1" Then
-                        AddPara(doc, ChrW(12), "Normal")
+                        AddPara(doc, vbFormFeed, "Normal")
                     End If
                     done = True
 
