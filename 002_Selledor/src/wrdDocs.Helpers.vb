@@ -361,16 +361,16 @@ Partial Module wrdDocs
     ''' </summary>
     Private Sub UpdateLinkedFileTags()
 
-        Dim iStrN As String
+        Dim pathTag As String
         Dim iNbr As Integer = 0
         Dim iFile As Integer = 1
-        Dim iStr, wStrN, wWrd As String
+        Dim iStr, docPath, storedPath As String
         Dim pptDoc As PPT.Presentation = pApp.ActivePresentation
 
         On Error Resume Next
 
-        wStrN = strCurDoc
-        If wStrN = "" Then
+        docPath = strCurDoc
+        If docPath = "" Then
             Exit Sub 'shouldn't happen
         End If
 
@@ -384,17 +384,17 @@ Partial Module wrdDocs
         If iNbr > 0 Then
             Do
                 iStr = CStr(iFile)
-                iStrN = "pAth" + iStr
-                wWrd = pptDoc.Slides(1).Tags(iStrN)
-                If wWrd = wStrN Then Exit Sub
+                pathTag = "pAth" + iStr
+                storedPath = pptDoc.Slides(1).Tags(pathTag)
+                If storedPath = docPath Then Exit Sub
                 iFile = iFile + 1
             Loop Until iFile > iNbr
         End If
         iNbr = iNbr + 1
         iStr = CStr(iNbr)
         pptDoc.Slides(1).Tags.Add("pNbr", iStr)
-        iStrN = "pAth" + iStr
-        pptDoc.Slides(1).Tags.Add(iStrN, wStrN)
+        pathTag = "pAth" + iStr
+        pptDoc.Slides(1).Tags.Add(pathTag, docPath)
         ' Saves the presentation as well as changing its tags.
         pptDoc.Save()
 
