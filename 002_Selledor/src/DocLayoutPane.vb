@@ -11,13 +11,13 @@ Imports OfficeAutomation
 Public Class DocLayoutPane
 
     ''' <summary>
-    ''' nSelected and nCount serve as loop counters. nSlide counts selective entries, and nChange
-    ''' holds the picked ListView1 index, or -1 for none.
+    ''' nImage and nCount serve as loop counters. nSelective counts selective entries, and
+    ''' nPickedLayout holds the picked ListView1 index, or -1 for none.
     ''' </summary>
-    Private nSelected As Integer
+    Private nImage As Integer
     Private nCount As Integer
-    Private nSlide As Integer
-    Private nChange As Integer
+    Private nSelective As Integer
+    Private nPickedLayout As Integer
     ''' <summary>
     ''' Field initializers run at construction, so PPT_Doc stays the presentation that was active
     ''' when the pane was created.
@@ -64,12 +64,12 @@ Public Class DocLayoutPane
             Next
 
             ' During load a selection only adds the default-layout row to the summary. Afterwards
-            ' it records the picked layout index in nChange for the Change and Add buttons.
+            ' it records the picked layout index in nPickedLayout for the Change and Add buttons.
             If isLoading = True Then
                 ListBox1.Items.Add("Slide Layout default: " & sSLD_Layouts(value))
 
             Else
-                nChange = value
+                nPickedLayout = value
 
             End If
 
@@ -113,13 +113,13 @@ Public Class DocLayoutPane
 
             ' hier wird die Anzahl der Images geprüft - in der Listview die Zeilen eingefügt und die Bilder zugeordnet
 
-            For nSelected = 0 To ImageList1.Images.Count - 1
+            For nImage = 0 To ImageList1.Images.Count - 1
                 ' Item text index and image index are the same. More images than entries in
                 ' sSLD_Layouts would throw here.
-                ListView1.Items.Add(sSLD_Layouts(nSelected), nSelected)
+                ListView1.Items.Add(sSLD_Layouts(nImage), nImage)
             Next
 
-            nChange = -1
+            nPickedLayout = -1
 
             ' Needs at least one slide, otherwise the call throws and the catch reports the error.
             ' The value "A" is what Continue writes, so it marks a presentation already configured
@@ -286,19 +286,19 @@ Public Class DocLayoutPane
                 ' catch.
                 If (PPT_Doc.Slides(1).Tags.Item("Layout-CntSelective") = Nothing) Then
 
-                    nSlide = 0
+                    nSelective = 0
 
                 Else
 
-                    nSlide = PPT_Doc.Slides(1).Tags.Item("Layout-CntSelective")
+                    nSelective = PPT_Doc.Slides(1).Tags.Item("Layout-CntSelective")
 
                 End If
 
-                If (nSlide > 0) Then
+                If (nSelective > 0) Then
 
                     ' Entries land in slots 13 onward and are appended after row 12, which keeps
                     ' slot and row indexes equal.
-                    For nCount = 1 To nSlide
+                    For nCount = 1 To nSelective
 
                         sDocAspects(12 + nCount) = PPT_Doc.Slides(1).Tags.Item("Layout-Selective_" & nCount.ToString)
                         ListBox1.Items.Add(sDocAspects(12 + nCount))
@@ -487,7 +487,7 @@ Public Class DocLayoutPane
             ' do not rewrite sDocAspects or list rows while loading.
             isLoading = False
             ListView1.SelectedItems.Clear()
-            nChange = -1
+            nPickedLayout = -1
 
         Catch ex As Exception
             Err.Clear()
@@ -621,7 +621,7 @@ Public Class DocLayoutPane
         End If
 
         ListView1.SelectedItems.Clear()
-        nChange = -1
+        nPickedLayout = -1
 
     End Sub
 
@@ -640,7 +640,7 @@ Public Class DocLayoutPane
         End If
 
         ListView1.SelectedItems.Clear()
-        nChange = -1
+        nPickedLayout = -1
 
     End Sub
 
@@ -740,7 +740,7 @@ Public Class DocLayoutPane
         MsgText.ForeColor = Color.Blue
 
         ' -1 means no layout was picked since the last reset.
-        If nChange = -1 Then
+        If nPickedLayout = -1 Then
             Beep()
             MsgText.Text = ResourceStrings.Doc_LayoutMissing
             MsgText.ForeColor = Color.Red
@@ -750,23 +750,23 @@ Public Class DocLayoutPane
 
         ' The layout name is stored, not the index. Load shows it as text without selecting a list
         ' item.
-        sDocAspects(5) = sSLD_Layouts(nChange)
-        ListBox1.Items(5) = ResourceStrings.Doc_LayoutDefault & " : " & sSLD_Layouts(nChange)
+        sDocAspects(5) = sSLD_Layouts(nPickedLayout)
+        ListBox1.Items(5) = ResourceStrings.Doc_LayoutDefault & " : " & sSLD_Layouts(nPickedLayout)
         MsgText.Text = ResourceStrings.cMsg_ActionSuccessful
         MsgText.ForeColor = Color.Blue
         ListView1.SelectedItems.Clear()
-        nChange = -1
+        nPickedLayout = -1
 
     End Sub
 
     Private Sub Button_Add_Selective_Click(sender As Object, e As EventArgs) Handles Button_Add_Selective.Click
 
-        Dim sHelp As String
+        Dim sSlides As String
 
         MsgText.Text = Nothing
         MsgText.ForeColor = Color.Blue
 
-        If nChange = -1 Then
+        If nPickedLayout = -1 Then
             Beep()
             MsgText.Text = ResourceStrings.Doc_LayoutMissing
             MsgText.ForeColor = Color.Red
@@ -784,19 +784,19 @@ Public Class DocLayoutPane
 
         End If
 
-        sHelp = TextBox_Selective_Slides.Text
+        sSlides = TextBox_Selective_Slides.Text
         ' The slot is taken from the row count before the Add, so the entry lands at the same
-        ' index as its new row. Continue reads sDocAspects(13) to sDocAspects(12 + nSlide), which
+        ' index as its new row. Continue reads sDocAspects(13) to sDocAspects(12 + nSelective), which
         ' matches only while rows 0 to 12 are the fixed settings.
-        sDocAspects(ListBox1.Items.Count) = ResourceStrings.Doc_LayoutSelective & " : " & sHelp & " : " & ResourceStrings.Doc_Layout & " : " & sSLD_Layouts(nChange)
-        ListBox1.Items.Add(ResourceStrings.Doc_LayoutSelective & " : " & sHelp & " : " & ResourceStrings.Doc_Layout & " : " & sSLD_Layouts(nChange))
+        sDocAspects(ListBox1.Items.Count) = ResourceStrings.Doc_LayoutSelective & " : " & sSlides & " : " & ResourceStrings.Doc_Layout & " : " & sSLD_Layouts(nPickedLayout)
+        ListBox1.Items.Add(ResourceStrings.Doc_LayoutSelective & " : " & sSlides & " : " & ResourceStrings.Doc_Layout & " : " & sSLD_Layouts(nPickedLayout))
         ListView1.SelectedItems.Clear()
         MsgText.Text = ResourceStrings.cMsg_ActionSuccessful
         MsgText.ForeColor = Color.Blue
         TextBox_Selective_Slides.Text = Nothing
         TextBox_Selective_Slides.Focus()
-        nSlide = nSlide + 1
-        nChange = -1
+        nSelective = nSelective + 1
+        nPickedLayout = -1
 
     End Sub
 
@@ -830,7 +830,7 @@ Public Class DocLayoutPane
                 ListBox1.Items.Remove(ListBox1.Items(ListBox1.SelectedIndex))
                 MsgText.Text = ResourceStrings.cMsg_ActionSuccessful
                 MsgText.ForeColor = Color.Blue
-                nSlide = nSlide - 1
+                nSelective = nSelective - 1
 
             End If
 
@@ -962,8 +962,8 @@ Public Class DocLayoutPane
 
     Private Sub Button_Continue_Settings_Click(sender As Object, e As EventArgs) Handles Button_Continue_Settings.Click
 
-        Dim sTextToRange As String
-        Dim sTextFromRange As String
+        Dim sSlideList As String
+        Dim sEntry As String
         Dim sLayoutSelective As String
         Dim nCpyTags As Integer
 
@@ -1125,22 +1125,22 @@ Public Class DocLayoutPane
         Next
 
         ' Count of selective entries. Load reads back Layout-Selective_1 up to this number.
-        PPT_Doc.Slides(1).Tags.Add("Layout-CntSelective", nSlide.ToString)
+        PPT_Doc.Slides(1).Tags.Add("Layout-CntSelective", nSelective.ToString)
 
-        If (nSlide > 0) Then
+        If (nSelective > 0) Then
 
-            For nCount = 1 To nSlide
+            For nCount = 1 To nSelective
 
                 PPT_Doc.Slides(1).Tags.Add("Layout-Selective_" & nCount.ToString, sDocAspects(12 + nCount))
 
                 ' this is the code part to identify the given slides and to fix this layout as new layout info
-                sTextFromRange = sDocAspects(12 + nCount)
-                sTextToRange = nPageSelect(sTextFromRange, True)
-                sLayoutSelective = nPageSelect(sTextFromRange, False)
-                ' text is passed ByRef, so sTextToRange is replaced by the expanded number list
+                sEntry = sDocAspects(12 + nCount)
+                sSlideList = SelectiveEntryPart(sEntry, True)
+                sLayoutSelective = SelectiveEntryPart(sEntry, False)
+                ' text is passed ByRef, so sSlideList is replaced by the expanded number list
                 ' before performLayoutSelective reads it.
-                ExtractSelNumbers(sTextToRange)
-                performLayoutSelective(sTextToRange, sLayoutSelective)        ' (page, I want to change, layout I want to set for)
+                ExtractSelNumbers(sSlideList)
+                performLayoutSelective(sSlideList, sLayoutSelective)        ' (page, I want to change, layout I want to set for)
 
             Next
 
@@ -1174,7 +1174,7 @@ Public Class DocLayoutPane
 
     End Sub
 
-    Private Function nPageSelect(ByRef text As String, bBefore As Boolean) As String
+    Private Function SelectiveEntryPart(ByRef text As String, bBefore As Boolean) As String
         Dim textOut As String
 
         ' An entry is "Doc_LayoutSelective : slides : Doc_Layout : layout name". True removes the
@@ -1202,7 +1202,7 @@ Public Class DocLayoutPane
         Dim myArr As Array
         Dim MyArrC As Array
         Dim x As Integer = 0
-        Dim anarray As String
+        Dim sItem As String
         Dim LoAr As Long
         Dim LoArUb As Integer
         Dim OutputText As String
@@ -1219,9 +1219,9 @@ Public Class DocLayoutPane
 
         LoArUb = myArr.Length
         While x <> LoArUb
-            anarray = myArr(x)
-            If (anarray.Contains("-")) Then
-                MyArrC = Split(anarray, "-", , vbTextCompare)
+            sItem = myArr(x)
+            If (sItem.Contains("-")) Then
+                MyArrC = Split(sItem, "-", , vbTextCompare)
                 i = MyArrC(0)
                 lastvalue = MyArrC(1)
                 ' A start or end that is no number would keep the value of an earlier item.
@@ -1234,7 +1234,7 @@ Public Class DocLayoutPane
                 End While
 
             Else
-                OutputText = OutputText & anarray & ","
+                OutputText = OutputText & sItem & ","
 
             End If
 
@@ -1265,7 +1265,7 @@ Public Class DocLayoutPane
         myArr = Split(x, ",", , vbTextCompare)
 
         Dim value As Integer = 0
-        Dim slidecountreal As Integer = 1
+        Dim slideNumber As Integer = 1
         Dim LoArUb As Integer
 
         LoArUb = myArr.Length
@@ -1274,14 +1274,14 @@ Public Class DocLayoutPane
 
         While value <> LoArUb
 
-            slidecountreal = 0
-            slidecountreal = myArr(value)
+            slideNumber = 0
+            slideNumber = myArr(value)
 
-            If Not (slidecountreal = 0) Then  ' slide 0 is not permitted in PPT
+            If Not (slideNumber = 0) Then  ' slide 0 is not permitted in PPT
 
-                If (slidecountreal < PPT_Doc.Slides.Count + 1) Then 'prevent out of Range
+                If (slideNumber < PPT_Doc.Slides.Count + 1) Then 'prevent out of Range
 
-                    PPT_Doc.Slides(slidecountreal).Tags.Add("Layout-Default", layout)
+                    PPT_Doc.Slides(slideNumber).Tags.Add("Layout-Default", layout)
 
                 End If
 
