@@ -41,11 +41,11 @@ Public Class frmTags
         'Initial load of topic sorter
 
         Dim oTag As String
-        Dim nStyle As String
-        Dim nSubStyle As String
-        Dim bDoExtr As String
+        Dim sTopic As String
+        Dim sSubTopic As String
+        Dim sDoNotExtract As String
 
-        Dim slideNotExtract As Boolean = False
+        Dim bTopicTagsExist As Boolean = False
 
         Try
             'check is presentation has the tag (that means that topics have been instantiated)
@@ -54,11 +54,11 @@ Public Class frmTags
             ' Slides is 1-based, so a presentation without slides ends in the Catch below. Any
             ' non-empty value of this tag selects the tag-reading branch below.
             If Me.oPres.Slides(1).Tags(cTagTopicExists) <> "" Then
-                slideNotExtract = True
+                bTopicTagsExist = True
             End If
 
             Dim slideNum As Integer
-            Dim tempCurrent As Integer = 0
+            Dim currentSection As Integer = 0
 
             System.Windows.Forms.Cursor.Current = Windows.Forms.Cursors.WaitCursor
 
@@ -72,27 +72,27 @@ Public Class frmTags
 
             ' There are three sources, in order of priority: saved tags, then sections, then
             ' title-like layouts. Title-like layouts get placeholder topic and subtopic lines.
-            If oTag = cTagTopicExistsNo Or slideNotExtract = True Then
+            If oTag = cTagTopicExistsNo Or bTopicTagsExist = True Then
                 For slideNum = 1 To Me.oPres.Slides.Count
 
-                    nStyle = Nothing
-                    nSubStyle = Nothing
-                    bDoExtr = Nothing
+                    sTopic = Nothing
+                    sSubTopic = Nothing
+                    sDoNotExtract = Nothing
 
                     thisSlide = Me.oPres.Slides(slideNum)
 
-                    nStyle = thisSlide.Tags(cTagPPTTopic)
-                    nSubStyle = thisSlide.Tags(cTagPPTSubTopic)
-                    bDoExtr = thisSlide.Tags(cTagDoNotExtract)
+                    sTopic = thisSlide.Tags(cTagPPTTopic)
+                    sSubTopic = thisSlide.Tags(cTagPPTSubTopic)
+                    sDoNotExtract = thisSlide.Tags(cTagDoNotExtract)
 
                     ' An empty tag means no marker was set. Only non-empty names produce marker
                     ' lines, and they sit above the line of the slide that carries them.
-                    If nStyle <> "" Then
-                        listBox1.Items.Add(ResourceStrings.Doc_TopicName + " " + nStyle)
+                    If sTopic <> "" Then
+                        listBox1.Items.Add(ResourceStrings.Doc_TopicName + " " + sTopic)
                     End If
 
-                    If nSubStyle <> "" Then
-                        listBox1.Items.Add("." + ResourceStrings.Doc_SubTopicName + " " + nSubStyle)
+                    If sSubTopic <> "" Then
+                        listBox1.Items.Add("." + ResourceStrings.Doc_SubTopicName + " " + sSubTopic)
                     End If
 
                     'add PowerPoint placeholders available
@@ -132,7 +132,7 @@ Public Class frmTags
 
                     ' Prefixes the last item added, which is this slide's line. With exclusion
                     ' text X, ".S 3: Intro" becomes ".X .S 3: Intro".
-                    If bDoExtr <> "" Then
+                    If sDoNotExtract <> "" Then
                         PrevItemText = listBox1.Items(listBox1.Items.Count - 1)
                         listBox1.Items(listBox1.Items.Count - 1) = "." + ResourceStrings.Tags_DoNotExtract + " " + PrevItemText
                     End If
@@ -146,12 +146,12 @@ Public Class frmTags
                 'Get info using sections
                 For slideNum = 1 To Me.oPres.Slides.Count
                     thisSlide = Me.oPres.Slides(slideNum)
-                    ' tempCurrent starts at 0 and SectionIndex starts at 1, so the first slide
+                    ' currentSection starts at 0 and SectionIndex starts at 1, so the first slide
                     ' always emits a topic line. After that there is one topic line per change of
                     ' section.
-                    If thisSlide.SectionIndex <> tempCurrent Then
-                        tempCurrent = thisSlide.SectionIndex
-                        listBox1.Items.Add(ResourceStrings.Doc_TopicName + " " + Me.oPres.SectionProperties.Name(tempCurrent))
+                    If thisSlide.SectionIndex <> currentSection Then
+                        currentSection = thisSlide.SectionIndex
+                        listBox1.Items.Add(ResourceStrings.Doc_TopicName + " " + Me.oPres.SectionProperties.Name(currentSection))
                     End If
                     Select Case thisSlide.Layout ' Checks if it is a Topic Slide
                         Case PowerPoint.PpSlideLayout.ppLayoutTitle, PowerPoint.PpSlideLayout.ppLayoutTitleOnly, PowerPoint.PpSlideLayout.ppLayoutVerticalTitleAndText, PowerPoint.PpSlideLayout.ppLayoutVerticalTitleAndTextOverChart
@@ -380,7 +380,7 @@ Public Class frmTags
 
     Private Sub MoveUp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MoveUp.Click
         Try
-            Dim prevPrevItem As Integer
+            Dim prevIdx As Integer
             Dim prevItem As String
             Dim idx As Integer = ListBox1.SelectedIndex
             ' Index 0 cannot move up, and -1 means no selection.
@@ -402,11 +402,11 @@ Public Class frmTags
                 Exit Sub
             End If
             If idx = 0 Then Exit Sub
-            prevPrevItem = idx - 1 ' watch the spelling on this one! Easy to confuse MoveDown code
-            prevItem = ListBox1.Items(prevPrevItem)
-            ListBox1.Items(prevPrevItem) = ListBox1.Items(idx)
+            prevIdx = idx - 1 ' watch the spelling on this one! Easy to confuse MoveDown code
+            prevItem = ListBox1.Items(prevIdx)
+            ListBox1.Items(prevIdx) = ListBox1.Items(idx)
             ListBox1.Items(idx) = prevItem
-            ListBox1.SetSelected(prevPrevItem, True)
+            ListBox1.SetSelected(prevIdx, True)
             'Global Variable
             IsChanged = True
         Catch ex As Exception
@@ -537,8 +537,8 @@ Public Class frmTags
     Private Sub SaveChanges_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveChanges.Click
         Dim StoreTopName, StoreSTopName As String
         Dim DoNotExtract As Boolean
-        Dim BHasChanged As Boolean
-        Dim x As Integer
+        Dim bTagAdded As Boolean
+        Dim slideNumber As Integer
         Dim indx As Integer
 
         StoreTopName = Nothing
@@ -577,23 +577,23 @@ Public Class frmTags
                 PrevItemText = Replace(PrevItemText, "." + ResourceStrings.cMsg_Slide, "") 'for each item or searched string use the same procedure
                 indx = PrevItemText.IndexOf(":") 'find the : and delete everything to the right of it
                 PrevItemText = Strings.Left(PrevItemText, indx) 'we are left with just digits
-                x = PrevItemText 'this is recasting Previtem as an integer
+                slideNumber = PrevItemText 'this is recasting Previtem as an integer
 
                 ' An empty name equals Nothing here, so a marker with a blank name writes no tag.
                 If StoreTopName <> Nothing Then
-                    oPres.Slides(x).Tags.Add(cTagPPTTopic, StoreTopName) 'ok topic - use slide number to add the tags to the slides
-                    BHasChanged = True
+                    oPres.Slides(slideNumber).Tags.Add(cTagPPTTopic, StoreTopName) 'ok topic - use slide number to add the tags to the slides
+                    bTagAdded = True
                     StoreTopName = Nothing
                 End If
                 If StoreSTopName <> Nothing Then
-                    oPres.Slides(x).Tags.Add(cTagPPTSubTopic, StoreSTopName) 'subtopic, tag 3 to add the tags to the slides
-                    BHasChanged = True
+                    oPres.Slides(slideNumber).Tags.Add(cTagPPTSubTopic, StoreSTopName) 'subtopic, tag 3 to add the tags to the slides
+                    bTagAdded = True
                     StoreSTopName = Nothing
                 End If
                 If DoNotExtract = True Then
                     ' "Y" is the value the document build compares to skip the slide.
-                    oPres.Slides(x).Tags.Add(cTagDoNotExtract, "Y")
-                    BHasChanged = True
+                    oPres.Slides(slideNumber).Tags.Add(cTagDoNotExtract, "Y")
+                    bTagAdded = True
                     DoNotExtract = False
                 End If
             End If
@@ -601,7 +601,7 @@ Public Class frmTags
 
         ' This tag on slide 1 makes the next load read tags instead of sections or layouts. It is
         ' removed when no slide received a tag.
-        If BHasChanged = True Then
+        If bTagAdded = True Then
             oPres.Slides(1).Tags.Add(cTagTopicExists, cTagTopicExistsYES)
         Else
             oPres.Slides(1).Tags.Delete(cTagTopicExists)
