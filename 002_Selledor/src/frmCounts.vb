@@ -50,7 +50,7 @@ Public Class frmCounts
 
     'For Notes Pages
     Dim iNotesWords As Long
-    Dim iCount As Long
+    Dim iNotesSlides As Long
 
     'For Slide depth
     Dim iSlideWords As Long
@@ -76,14 +76,14 @@ Public Class frmCounts
       ':::::Statistics Slide Level
       NumComments += oSlide.Comments.Count
 
-      ' iCount counts slides whose notes hold text; the second placeholder of the notes page is
+      ' iNotesSlides counts slides whose notes hold text; the second placeholder of the notes page is
       ' read as the notes body.
       If oSlide.HasNotesPage Then
         If oSlide.NotesPage.Shapes.Placeholders(2).TextFrame.HasText Then
           vNotesText = Nothing
           vNotesText = CStr(oSlide.NotesPage.Shapes.Placeholders(2).TextFrame.TextRange.Text)
           If Len(vNotesText) > 0 Then
-            iCount += 1
+            iNotesSlides += 1
             ' Notes words go into both the notes total and the grand total, so the grand total is
             ' slide words plus notes words, e.g. 120 + 30 = 150.
             iNotesWords += CInt(oSlide.NotesPage.Shapes.Placeholders(2).TextFrame.TextRange.Words().Count)
@@ -258,7 +258,7 @@ Public Class frmCounts
     Comments.Text = CStr(NumComments)
     Media.Text = CStr(NumMediaFiles)
     ' This box shows the number of slides that have notes text, not a word count.
-    Notes.Text = CStr(iCount)
+    Notes.Text = CStr(iNotesSlides)
     Pictures.Text = CStr(NumPhotos)
     SmartArt.Text = CStr(NumSmartArt)
     Tables.Text = CStr(NumTables)
@@ -272,9 +272,9 @@ Public Class frmCounts
 
   Private Sub PictureBox1_Click(sender As Object, e As EventArgs) Handles PictureBox1.Click
     ' Each click opens a new help window without blocking this dialog.
-    Dim f2 As New frmHelp
-    f2.Text = ResourceStrings.rLbl_Group1 & " - " & ResourceStrings.rLbl_Stats_Button
-    f2.RichTextBox1.Text = ResourceStrings.frmCounts_Help
-    f2.Show()
+    Dim hlp As New frmHelp
+    hlp.Text = ResourceStrings.rLbl_Group1 & " - " & ResourceStrings.rLbl_Stats_Button
+    hlp.RichTextBox1.Text = ResourceStrings.frmCounts_Help
+    hlp.Show()
   End Sub
 End Class
