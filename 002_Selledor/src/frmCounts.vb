@@ -19,7 +19,7 @@ Public Class frmCounts
     ' cannot be read adds nothing.
     On Error Resume Next
 
-    Me.MsgText.Text = CStr(ResourceStrings.ForHelp)
+    Me.MsgText.Text = ResourceStrings.ForHelp
 
     Dim oPres As Presentation
     oPres = ppt.ActivePresentation
@@ -81,14 +81,14 @@ Public Class frmCounts
       If oSlide.HasNotesPage Then
         If oSlide.NotesPage.Shapes.Placeholders(2).TextFrame.HasText Then
           vNotesText = Nothing
-          vNotesText = CStr(oSlide.NotesPage.Shapes.Placeholders(2).TextFrame.TextRange.Text)
+          vNotesText = oSlide.NotesPage.Shapes.Placeholders(2).TextFrame.TextRange.Text
           If Len(vNotesText) > 0 Then
             iNotesSlides += 1
             ' Notes words go into both the notes total and the grand total, so the grand total is
             ' slide words plus notes words, e.g. 120 + 30 = 150.
-            iNotesWords += CInt(oSlide.NotesPage.Shapes.Placeholders(2).TextFrame.TextRange.Words().Count)
+            iNotesWords += oSlide.NotesPage.Shapes.Placeholders(2).TextFrame.TextRange.Words().Count
 
-            iTotalWords += CInt(oSlide.NotesPage.Shapes.Placeholders(2).TextFrame.TextRange.Words().Count)
+            iTotalWords += oSlide.NotesPage.Shapes.Placeholders(2).TextFrame.TextRange.Words().Count
           End If
         End If
       End If
@@ -190,8 +190,8 @@ Public Class frmCounts
                 'The count does NOT represent the text committed to the Slides, and is based
                 ' on a false assumption by this developer.
                 ':::::
-                iSlideWords += CInt(oShape.TextFrame.TextRange.Words().Count)
-                iTotalWords += CInt(oShape.TextFrame.TextRange.Words().Count)
+                iSlideWords += oShape.TextFrame.TextRange.Words().Count
+                iTotalWords += oShape.TextFrame.TextRange.Words().Count
               End If
             ElseIf oShape.Type = Microsoft.Office.Core.MsoShapeType.msoPlaceholder Then
               If oShape.PlaceholderFormat.ContainedType = Microsoft.Office.Core.MsoShapeType.msoTable Then
@@ -202,8 +202,8 @@ Public Class frmCounts
                     If oShape.Table.Cell(iRows, iCols).Shape.TextFrame.HasText Then
                       hasTextInSlide = True
                       NumTextboxes += 1
-                      iSlideWords += CInt(oShape.Table.Cell(iRows, iCols).Shape.TextFrame.TextRange.Words().Count)
-                      iTotalWords += CInt(oShape.Table.Cell(iRows, iCols).Shape.TextFrame.TextRange.Words().Count)
+                      iSlideWords += oShape.Table.Cell(iRows, iCols).Shape.TextFrame.TextRange.Words().Count
+                      iTotalWords += oShape.Table.Cell(iRows, iCols).Shape.TextFrame.TextRange.Words().Count
                     End If
                   Next
                 Next
@@ -215,8 +215,8 @@ Public Class frmCounts
                     If oShape.Table.Cell(iRows, iCols).Shape.TextFrame.HasText Then
                       hasTextInSlide = True
                       NumTextboxes += 1
-                      iSlideWords += CInt(oShape.Table.Cell(iRows, iCols).Shape.TextFrame.TextRange.Words().Count)
-                      iTotalWords += CInt(oShape.Table.Cell(iRows, iCols).Shape.TextFrame.TextRange.Words().Count)
+                      iSlideWords += oShape.Table.Cell(iRows, iCols).Shape.TextFrame.TextRange.Words().Count
+                      iTotalWords += oShape.Table.Cell(iRows, iCols).Shape.TextFrame.TextRange.Words().Count
                     End If
                   Next
                 Next
@@ -229,8 +229,8 @@ Public Class frmCounts
                     If GroupedShapes(iRows).TextFrame.HasText Then
                       hasTextInSlide = True
                       NumTextboxes += 1
-                      iSlideWords += CInt(GroupedShapes(iRows).TextFrame.TextRange.Words().Count)
-                      iTotalWords += CInt(GroupedShapes(iRows).TextFrame.TextRange.Words().Count)
+                      iSlideWords += GroupedShapes(iRows).TextFrame.TextRange.Words().Count
+                      iTotalWords += GroupedShapes(iRows).TextFrame.TextRange.Words().Count
                     End If
                   Next
                 End If
