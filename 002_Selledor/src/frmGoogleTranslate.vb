@@ -10,7 +10,7 @@ Public Class frmGoogleTranslate
     ''' <summary>
     ''' True only when this form started Word, so only that instance is quit on a load error.
     ''' </summary>
-    Dim bTranslateWordApplication As Boolean
+    Dim bStartedWord As Boolean
 
     Dim objWordSource As Word.Document
     Dim oTargetDoc As Word.Document
@@ -38,13 +38,13 @@ Public Class frmGoogleTranslate
         Else
             WordApp = New Word.Application
             WordApp.Visible = True
-            bTranslateWordApplication = True
+            bStartedWord = True
         End If
 
-        Dim x As String
-        For Each x In File.ReadAllLines(ThisAddin.LGPMasters & ThisAddin.LGPDefault & "Languages.txt")
-            Me.ComboBox_From.Items.Add(x)
-            Me.ComboBox_To.Items.Add(x)
+        Dim LanguageName As String
+        For Each LanguageName In File.ReadAllLines(ThisAddin.LGPMasters & ThisAddin.LGPDefault & "Languages.txt")
+            Me.ComboBox_From.Items.Add(LanguageName)
+            Me.ComboBox_To.Items.Add(LanguageName)
         Next
         Me.ComboBox_From.Text = Resources.ResourceStrings.cMsg_Select
         Me.ComboBox_To.Text = Resources.ResourceStrings.cMsg_Select
@@ -54,7 +54,7 @@ ErrTrap:
         MessageBox.Show(Err.Description, ThisAddin.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         Err.Clear()
         ' Quits Word only if this form started it.
-        If bTranslateWordApplication Then Call CType(WordApp, Word._Application).Quit()
+        If bStartedWord Then Call CType(WordApp, Word._Application).Quit()
     End Sub
 
     Private Sub Button_Browse_Click(sender As Object, e As EventArgs) Handles Button_Browse.Click
@@ -94,11 +94,11 @@ ErrTrap:
     End Sub
 
     Private Sub Button_Translate_Click(sender As Object, e As EventArgs) Handles Button_Translate.Click
-        Dim TCount As String = Nothing
+        Dim Translation As String = Nothing
         Dim URL1 As String
         Dim value, value_Split As Object
-        Dim r1 As Microsoft.Office.Interop.Word.Table = Nothing
-        Dim r2 As Microsoft.Office.Interop.Word.Table = Nothing
+        Dim oTableSource As Microsoft.Office.Interop.Word.Table = Nothing
+        Dim oTableTarget As Microsoft.Office.Interop.Word.Table = Nothing
         Dim oRangeSource, oRangeTargetActive, p, q As Word.Range
         Dim t, R, i As Integer
         Dim ie As Object
@@ -176,15 +176,15 @@ ErrTrap:
         For t = 1 To objWordSource.Tables.Count
             MsgText.Text = Resources.ResourceStrings.sldText & " " & t.ToString & " of " & objWordSource.Tables.Count.ToString
             Me.Refresh()
-            r1 = objWordSource.Tables(t)
+            oTableSource = objWordSource.Tables(t)
             ' The target is a Save As copy of the source, so table t, row R and paragraph i point
             ' to the same place in both documents.
-            r2 = oTargetDoc.Tables(t)
+            oTableTarget = oTargetDoc.Tables(t)
 
             ' Row 1 is skipped and only column 2 is translated in each table.
-            For R = 2 To r1.Rows.Count
-                oRangeSource = r1.Rows(R).Cells(2).Range
-                oRangeTargetActive = r2.Rows(R).Cells(2).Range
+            For R = 2 To oTableSource.Rows.Count
+                oRangeSource = oTableSource.Rows(R).Cells(2).Range
+                oRangeTargetActive = oTableTarget.Rows(R).Cells(2).Range
 
                 For i = 1 To oRangeSource.Paragraphs.Count
                     p = oRangeSource.Paragraphs(i).Range
@@ -230,16 +230,16 @@ ErrTrap:
                                     If InStr(1, value(StartPos), ">", CompareMethod.Text) > 0 Then
                                         value_Split = Split(value(StartPos), ">")
                                         ' The text follows the tag's closing '>'.
-                                        TCount = TCount & " " & value_Split(1)
+                                        Translation = Translation & " " & value_Split(1)
                                     End If
                                 Next
-                                TCount = Trim(TCount)
-                                q.Text = TCount
+                                Translation = Trim(Translation)
+                                q.Text = Translation
                                 ' Restores the handler, so later errors end the whole run.
                                 On Error GoTo ErrTrap
-                                ' TCount must be emptied after each paragraph, or the next
+                                ' Translation must be emptied after each paragraph, or the next
                                 ' translation would also carry this one's text.
-                                TCount = Nothing 'Reset the long string to empty.
+                                Translation = Nothing 'Reset the long string to empty.
                                 value_Split = Nothing
                                 value = Nothing
                                 Application.DoEvents()
