@@ -199,7 +199,7 @@ ErrTrap:
                     p.Text = Replace(p.Text, " ", " ")
                     q.Text = Replace(q.Text, " ", " ")
                     Select Case p.Text
-                        Case " ", "", Chr(13), Chr(10)
+                        Case " ", "", vbCr, vbLf
                             GoTo SkipTran
                         Case Nothing
                             GoTo SkipTran
