@@ -21,7 +21,7 @@ Public Class frmAccessibility
     Dim oSlideSrg As PowerPoint.SlideRange
     Dim oShape As PowerPoint.Shape
 
-    Dim bDocSelective As Boolean
+    Dim bRangeChanged As Boolean
 
     Dim bReviewAndEdit As Boolean = False
     Dim bReplaceExisting As Boolean = False
@@ -42,7 +42,7 @@ Public Class frmAccessibility
         ' Range with Missing.Value returns all slides. Two or more selected slides keep just those
         ' slides.
         If oSlideSrg.Count = 1 Then oSlideSrg = oActivePres.Slides.Range(Missing.Value)
-        bDocSelective = False
+        bRangeChanged = False
         Me.Text = Resources.ResourceStrings.rLbl_Accessible_Button
         GroupBox_DocRange.Text = Resources.ResourceStrings.cMsg_Select
         DocAll.Text = Resources.ResourceStrings.frmImprove_EntireDocument
@@ -95,7 +95,7 @@ Public Class frmAccessibility
 
         ' Until the user touches a range button, the range captured at load is used unchanged,
         ' even if the slide selection in the window has changed since.
-        If bDocSelective Then
+        If bRangeChanged Then
             If DocAll.Checked Then
                 ' Range with no argument returns every slide in the presentation.
                 oSlideSrg = oActivePres.Slides.Range
@@ -532,7 +532,7 @@ Public Class frmAccessibility
     ''' shape of the first slide, enables navigation and shows the first matching shape.
     ''' </summary>
     Private Sub Begin_Click(sender As Object, e As EventArgs) Handles Begin.Click
-        If bDocSelective Then
+        If bRangeChanged Then
             If DocAll.Checked Then
                 oSlideSrg = oActivePres.Slides.Range
             Else
@@ -1020,11 +1020,11 @@ Public Class frmAccessibility
     Private Sub DocAll_CheckedChanged(sender As Object, e As EventArgs) Handles DocAll.CheckedChanged
         ' Both range buttons set the same flag. Any toggle of either one makes OK and Begin
         ' re-read the range, instead of using the range captured at load.
-        bDocSelective = True
+        bRangeChanged = True
     End Sub
 
     Private Sub DocSelective_CheckedChanged(sender As Object, e As EventArgs) Handles DocSelective.CheckedChanged
-        bDocSelective = True
+        bRangeChanged = True
     End Sub
 
     Private Sub AutoGenerate_CheckedChanged(sender As Object, e As EventArgs) Handles AutoGenerate.CheckedChanged
