@@ -226,9 +226,9 @@ ErrTrap:
                             Else
                                 On Error GoTo SkipTran
                                 value = Split(value, "<")
-                                For StartPos As Integer = 0 To UBound(value)
-                                    If InStr(1, value(StartPos), ">", CompareMethod.Text) > 0 Then
-                                        value_Split = Split(value(StartPos), ">")
+                                For iPiece As Integer = 0 To UBound(value)
+                                    If InStr(1, value(iPiece), ">", CompareMethod.Text) > 0 Then
+                                        value_Split = Split(value(iPiece), ">")
                                         ' The text follows the tag's closing '>'.
                                         Translation = Translation & " " & value_Split(1)
                                     End If
