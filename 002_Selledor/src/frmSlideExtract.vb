@@ -212,9 +212,9 @@ Public Class frmSlideExtract
 
     Private Sub ExtractWord(o As PowerPoint.Slide)
         mywordr.InsertParagraphBefore()
-        ' The heading ends with Chr(13), so the slide number heading stays a paragraph of its own.
+        ' The heading ends with vbCr, so the slide number heading stays a paragraph of its own.
         With mywordr
-            .Text = Resources.ResourceStrings.frmExtOth2 & " " & o.SlideNumber.ToString & Chr(13)
+            .Text = Resources.ResourceStrings.frmExtOth2 & " " & o.SlideNumber.ToString & vbCr
             .Font.Bold = True
         End With
         mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
@@ -236,7 +236,7 @@ Public Class frmSlideExtract
             mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
 
             With mywordr
-                .Text = Resources.ResourceStrings.frmExtOth3 & " " & o.SlideNumber.ToString & Chr(13)
+                .Text = Resources.ResourceStrings.frmExtOth3 & " " & o.SlideNumber.ToString & vbCr
                 .Font.Underline = Word.WdUnderline.wdUnderlineSingle
             End With
 
@@ -304,7 +304,7 @@ Public Class frmSlideExtract
         mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
         Dim myshp As PowerPoint.Shape
         With mywordr
-            .Text = Resources.ResourceStrings.frmSlideExtractNotes & " " & o.SlideNumber.ToString & Chr(13)
+            .Text = Resources.ResourceStrings.frmSlideExtractNotes & " " & o.SlideNumber.ToString & vbCr
             .Font.Underline = Word.WdUnderline.wdUnderlineSingle
         End With
         mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
@@ -340,7 +340,7 @@ Public Class frmSlideExtract
             mywordr.InsertParagraphBefore()
             mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
             With mywordr
-                .Text = Resources.ResourceStrings.frmSlideExtractPictures & " " & o.SlideNumber.ToString & Chr(13)
+                .Text = Resources.ResourceStrings.frmSlideExtractPictures & " " & o.SlideNumber.ToString & vbCr
                 .Font.Underline = Word.WdUnderline.wdUnderlineSingle
             End With
             mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
@@ -386,7 +386,7 @@ Public Class frmSlideExtract
             mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
 
             With mywordr
-                .Text = Resources.ResourceStrings.frmSlideExtractSmartArt & " " & o.SlideNumber.ToString & Chr(13)
+                .Text = Resources.ResourceStrings.frmSlideExtractSmartArt & " " & o.SlideNumber.ToString & vbCr
                 .Font.Underline = Word.WdUnderline.wdUnderlineSingle
             End With
 
@@ -427,7 +427,7 @@ Public Class frmSlideExtract
             mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
 
             With mywordr
-                .Text = Resources.ResourceStrings.frmExtOth6 & " " & o.SlideNumber.ToString & Chr(13)
+                .Text = Resources.ResourceStrings.frmExtOth6 & " " & o.SlideNumber.ToString & vbCr
                 .Font.Underline = Word.WdUnderline.wdUnderlineSingle
             End With
 
@@ -462,7 +462,7 @@ Public Class frmSlideExtract
             mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
 
             With mywordr
-                .Text = Resources.ResourceStrings.frmExtText3 & " " & o.SlideNumber.ToString & Chr(13)
+                .Text = Resources.ResourceStrings.frmExtText3 & " " & o.SlideNumber.ToString & vbCr
                 .Font.Underline = Word.WdUnderline.wdUnderlineSingle
             End With
 
@@ -557,7 +557,7 @@ Public Class frmSlideExtract
         mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
 
         With mywordr
-            .Text = Resources.ResourceStrings.frmExtText8 & " " & o.SlideNumber.ToString & Chr(13)
+            .Text = Resources.ResourceStrings.frmExtText8 & " " & o.SlideNumber.ToString & vbCr
             .Font.Underline = Word.WdUnderline.wdUnderlineSingle
         End With
 
@@ -590,7 +590,7 @@ Public Class frmSlideExtract
             mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
 
             With mywordr
-                .Text = Resources.ResourceStrings.frmExtOth8 & " " & o.SlideNumber.ToString & Chr(13)
+                .Text = Resources.ResourceStrings.frmExtOth8 & " " & o.SlideNumber.ToString & vbCr
                 .Font.Underline = Word.WdUnderline.wdUnderlineSingle
             End With
 
