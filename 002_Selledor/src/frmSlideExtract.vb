@@ -455,7 +455,6 @@ Public Class frmSlideExtract
     End Sub
     Private Sub ExtractText(o As PowerPoint.Slide)
         Dim myTextRange As String
-        Dim myRow As Integer
 
         Try
             mywordr.InsertParagraphBefore()
@@ -483,9 +482,8 @@ Public Class frmSlideExtract
                         End If
                     ElseIf shp.Type = Microsoft.Office.Core.MsoShapeType.msoPlaceholder Then
                         If shp.PlaceholderFormat.ContainedType = MsoShapeType.msoTable Then
-                            myRow = shp.Table.Rows.Count
                             ' Cell text is written row by row, one paragraph per non-empty cell.
-                            For i = 1 To myRow
+                            For i = 1 To shp.Table.Rows.Count
                                 For j = 1 To shp.Table.Columns.Count
                                     If shp.Table.Cell(i, j).Shape.TextFrame.HasText Then
                                         myTextRange = shp.Table.Cell(i, j).Shape.TextFrame.TextRange.Text
@@ -510,12 +508,11 @@ Public Class frmSlideExtract
                     ElseIf shp.Type = MsoShapeType.msoSmartArt Then
                         ' SmartArt text is collected from its group items, one paragraph per item
                         ' that has text.
-                        Dim mSmartArtDoc As PowerPoint.GroupShapes = shp.GroupItems
-                        If mSmartArtDoc.Count > 0 Then
-                            Dim ii As Integer = mSmartArtDoc.Count
-                            For i As Integer = 1 To ii
-                                If mSmartArtDoc.Item(i).TextFrame.HasText Then
-                                    myTextRange = mSmartArtDoc.Item(i).TextFrame.TextRange.Text
+                        Dim groupItems As PowerPoint.GroupShapes = shp.GroupItems
+                        If groupItems.Count > 0 Then
+                            For i As Integer = 1 To groupItems.Count
+                                If groupItems.Item(i).TextFrame.HasText Then
+                                    myTextRange = groupItems.Item(i).TextFrame.TextRange.Text
                                     mywordr.InsertParagraphBefore()
                                     mywordr.InsertAfter(myTextRange)
                                     mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
@@ -523,12 +520,11 @@ Public Class frmSlideExtract
                             Next
                         End If
                     ElseIf shp.Type = MsoShapeType.msoComment Or shp.Type = MsoShapeType.msoCallout Then
-                        Dim mSmartArtDoc As PowerPoint.GroupShapes = shp.GroupItems
-                        If mSmartArtDoc.Count > 0 Then
-                            Dim iii As Integer = mSmartArtDoc.Count
-                            For i As Integer = 1 To iii
-                                If mSmartArtDoc.Item(i).TextFrame.HasText Then
-                                    myTextRange = mSmartArtDoc.Item(i).TextFrame.TextRange.Text
+                        Dim groupItems As PowerPoint.GroupShapes = shp.GroupItems
+                        If groupItems.Count > 0 Then
+                            For i As Integer = 1 To groupItems.Count
+                                If groupItems.Item(i).TextFrame.HasText Then
+                                    myTextRange = groupItems.Item(i).TextFrame.TextRange.Text
                                     mywordr.InsertParagraphBefore()
                                     mywordr.InsertAfter(myTextRange)
                                     mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
