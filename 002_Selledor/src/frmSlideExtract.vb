@@ -454,7 +454,7 @@ Public Class frmSlideExtract
 
     End Sub
     Private Sub ExtractText(o As PowerPoint.Slide)
-        Dim myTextRange As String
+        Dim shapeText As String
 
         Try
             mywordr.InsertParagraphBefore()
@@ -475,9 +475,9 @@ Public Class frmSlideExtract
                     ' comment branches are reached only for shapes without a text frame.
                     If shp.HasTextFrame = MsoTriState.msoTrue Then
                         If shp.TextFrame.HasText = MsoTriState.msoTrue Then
-                            myTextRange = shp.TextFrame.TextRange.Text
+                            shapeText = shp.TextFrame.TextRange.Text
                             mywordr.InsertParagraphBefore()
-                            mywordr.InsertAfter(myTextRange)
+                            mywordr.InsertAfter(shapeText)
                             mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
                         End If
                     ElseIf shp.Type = Microsoft.Office.Core.MsoShapeType.msoPlaceholder Then
@@ -486,9 +486,9 @@ Public Class frmSlideExtract
                             For i = 1 To shp.Table.Rows.Count
                                 For j = 1 To shp.Table.Columns.Count
                                     If shp.Table.Cell(i, j).Shape.TextFrame.HasText Then
-                                        myTextRange = shp.Table.Cell(i, j).Shape.TextFrame.TextRange.Text
+                                        shapeText = shp.Table.Cell(i, j).Shape.TextFrame.TextRange.Text
                                         mywordr.InsertParagraphBefore()
-                                        mywordr.InsertAfter(myTextRange)
+                                        mywordr.InsertAfter(shapeText)
                                         mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
                                     End If
                                 Next
@@ -498,9 +498,9 @@ Public Class frmSlideExtract
                         For i = 1 To shp.Table.Rows.Count
                             For j = 1 To shp.Table.Columns.Count
                                 If shp.Table.Cell(i, j).Shape.TextFrame.HasText Then
-                                    myTextRange = shp.Table.Cell(i, j).Shape.TextFrame.TextRange.Text
+                                    shapeText = shp.Table.Cell(i, j).Shape.TextFrame.TextRange.Text
                                     mywordr.InsertParagraphBefore()
-                                    mywordr.InsertAfter(myTextRange)
+                                    mywordr.InsertAfter(shapeText)
                                     mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
                                 End If
                             Next
@@ -512,9 +512,9 @@ Public Class frmSlideExtract
                         If groupItems.Count > 0 Then
                             For i As Integer = 1 To groupItems.Count
                                 If groupItems.Item(i).TextFrame.HasText Then
-                                    myTextRange = groupItems.Item(i).TextFrame.TextRange.Text
+                                    shapeText = groupItems.Item(i).TextFrame.TextRange.Text
                                     mywordr.InsertParagraphBefore()
-                                    mywordr.InsertAfter(myTextRange)
+                                    mywordr.InsertAfter(shapeText)
                                     mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
                                 End If
                             Next
@@ -524,9 +524,9 @@ Public Class frmSlideExtract
                         If groupItems.Count > 0 Then
                             For i As Integer = 1 To groupItems.Count
                                 If groupItems.Item(i).TextFrame.HasText Then
-                                    myTextRange = groupItems.Item(i).TextFrame.TextRange.Text
+                                    shapeText = groupItems.Item(i).TextFrame.TextRange.Text
                                     mywordr.InsertParagraphBefore()
-                                    mywordr.InsertAfter(myTextRange)
+                                    mywordr.InsertAfter(shapeText)
                                     mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
                                 End If
                             Next
