@@ -46,7 +46,7 @@ Public Class frmSlideExtract
         Dim myDoc As Word.Document = Nothing
         Dim tempFolder As String = Environment.GetFolderPath(Environment.SpecialFolder.MyPictures)
         Dim progressValue As Integer = 0
-        Dim totslddiv10 As Integer
+        Dim nextStepSlide As Integer
         Dim totalslides As Integer = 0
         Dim slidecount As Integer = 0
         Dim slidecounter As Integer = 0
@@ -155,9 +155,9 @@ Public Class frmSlideExtract
             ' first threshold of 2.5 → 2 and 35 slides give 3.5 → 4. With 10 slides or fewer, the
             ' threshold is the slide count itself, so the bar jumps from 2 to 100 on the last
             ' slide.
-            totslddiv10 = totalSlides / 10
+            nextStepSlide = totalSlides / 10
         Else
-            totslddiv10 = totalSlides
+            nextStepSlide = totalSlides
         End If
         ProgressBar1.Value = 2
         Me.Refresh()
@@ -173,12 +173,12 @@ Public Class frmSlideExtract
             If slidecounter = totalSlides Then
                 progressValue = 100
                 ProgressBar1.Value = progressValue
-            ElseIf slidecounter = totslddiv10 Then
+            ElseIf slidecounter = nextStepSlide Then
                 progressValue += 10
                 ' The threshold grows by a tenth of the slide count and is rounded again each
                 ' time. For 25 slides the thresholds are 2, 4.5 → 4, 6.5 → 6, and so on, adding 10
                 ' percent at each one.
-                totslddiv10 = totslddiv10 + (totalSlides / 10)
+                nextStepSlide = nextStepSlide + (totalSlides / 10)
                 ' Rounding can push the running total past 100, and the ProgressBar maximum is
                 ' assumed to be 100.
                 If progressValue > 100 Then progressValue = 100
