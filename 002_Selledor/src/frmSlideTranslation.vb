@@ -85,14 +85,14 @@ Public Class frmSlideTranslation
         Me.Refresh()
 
         ' Import skips creating the Word document and the Save As dialog, and joins the export
-        ' path at s1 only when no error was flagged.
+        ' path at ReportSuccess only when no error was flagged.
         If ImportSW Then
             ImportDocument(sldRange)
             If bErr Then
                 Beep()
                 Exit Sub
             Else
-                GoTo s1
+                GoTo ReportSuccess
             End If
         End If
 
@@ -153,8 +153,8 @@ Public Class frmSlideTranslation
             tagSlides(sldRange)
         End If
 
-        ' The view is put back to normal at s1, which both export and import reach, and when
-        ' Save As is cancelled.
+        ' The view is put back to normal at ReportSuccess, which both export and import reach, and
+        ' when Save As is cancelled.
         appPP.ActiveWindow.ViewType = PowerPoint.PpViewType.ppViewSlide
 
         ' Walking mPP.Slides and checking the tag, instead of walking sldRange, writes tables in
@@ -200,7 +200,7 @@ Public Class frmSlideTranslation
         Loop
         Me.Show()
 
-s1:
+ReportSuccess:
         appPP.ActiveWindow.ViewType = PowerPoint.PpViewType.ppViewNormal     'set the view type back to normal
 
         OK_Button.Enabled = False
@@ -350,8 +350,8 @@ s1:
 
     Private Sub TranslateText()
 
-        Dim wApp As Object
-        Dim strI As String
+        Dim browser As Object
+        Dim url As String
         Dim strOut() As String
         Dim strSplit() As String
         Dim i, j As Integer
@@ -360,16 +360,14 @@ s1:
         Dim t1 As Word.Table = Nothing
         Dim t2 As Word.Table = Nothing
 
-        wApp = CreateObject("internetexplorer.application")
-        wApp.Visible = True
+        browser = CreateObject("internetexplorer.application")
+        browser.Visible = True
 
         On Error GoTo myErrHand
 
         ' mDoc and mDoc2 are walked in parallel by table and row index, so both must have the same
         ' table and row layout. Row 1, the header, is skipped.
-        Dim tCount As Integer = mDoc.Tables.Count
-
-        For j = 1 To tCount
+        For j = 1 To mDoc.Tables.Count
 
             t1 = mDoc.Tables.Item(j)
             t2 = mDoc2.Tables.Item(j)
@@ -389,15 +387,15 @@ s1:
                     wRange2.MoveEnd(Word.WdUnits.wdCharacter, -1)
                 End If
 
-                strI = "http://translate.google.com/m?hl=en&sl=auto&ie=UTF-8&prev=_m&q=" & Uri.EscapeDataString(wRange.Text)
+                url = "http://translate.google.com/m?hl=en&sl=auto&ie=UTF-8&prev=_m&q=" & Uri.EscapeDataString(wRange.Text)
 
-                wApp.navigate(strI)
+                browser.navigate(url)
 
                 ' ReadyState 4 is the browser's complete state.
-                Do Until wApp.ReadyState = 4
+                Do Until browser.ReadyState = 4
                 Loop
 
-                strOut = Split(wApp.Document.documentElement.innerHTML, "<BODY>")
+                strOut = Split(browser.Document.documentElement.innerHTML, "<BODY>")
 
                 For k As Integer = 0 To UBound(strOut)
                     If InStr(1, strOut(k), "dir=ltr>", vbTextCompare) > 0 Then
@@ -428,7 +426,7 @@ myErrHand:
 
         On Error Resume Next
 
-        wApp.Quit()
+        browser.Quit()
 
     End Sub
 
