@@ -209,10 +209,10 @@ ErrorCatch:     ' Only a problem if no 'language' available
 
     Private Sub UpdateSlideLanguage(ByRef sldRef As PowerPoint.Slide)
         Dim shp As PowerPoint.Shape
-        Dim ParaIndex = 0
+        Dim ItemIndex = 0
         Dim Row = 0
         Dim Col As Integer = 0
-        Dim DebugBubble As String = Nothing
+        Dim ShapeName As String = Nothing
 
         ' Track through all shapes and amend to the selected language
         Try
@@ -220,7 +220,7 @@ ErrorCatch:     ' Only a problem if no 'language' available
                 ' Date and slide-number placeholders are recognized by name prefix and left
                 ' unchanged.
                 If Not (((shp.Name).StartsWith(ppt_DatePlaceholder) = True) Or ((shp.Name).StartsWith(ppt_SlideNbrPlaceholder) = True)) Then
-                    DebugBubble = shp.Name   ' Use to identify specific shape causing problems
+                    ShapeName = shp.Name   ' Use to identify specific shape causing problems
                     If (shp.HasTextFrame = True) Then
                         If shp.TextFrame.HasText = True Then
                             If Not (shp.TextFrame.TextRange.Text = "") Then
@@ -258,15 +258,15 @@ ErrorCatch:     ' Only a problem if no 'language' available
                             If Not (shp.GroupItems Is Nothing) Then     'Likely SmartArt
                                 If shp.GroupItems.Count > 0 Then
                                     shp.Select(Core.MsoTriState.msoTrue)
-                                    For ParaIndex = 1 To shp.GroupItems.Count
+                                    For ItemIndex = 1 To shp.GroupItems.Count
                                         ' includes blanks, and except for first item, will cause error
-                                        If Not (shp.GroupItems.Item(ParaIndex).HasTextFrame = Core.MsoTriState.msoFalse) Then
-                                            If Not (shp.GroupItems.Item(ParaIndex).TextFrame.HasText = Core.MsoTriState.msoFalse) Then
-                                                shp.GroupItems.Item(ParaIndex).Select(Core.MsoTriState.msoTrue)
+                                        If Not (shp.GroupItems.Item(ItemIndex).HasTextFrame = Core.MsoTriState.msoFalse) Then
+                                            If Not (shp.GroupItems.Item(ItemIndex).TextFrame.HasText = Core.MsoTriState.msoFalse) Then
+                                                shp.GroupItems.Item(ItemIndex).Select(Core.MsoTriState.msoTrue)
                                                 ' The language is set through the item just
                                                 ' selected, reached via the current selection's
                                                 ' group items.
-                                                PPApp.ActiveWindow.Selection.ShapeRange.Item(1).GroupItems.Item(ParaIndex).TextFrame.TextRange.LanguageID = MyLanguage
+                                                PPApp.ActiveWindow.Selection.ShapeRange.Item(1).GroupItems.Item(ItemIndex).TextFrame.TextRange.LanguageID = MyLanguage
                                             End If
                                         End If
                                     Next
@@ -278,8 +278,8 @@ ErrorCatch:     ' Only a problem if no 'language' available
             Next
         Catch ex As Exception
             ' One failing shape ends the rest of that slide, but later slides are still processed.
-            ' DebugBubble names the last shape reached.
-            MessageBox.Show(DebugBubble & Space(4) & ex.Message, frmExtText4, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            ' ShapeName holds the name of the last shape reached.
+            MessageBox.Show(ShapeName & Space(4) & ex.Message, frmExtText4, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
