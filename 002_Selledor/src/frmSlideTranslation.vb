@@ -264,8 +264,8 @@ ReportSuccess:
         Next
     End Sub
 
-    Private Sub CreateSlideNumberTable(o As PowerPoint.Slide)
-        MsgText.Text = ResourceStrings.sldText & " " & o.SlideNumber.ToString
+    Private Sub CreateSlideNumberTable(slide As PowerPoint.Slide)
+        MsgText.Text = ResourceStrings.sldText & " " & slide.SlideNumber.ToString
         Me.Refresh()
         wRange.InsertParagraphBefore()
         wRange.Tables.Add(wRange, 1, 2)
@@ -281,20 +281,20 @@ ReportSuccess:
         ' Row 1 is the slide header. ImportText finds a slide's table by matching cell 1 exactly
         ' against sldText, a space and the slide number, so both places must build this text the
         ' same way.
-        wRange.Rows(1).Cells(1).Range.Text = ResourceStrings.sldText & " " & o.SlideNumber.ToString
+        wRange.Rows(1).Cells(1).Range.Text = ResourceStrings.sldText & " " & slide.SlideNumber.ToString
         wRange.Rows(1).Cells(2).Range.Text = ResourceStrings.rLbl_ExtOthr_Button
         ' wRange is left collapsed at the start of row 1.
         wRange.Collapse(Word.WdCollapseDirection.wdCollapseStart)
 
-        CopyTable(o)
+        CopyTable(slide)
     End Sub
 
     ''' <summary>Adds a row (name, text) per text shape, non-empty table cell and SmartArt node, and
     ''' with CheckBox1 one for the notes, as ImportText reads them; wRange then follows the table.</summary>
-    Private Sub CopyTable(o As PowerPoint.Slide)
+    Private Sub CopyTable(slide As PowerPoint.Slide)
         Dim t As Word.Table = wRange.Tables(1)
 
-        For Each shp As PowerPoint.Shape In o.Shapes
+        For Each shp As PowerPoint.Shape In slide.Shapes
 
             ' The date and slide number placeholders are left out, as ImportText leaves them.
             If shp.Type = MSO.MsoShapeType.msoPlaceholder AndAlso
@@ -329,8 +329,8 @@ ReportSuccess:
         Next
 
         If CheckBox1.Checked Then
-            If o.NotesPage.Shapes.Placeholders(2).TextFrame.HasText Then
-                AddRow(t, ResourceStrings.sldNotes, o.NotesPage.Shapes.Placeholders(2).TextFrame.TextRange.Text)
+            If slide.NotesPage.Shapes.Placeholders(2).TextFrame.HasText Then
+                AddRow(t, ResourceStrings.sldNotes, slide.NotesPage.Shapes.Placeholders(2).TextFrame.TextRange.Text)
             End If
         End If
 
