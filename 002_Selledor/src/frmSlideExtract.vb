@@ -46,7 +46,7 @@ Public Class frmSlideExtract
         Dim myDoc As Word.Document = Nothing
         Dim tempFolder As String = Environment.GetFolderPath(Environment.SpecialFolder.MyPictures)
         Dim progressValue As Integer = 0
-        Dim totslddiv10 As Integer
+        Dim nextStepSlide As Integer
         Dim totalslides As Integer = 0
         Dim slidecount As Integer = 0
         Dim slidecounter As Integer = 0
@@ -155,9 +155,9 @@ Public Class frmSlideExtract
             ' first threshold of 2.5 → 2 and 35 slides give 3.5 → 4. With 10 slides or fewer, the
             ' threshold is the slide count itself, so the bar jumps from 2 to 100 on the last
             ' slide.
-            totslddiv10 = totalSlides / 10
+            nextStepSlide = totalSlides / 10
         Else
-            totslddiv10 = totalSlides
+            nextStepSlide = totalSlides
         End If
         ProgressBar1.Value = 2
         Me.Refresh()
@@ -173,12 +173,12 @@ Public Class frmSlideExtract
             If slidecounter = totalSlides Then
                 progressValue = 100
                 ProgressBar1.Value = progressValue
-            ElseIf slidecounter = totslddiv10 Then
+            ElseIf slidecounter = nextStepSlide Then
                 progressValue += 10
                 ' The threshold grows by a tenth of the slide count and is rounded again each
                 ' time. For 25 slides the thresholds are 2, 4.5 → 4, 6.5 → 6, and so on, adding 10
                 ' percent at each one.
-                totslddiv10 = totslddiv10 + (totalSlides / 10)
+                nextStepSlide = nextStepSlide + (totalSlides / 10)
                 ' Rounding can push the running total past 100, and the ProgressBar maximum is
                 ' assumed to be 100.
                 If progressValue > 100 Then progressValue = 100
@@ -212,9 +212,9 @@ Public Class frmSlideExtract
 
     Private Sub ExtractWord(o As PowerPoint.Slide)
         mywordr.InsertParagraphBefore()
-        ' The heading ends with Chr(13), so the slide number heading stays a paragraph of its own.
+        ' The heading ends with vbCr, so the slide number heading stays a paragraph of its own.
         With mywordr
-            .Text = Resources.ResourceStrings.frmExtOth2 & " " & o.SlideNumber.ToString & Chr(13)
+            .Text = Resources.ResourceStrings.frmExtOth2 & " " & o.SlideNumber.ToString & vbCr
             .Font.Bold = True
         End With
         mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
@@ -236,7 +236,7 @@ Public Class frmSlideExtract
             mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
 
             With mywordr
-                .Text = Resources.ResourceStrings.frmExtOth3 & " " & o.SlideNumber.ToString & Chr(13)
+                .Text = Resources.ResourceStrings.frmExtOth3 & " " & o.SlideNumber.ToString & vbCr
                 .Font.Underline = Word.WdUnderline.wdUnderlineSingle
             End With
 
@@ -304,7 +304,7 @@ Public Class frmSlideExtract
         mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
         Dim myshp As PowerPoint.Shape
         With mywordr
-            .Text = Resources.ResourceStrings.frmSlideExtractNotes & " " & o.SlideNumber.ToString & Chr(13)
+            .Text = Resources.ResourceStrings.frmSlideExtractNotes & " " & o.SlideNumber.ToString & vbCr
             .Font.Underline = Word.WdUnderline.wdUnderlineSingle
         End With
         mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
@@ -340,7 +340,7 @@ Public Class frmSlideExtract
             mywordr.InsertParagraphBefore()
             mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
             With mywordr
-                .Text = Resources.ResourceStrings.frmSlideExtractPictures & " " & o.SlideNumber.ToString & Chr(13)
+                .Text = Resources.ResourceStrings.frmSlideExtractPictures & " " & o.SlideNumber.ToString & vbCr
                 .Font.Underline = Word.WdUnderline.wdUnderlineSingle
             End With
             mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
@@ -386,7 +386,7 @@ Public Class frmSlideExtract
             mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
 
             With mywordr
-                .Text = Resources.ResourceStrings.frmSlideExtractSmartArt & " " & o.SlideNumber.ToString & Chr(13)
+                .Text = Resources.ResourceStrings.frmSlideExtractSmartArt & " " & o.SlideNumber.ToString & vbCr
                 .Font.Underline = Word.WdUnderline.wdUnderlineSingle
             End With
 
@@ -427,7 +427,7 @@ Public Class frmSlideExtract
             mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
 
             With mywordr
-                .Text = Resources.ResourceStrings.frmExtOth6 & " " & o.SlideNumber.ToString & Chr(13)
+                .Text = Resources.ResourceStrings.frmExtOth6 & " " & o.SlideNumber.ToString & vbCr
                 .Font.Underline = Word.WdUnderline.wdUnderlineSingle
             End With
 
@@ -454,15 +454,14 @@ Public Class frmSlideExtract
 
     End Sub
     Private Sub ExtractText(o As PowerPoint.Slide)
-        Dim myTextRange As String
-        Dim myRow As Integer
+        Dim shapeText As String
 
         Try
             mywordr.InsertParagraphBefore()
             mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
 
             With mywordr
-                .Text = Resources.ResourceStrings.frmExtText3 & " " & o.SlideNumber.ToString & Chr(13)
+                .Text = Resources.ResourceStrings.frmExtText3 & " " & o.SlideNumber.ToString & vbCr
                 .Font.Underline = Word.WdUnderline.wdUnderlineSingle
             End With
 
@@ -476,21 +475,20 @@ Public Class frmSlideExtract
                     ' comment branches are reached only for shapes without a text frame.
                     If shp.HasTextFrame = MsoTriState.msoTrue Then
                         If shp.TextFrame.HasText = MsoTriState.msoTrue Then
-                            myTextRange = shp.TextFrame.TextRange.Text
+                            shapeText = shp.TextFrame.TextRange.Text
                             mywordr.InsertParagraphBefore()
-                            mywordr.InsertAfter(myTextRange)
+                            mywordr.InsertAfter(shapeText)
                             mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
                         End If
                     ElseIf shp.Type = Microsoft.Office.Core.MsoShapeType.msoPlaceholder Then
                         If shp.PlaceholderFormat.ContainedType = MsoShapeType.msoTable Then
-                            myRow = shp.Table.Rows.Count
                             ' Cell text is written row by row, one paragraph per non-empty cell.
-                            For i = 1 To myRow
+                            For i = 1 To shp.Table.Rows.Count
                                 For j = 1 To shp.Table.Columns.Count
                                     If shp.Table.Cell(i, j).Shape.TextFrame.HasText Then
-                                        myTextRange = shp.Table.Cell(i, j).Shape.TextFrame.TextRange.Text
+                                        shapeText = shp.Table.Cell(i, j).Shape.TextFrame.TextRange.Text
                                         mywordr.InsertParagraphBefore()
-                                        mywordr.InsertAfter(myTextRange)
+                                        mywordr.InsertAfter(shapeText)
                                         mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
                                     End If
                                 Next
@@ -500,9 +498,9 @@ Public Class frmSlideExtract
                         For i = 1 To shp.Table.Rows.Count
                             For j = 1 To shp.Table.Columns.Count
                                 If shp.Table.Cell(i, j).Shape.TextFrame.HasText Then
-                                    myTextRange = shp.Table.Cell(i, j).Shape.TextFrame.TextRange.Text
+                                    shapeText = shp.Table.Cell(i, j).Shape.TextFrame.TextRange.Text
                                     mywordr.InsertParagraphBefore()
-                                    mywordr.InsertAfter(myTextRange)
+                                    mywordr.InsertAfter(shapeText)
                                     mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
                                 End If
                             Next
@@ -510,27 +508,25 @@ Public Class frmSlideExtract
                     ElseIf shp.Type = MsoShapeType.msoSmartArt Then
                         ' SmartArt text is collected from its group items, one paragraph per item
                         ' that has text.
-                        Dim mSmartArtDoc As PowerPoint.GroupShapes = shp.GroupItems
-                        If mSmartArtDoc.Count > 0 Then
-                            Dim ii As Integer = mSmartArtDoc.Count
-                            For i As Integer = 1 To ii
-                                If mSmartArtDoc.Item(i).TextFrame.HasText Then
-                                    myTextRange = mSmartArtDoc.Item(i).TextFrame.TextRange.Text
+                        Dim groupItems As PowerPoint.GroupShapes = shp.GroupItems
+                        If groupItems.Count > 0 Then
+                            For i As Integer = 1 To groupItems.Count
+                                If groupItems.Item(i).TextFrame.HasText Then
+                                    shapeText = groupItems.Item(i).TextFrame.TextRange.Text
                                     mywordr.InsertParagraphBefore()
-                                    mywordr.InsertAfter(myTextRange)
+                                    mywordr.InsertAfter(shapeText)
                                     mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
                                 End If
                             Next
                         End If
                     ElseIf shp.Type = MsoShapeType.msoComment Or shp.Type = MsoShapeType.msoCallout Then
-                        Dim mSmartArtDoc As PowerPoint.GroupShapes = shp.GroupItems
-                        If mSmartArtDoc.Count > 0 Then
-                            Dim iii As Integer = mSmartArtDoc.Count
-                            For i As Integer = 1 To iii
-                                If mSmartArtDoc.Item(i).TextFrame.HasText Then
-                                    myTextRange = mSmartArtDoc.Item(i).TextFrame.TextRange.Text
+                        Dim groupItems As PowerPoint.GroupShapes = shp.GroupItems
+                        If groupItems.Count > 0 Then
+                            For i As Integer = 1 To groupItems.Count
+                                If groupItems.Item(i).TextFrame.HasText Then
+                                    shapeText = groupItems.Item(i).TextFrame.TextRange.Text
                                     mywordr.InsertParagraphBefore()
-                                    mywordr.InsertAfter(myTextRange)
+                                    mywordr.InsertAfter(shapeText)
                                     mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
                                 End If
                             Next
@@ -557,7 +553,7 @@ Public Class frmSlideExtract
         mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
 
         With mywordr
-            .Text = Resources.ResourceStrings.frmExtText8 & " " & o.SlideNumber.ToString & Chr(13)
+            .Text = Resources.ResourceStrings.frmExtText8 & " " & o.SlideNumber.ToString & vbCr
             .Font.Underline = Word.WdUnderline.wdUnderlineSingle
         End With
 
@@ -590,7 +586,7 @@ Public Class frmSlideExtract
             mywordr.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
 
             With mywordr
-                .Text = Resources.ResourceStrings.frmExtOth8 & " " & o.SlideNumber.ToString & Chr(13)
+                .Text = Resources.ResourceStrings.frmExtOth8 & " " & o.SlideNumber.ToString & vbCr
                 .Font.Underline = Word.WdUnderline.wdUnderlineSingle
             End With
 
