@@ -19,8 +19,8 @@ Public Class frmSlidePicLink
     Dim AddInEnd As Integer = 0
     Dim ReturnCount As Integer = 0
     Dim PrgInc As Integer = 0
-    Dim Larry As Single
-    Dim Moe As Single
+    Dim picLeft As Single
+    Dim picTop As Single
     Dim ShortFileName As String = Nothing
     Dim newFlNm As String = Nothing
     Dim UseText As Boolean = False
@@ -180,20 +180,20 @@ Public Class frmSlidePicLink
                 ' The old picture is deleted only once its replacement has been added, so a failed
                 ' add keeps it. Width and height of -1 give the picture its own size, not the
                 ' previous one.
-                Larry = shp.Left
-                Moe = shp.Top
+                picLeft = shp.Left
+                picTop = shp.Top
                 Dim oldShp As PowerPoint.Shape = shp
 
                 If EmbedButton.Checked = True Then
                     ' Embed: not linked, saved with the document.
-                    shp = sld.Shapes.AddPicture(newFlNm, MsoTriState.msoFalse, MsoTriState.msoTrue, Larry, Moe, -1, -1)
+                    shp = sld.Shapes.AddPicture(newFlNm, MsoTriState.msoFalse, MsoTriState.msoTrue, picLeft, picTop, -1, -1)
                     shp.AlternativeText = ShortFileName
                 ElseIf LinkSaveButton.Checked = True Then
-                    shp = sld.Shapes.AddPicture(newFlNm, MsoTriState.msoTrue, MsoTriState.msoTrue, Larry, Moe, -1, -1)
+                    shp = sld.Shapes.AddPicture(newFlNm, MsoTriState.msoTrue, MsoTriState.msoTrue, picLeft, picTop, -1, -1)
                     shp.AlternativeText = ShortFileName
                 ElseIf LinkButton.Checked = True Then
                     ' Link only: the picture stays a link and is not saved with the document.
-                    shp = sld.Shapes.AddPicture(newFlNm, MsoTriState.msoTrue, MsoTriState.msoFalse, Larry, Moe, -1, -1)
+                    shp = sld.Shapes.AddPicture(newFlNm, MsoTriState.msoTrue, MsoTriState.msoFalse, picLeft, picTop, -1, -1)
                     shp.AlternativeText = ShortFileName
                 End If
                 If shp IsNot oldShp Then oldShp.Delete()
