@@ -16,8 +16,8 @@ Public Class frmSlidePicLink
     Dim pre As PowerPoint.Presentation = Globals.ThisAddin.Application.ActivePresentation
 
     Dim LinkedPicNumber As Integer = 0
-    Dim AddInEnd As Integer = 0
-    Dim ReturnCount As Integer = 0
+    Dim LinkedPicTotal As Integer = 0
+    Dim ProgressValue As Integer = 0
     Dim PrgInc As Integer = 0
     Dim picLeft As Single
     Dim picTop As Single
@@ -69,17 +69,17 @@ Public Class frmSlidePicLink
                 Exit Sub
             End If
 
-            AddInEnd = cntLinked.Text
-            If AddInEnd > 10 Then
+            LinkedPicTotal = cntLinked.Text
+            If LinkedPicTotal > 10 Then
                 ' Progress steps every tenth of the linked pictures. For example, 50 linked
                 ' pictures give PrgInc 5, so the bar moves at 5, 10, 15 and so on. With 10 or
                 ' fewer, the bar stays at 2 until the last picture sets it to 100.
-                PrgInc = CInt(AddInEnd / 10)
-            Else : PrgInc = AddInEnd
+                PrgInc = CInt(LinkedPicTotal / 10)
+            Else : PrgInc = LinkedPicTotal
             End If
 
             LinkedPicNumber = 0
-            ReturnCount = 0
+            ProgressValue = 0
             MsgText.ForeColor = Color.Blue
             Me.ProgressBar1.Value = 2
             Me.Refresh()
@@ -103,7 +103,7 @@ Public Class frmSlidePicLink
 
                     ElseIf shp.Type = Microsoft.Office.Core.MsoShapeType.msoPlaceholder Then
                         ' Uses the same placeholder test as CountPics, so the pictures handled
-                        ' here match AddInEnd and the bar can reach 100.
+                        ' here match LinkedPicTotal and the bar can reach 100.
                         If shp.PlaceholderFormat.ContainedType = MsoShapeType.msoLinkedPicture Then
                             If shp.HasTextFrame = False Then
                                 FixLinkedImages(sld, shp)
@@ -149,16 +149,16 @@ Public Class frmSlidePicLink
             LinkedPicNumber = LinkedPicNumber + 1
             ' Checked before the step test, so the last picture always sets 100 even when it also
             ' falls on a step.
-            If LinkedPicNumber = AddInEnd Then
-                ReturnCount = 100
-                Me.ProgressBar1.Value = ReturnCount
+            If LinkedPicNumber = LinkedPicTotal Then
+                ProgressValue = 100
+                Me.ProgressBar1.Value = ProgressValue
             ElseIf LinkedPicNumber = PrgInc Then
-                ReturnCount = ReturnCount + 10
-                PrgInc = PrgInc + AddInEnd / 10
+                ProgressValue = ProgressValue + 10
+                PrgInc = PrgInc + LinkedPicTotal / 10
                 ' Kept at 100, the bar's top, because rounding of the step can add more than ten
                 ' increments.
-                If ReturnCount > 100 Then ReturnCount = 100
-                Me.ProgressBar1.Value = ReturnCount ' Shows progress on the Progress Bar
+                If ProgressValue > 100 Then ProgressValue = 100
+                Me.ProgressBar1.Value = ProgressValue ' Shows progress on the Progress Bar
             End If
 
             ' With no backslash, LastIndexOf gives -1 and Remove(0, 0) keeps the whole name as the
