@@ -230,7 +230,7 @@ Public Class frmSlidePicLink
         Me.OK_Button.Focus()
     End Sub
 
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmSlidePicLink_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         CountPics()
         If cntLinked.Text > 0 Then
             EmbedButton.Checked = True

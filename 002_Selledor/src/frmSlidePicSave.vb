@@ -286,7 +286,7 @@ Public Class frmSlidePicSave
     ' **********************************************************************************
     ' Here on load
     ' **********************************************************************************
-    Private Sub OverwriteDelete_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSlidePicSave_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         PowerPointApp.ActiveWindow.ViewType = PowerPoint.PpViewType.ppViewNormal
 
@@ -528,7 +528,7 @@ Public Class frmSlidePicSave
     ' **********************************************************************************
     ' Help
     ' **********************************************************************************
-    Private Sub btnHelp3_Click(sender As Object, e As EventArgs) Handles PictureBox1.Click
+    Private Sub PictureBox1_Click(sender As Object, e As EventArgs) Handles PictureBox1.Click
         Dim dlg As New frmHelp
 
         dlg.Text = Resources.ResourceStrings.rLbl_Group6 & " > " & Resources.ResourceStrings.rLbl_Save_Button
