@@ -330,7 +330,7 @@ Public Class frmSlidePicSave
     ' Check each picture
     ' **********************************************************************************
     Private Sub Shapes_Pic(ByRef pSlide As PowerPoint.Slide)
-        Dim wTopLeft As Single
+        Dim savedWidth As Single
         Dim pShape As PowerPoint.Shape
 
         For Each pShape In pSlide.Shapes
@@ -342,12 +342,12 @@ Public Class frmSlidePicSave
                 ' the ratio locked, that also restores the height, and scaling from the top left
                 ' keeps the position.
                 pShape.LockAspectRatio = Microsoft.Office.Core.MsoTriState.msoTrue
-                wTopLeft = pShape.Width
+                savedWidth = pShape.Width
                 pShape.ScaleHeight(1.0, MsoTriState.msoTrue, MsoScaleFrom.msoScaleFromTopLeft)
                 pShape.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName, _
                             wrdDocs.extFormat, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
                 PictureLoopCount = PictureLoopCount + 1
-                pShape.Width = wTopLeft
+                pShape.Width = savedWidth
 
             ElseIf pShape.Type = MsoShapeType.msoPlaceholder Then
                 If pShape.PlaceholderFormat.ContainedType = MsoShapeType.msoPicture Then
@@ -355,12 +355,12 @@ Public Class frmSlidePicSave
                         NewFileName = Format(PictureLoopCount, "00")
                         ' Same resize, export and restore sequence as for plain pictures.
                         pShape.LockAspectRatio = MsoTriState.msoTrue
-                        wTopLeft = pShape.Width
+                        savedWidth = pShape.Width
                         pShape.ScaleHeight(1.0, MsoTriState.msoTrue, MsoScaleFrom.msoScaleFromTopLeft)
                         pShape.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName,
                             wrdDocs.extFormat, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
                         PictureLoopCount = PictureLoopCount + 1
-                        pShape.Width = wTopLeft
+                        pShape.Width = savedWidth
                     End If
                 End If
             End If
@@ -372,7 +372,7 @@ Public Class frmSlidePicSave
     ' Check each table
     ' **********************************************************************************
     Private Sub Shapes_Table(ByRef pSlide As PowerPoint.Slide)
-        Dim wTopLeft As Single
+        Dim savedWidth As Single
         Dim pShape As PowerPoint.Shape
 
         For Each pShape In pSlide.Shapes
@@ -382,21 +382,21 @@ Public Class frmSlidePicSave
             If pShape.Type = MsoShapeType.msoTable OrElse pShape.HasTable = MsoTriState.msoTrue Then
                 NewFileName = Format(PictureLoopCount, "00")
                 pShape.LockAspectRatio = MsoTriState.msoTrue
-                wTopLeft = pShape.Width
+                savedWidth = pShape.Width
                 pShape.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName,
                              wrdDocs.extFormat, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
                 PictureLoopCount = PictureLoopCount + 1
-                pShape.Width = wTopLeft
+                pShape.Width = savedWidth
 
             ElseIf pShape.Type = MsoShapeType.msoPlaceholder Then
                 If pShape.PlaceholderFormat.ContainedType = MsoShapeType.msoTable Then
                     NewFileName = Format(PictureLoopCount, "00")
                     pShape.LockAspectRatio = MsoTriState.msoTrue
-                    wTopLeft = pShape.Width
+                    savedWidth = pShape.Width
                     pShape.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName,
                         wrdDocs.extFormat, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
                     PictureLoopCount = PictureLoopCount + 1
-                    pShape.Width = wTopLeft
+                    pShape.Width = savedWidth
                 End If
             End If
         Next
@@ -407,7 +407,7 @@ Public Class frmSlidePicSave
     ' Check each chart
     ' **********************************************************************************
     Private Sub Shapes_Chart(ByRef pSlide As PowerPoint.Slide)
-        Dim wTopLeft As Single
+        Dim savedWidth As Single
         Dim pShape As PowerPoint.Shape
 
         For Each pShape In pSlide.Shapes
@@ -416,21 +416,21 @@ Public Class frmSlidePicSave
             If pShape.Type = MsoShapeType.msoChart OrElse pShape.HasChart = MsoTriState.msoTrue Then
                 NewFileName = Format(PictureLoopCount, "00")
                 pShape.LockAspectRatio = MsoTriState.msoTrue
-                wTopLeft = pShape.Width
+                savedWidth = pShape.Width
                 pShape.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName,
                              wrdDocs.extFormat, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
                 PictureLoopCount = PictureLoopCount + 1
-                pShape.Width = wTopLeft
+                pShape.Width = savedWidth
 
             ElseIf pShape.Type = MsoShapeType.msoPlaceholder Then
                 If pShape.PlaceholderFormat.ContainedType = MsoShapeType.msoChart Then
                     NewFileName = Format(PictureLoopCount, "00")
                     pShape.LockAspectRatio = MsoTriState.msoTrue
-                    wTopLeft = pShape.Width
+                    savedWidth = pShape.Width
                     pShape.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName,
                         wrdDocs.extFormat, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
                     PictureLoopCount = PictureLoopCount + 1
-                    pShape.Width = wTopLeft
+                    pShape.Width = savedWidth
                 End If
             End If
         Next
@@ -441,28 +441,28 @@ Public Class frmSlidePicSave
     ' Check each smartart
     ' **********************************************************************************
     Private Sub Shapes_SmartArt(ByRef pSlide As PowerPoint.Slide)
-        Dim wTopLeft As Single
+        Dim savedWidth As Single
         Dim pShape As PowerPoint.Shape
 
         For Each pShape In pSlide.Shapes
             If pShape.Type = MsoShapeType.msoSmartArt Then
                 NewFileName = Format(PictureLoopCount, "00")
                 pShape.LockAspectRatio = MsoTriState.msoTrue
-                wTopLeft = pShape.Width
+                savedWidth = pShape.Width
                 pShape.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName,
                              wrdDocs.extFormat, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
                 PictureLoopCount = PictureLoopCount + 1
-                pShape.Width = wTopLeft
+                pShape.Width = savedWidth
 
             ElseIf pShape.Type = MsoShapeType.msoPlaceholder Then
                 If pShape.PlaceholderFormat.ContainedType = MsoShapeType.msoSmartArt Then
                     NewFileName = Format(PictureLoopCount, "00")
                     pShape.LockAspectRatio = MsoTriState.msoTrue
-                    wTopLeft = pShape.Width
+                    savedWidth = pShape.Width
                     pShape.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName,
                         wrdDocs.extFormat, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
                     PictureLoopCount = PictureLoopCount + 1
-                    pShape.Width = wTopLeft
+                    pShape.Width = savedWidth
                 End If
             End If
         Next
