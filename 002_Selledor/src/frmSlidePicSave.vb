@@ -495,7 +495,7 @@ Public Class frmSlidePicSave
     ' **********************************************************************************
     ' Clear and set the tags
     ' **********************************************************************************
-    Private Sub ClearAndSetTags(ByVal PSlider As PowerPoint.SlideRange)
+    Private Sub ClearAndSetTags(ByVal pSlideRange As PowerPoint.SlideRange)
         Dim i As Integer = 0
 
         ' Clean out all tags 
@@ -506,11 +506,11 @@ Public Class frmSlidePicSave
         Next
 
         ' Set tag for slides in the range
-        For i = 1 To PSlider.Count
+        For i = 1 To pSlideRange.Count
             ' Without a license, the tag is added before the count check, so the sixth selected
             ' slide is still tagged. At most six selected slides are exported, and any slides
             ' after that stay untagged once the message is shown.
-            PSlider.Item(i).Tags.Add("PICSAVE", "YES")
+            pSlideRange.Item(i).Tags.Add("PICSAVE", "YES")
 
 
             ' Limit the number of slides which can be queued concurrently
