@@ -477,15 +477,15 @@ Public Class frmSlidePicSave
         ' Only the part after the last separator is checked against invalid file name characters,
         ' and the rest against invalid path characters. So "Pics\Big" passes, with name "Big" and
         ' directory "Pics".
-        Dim dummy As String = System.IO.Path.GetFileName(fileNameAndPath)
-        Dim dummyPath As String = System.IO.Path.GetDirectoryName(fileNameAndPath)
+        Dim fileName As String = System.IO.Path.GetFileName(fileNameAndPath)
+        Dim directoryName As String = System.IO.Path.GetDirectoryName(fileNameAndPath)
 
         For Each badChar As Char In System.IO.Path.GetInvalidFileNameChars
-            If dummy.Contains(badChar) Then Return False
+            If fileName.Contains(badChar) Then Return False
         Next
 
         For Each badChar As Char In System.IO.Path.GetInvalidPathChars
-            If dummyPath.Contains(badChar) Then Return False
+            If directoryName.Contains(badChar) Then Return False
         Next
 
         Return True
