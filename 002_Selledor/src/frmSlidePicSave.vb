@@ -20,7 +20,7 @@ Public Class frmSlidePicSave
     Private PictureNumber As Integer
     Private PictureLoopCount As Integer
 
-    Private NewFileName As String = Nothing
+    Private FileNumber As String = Nothing
     ''' <summary>
     ''' For a presentation that has never been saved, Path is an empty string. In Visual Basic an
     ''' empty string compares equal to Nothing, which is what the check before the folder is built
@@ -316,10 +316,10 @@ Public Class frmSlidePicSave
 
         ' Two-digit minimum: 1 gives "01", 123 gives "123". With folder "C:\Decks\Pics\", name
         ' "Slide" and extension ".png", the file is "C:\Decks\Pics\Slide01.png".
-        NewFileName = Format(PictureLoopCount, "00")
+        FileNumber = Format(PictureLoopCount, "00")
         ' Slide export takes the filter name string, while the shape exports below pass the
         ' numeric format held in extFormat.
-        pSlide.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName, wrdDocs.strFormat, 0, 0)
+        pSlide.Export(NewFilePath & zFileName.Text & FileNumber & wrdDocs.extFormatName, wrdDocs.strFormat, 0, 0)
         ' The counter is a field, so numbering continues across slides and across every exported
         ' shape within one run.
         PictureLoopCount = PictureLoopCount + 1
@@ -335,7 +335,7 @@ Public Class frmSlidePicSave
 
         For Each pShape In pSlide.Shapes
             If pShape.Type = MsoShapeType.msoPicture Then
-                NewFileName = Format(PictureLoopCount, "00")
+                FileNumber = Format(PictureLoopCount, "00")
                 ' Locking the aspect ratio and scaling the height to 1.0 relative to the original
                 ' returns the picture to its native size, so it is exported at that size rather
                 ' than as displayed. The width is saved first and written back afterwards. With
@@ -344,7 +344,7 @@ Public Class frmSlidePicSave
                 pShape.LockAspectRatio = Microsoft.Office.Core.MsoTriState.msoTrue
                 savedWidth = pShape.Width
                 pShape.ScaleHeight(1.0, MsoTriState.msoTrue, MsoScaleFrom.msoScaleFromTopLeft)
-                pShape.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName, _
+                pShape.Export(NewFilePath & zFileName.Text & FileNumber & wrdDocs.extFormatName, _
                             wrdDocs.extFormat, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
                 PictureLoopCount = PictureLoopCount + 1
                 pShape.Width = savedWidth
@@ -352,12 +352,12 @@ Public Class frmSlidePicSave
             ElseIf pShape.Type = MsoShapeType.msoPlaceholder Then
                 If pShape.PlaceholderFormat.ContainedType = MsoShapeType.msoPicture Then
                     If pShape.HasTextFrame = False Then
-                        NewFileName = Format(PictureLoopCount, "00")
+                        FileNumber = Format(PictureLoopCount, "00")
                         ' Same resize, export and restore sequence as for plain pictures.
                         pShape.LockAspectRatio = MsoTriState.msoTrue
                         savedWidth = pShape.Width
                         pShape.ScaleHeight(1.0, MsoTriState.msoTrue, MsoScaleFrom.msoScaleFromTopLeft)
-                        pShape.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName,
+                        pShape.Export(NewFilePath & zFileName.Text & FileNumber & wrdDocs.extFormatName,
                             wrdDocs.extFormat, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
                         PictureLoopCount = PictureLoopCount + 1
                         pShape.Width = savedWidth
@@ -380,20 +380,20 @@ Public Class frmSlidePicSave
             ' HasTable also catches tables whose shape type is not msoTable. The placeholder
             ' branch is reached only when both tests fail.
             If pShape.Type = MsoShapeType.msoTable OrElse pShape.HasTable = MsoTriState.msoTrue Then
-                NewFileName = Format(PictureLoopCount, "00")
+                FileNumber = Format(PictureLoopCount, "00")
                 pShape.LockAspectRatio = MsoTriState.msoTrue
                 savedWidth = pShape.Width
-                pShape.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName,
+                pShape.Export(NewFilePath & zFileName.Text & FileNumber & wrdDocs.extFormatName,
                              wrdDocs.extFormat, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
                 PictureLoopCount = PictureLoopCount + 1
                 pShape.Width = savedWidth
 
             ElseIf pShape.Type = MsoShapeType.msoPlaceholder Then
                 If pShape.PlaceholderFormat.ContainedType = MsoShapeType.msoTable Then
-                    NewFileName = Format(PictureLoopCount, "00")
+                    FileNumber = Format(PictureLoopCount, "00")
                     pShape.LockAspectRatio = MsoTriState.msoTrue
                     savedWidth = pShape.Width
-                    pShape.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName,
+                    pShape.Export(NewFilePath & zFileName.Text & FileNumber & wrdDocs.extFormatName,
                         wrdDocs.extFormat, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
                     PictureLoopCount = PictureLoopCount + 1
                     pShape.Width = savedWidth
@@ -414,20 +414,20 @@ Public Class frmSlidePicSave
             ' HasChart also catches charts whose shape type is not msoChart. The placeholder
             ' branch is reached only when both tests fail.
             If pShape.Type = MsoShapeType.msoChart OrElse pShape.HasChart = MsoTriState.msoTrue Then
-                NewFileName = Format(PictureLoopCount, "00")
+                FileNumber = Format(PictureLoopCount, "00")
                 pShape.LockAspectRatio = MsoTriState.msoTrue
                 savedWidth = pShape.Width
-                pShape.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName,
+                pShape.Export(NewFilePath & zFileName.Text & FileNumber & wrdDocs.extFormatName,
                              wrdDocs.extFormat, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
                 PictureLoopCount = PictureLoopCount + 1
                 pShape.Width = savedWidth
 
             ElseIf pShape.Type = MsoShapeType.msoPlaceholder Then
                 If pShape.PlaceholderFormat.ContainedType = MsoShapeType.msoChart Then
-                    NewFileName = Format(PictureLoopCount, "00")
+                    FileNumber = Format(PictureLoopCount, "00")
                     pShape.LockAspectRatio = MsoTriState.msoTrue
                     savedWidth = pShape.Width
-                    pShape.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName,
+                    pShape.Export(NewFilePath & zFileName.Text & FileNumber & wrdDocs.extFormatName,
                         wrdDocs.extFormat, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
                     PictureLoopCount = PictureLoopCount + 1
                     pShape.Width = savedWidth
@@ -446,20 +446,20 @@ Public Class frmSlidePicSave
 
         For Each pShape In pSlide.Shapes
             If pShape.Type = MsoShapeType.msoSmartArt Then
-                NewFileName = Format(PictureLoopCount, "00")
+                FileNumber = Format(PictureLoopCount, "00")
                 pShape.LockAspectRatio = MsoTriState.msoTrue
                 savedWidth = pShape.Width
-                pShape.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName,
+                pShape.Export(NewFilePath & zFileName.Text & FileNumber & wrdDocs.extFormatName,
                              wrdDocs.extFormat, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
                 PictureLoopCount = PictureLoopCount + 1
                 pShape.Width = savedWidth
 
             ElseIf pShape.Type = MsoShapeType.msoPlaceholder Then
                 If pShape.PlaceholderFormat.ContainedType = MsoShapeType.msoSmartArt Then
-                    NewFileName = Format(PictureLoopCount, "00")
+                    FileNumber = Format(PictureLoopCount, "00")
                     pShape.LockAspectRatio = MsoTriState.msoTrue
                     savedWidth = pShape.Width
-                    pShape.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName,
+                    pShape.Export(NewFilePath & zFileName.Text & FileNumber & wrdDocs.extFormatName,
                         wrdDocs.extFormat, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
                     PictureLoopCount = PictureLoopCount + 1
                     pShape.Width = savedWidth
