@@ -20,7 +20,7 @@ Public Class frmSlidePicSave
     Private PictureNumber As Integer
     Private PictureLoopCount As Integer
 
-    Private NewFileName As String = Nothing
+    Private FileNumber As String = Nothing
     ''' <summary>
     ''' For a presentation that has never been saved, Path is an empty string. In Visual Basic an
     ''' empty string compares equal to Nothing, which is what the check before the folder is built
@@ -286,7 +286,7 @@ Public Class frmSlidePicSave
     ' **********************************************************************************
     ' Here on load
     ' **********************************************************************************
-    Private Sub OverwriteDelete_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSlidePicSave_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         PowerPointApp.ActiveWindow.ViewType = PowerPoint.PpViewType.ppViewNormal
 
@@ -316,10 +316,10 @@ Public Class frmSlidePicSave
 
         ' Two-digit minimum: 1 gives "01", 123 gives "123". With folder "C:\Decks\Pics\", name
         ' "Slide" and extension ".png", the file is "C:\Decks\Pics\Slide01.png".
-        NewFileName = Format(PictureLoopCount, "00")
+        FileNumber = Format(PictureLoopCount, "00")
         ' Slide export takes the filter name string, while the shape exports below pass the
         ' numeric format held in extFormat.
-        pSlide.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName, wrdDocs.strFormat, 0, 0)
+        pSlide.Export(NewFilePath & zFileName.Text & FileNumber & wrdDocs.extFormatName, wrdDocs.strFormat, 0, 0)
         ' The counter is a field, so numbering continues across slides and across every exported
         ' shape within one run.
         PictureLoopCount = PictureLoopCount + 1
@@ -330,37 +330,37 @@ Public Class frmSlidePicSave
     ' Check each picture
     ' **********************************************************************************
     Private Sub Shapes_Pic(ByRef pSlide As PowerPoint.Slide)
-        Dim wTopLeft As Single
+        Dim savedWidth As Single
         Dim pShape As PowerPoint.Shape
 
         For Each pShape In pSlide.Shapes
             If pShape.Type = MsoShapeType.msoPicture Then
-                NewFileName = Format(PictureLoopCount, "00")
+                FileNumber = Format(PictureLoopCount, "00")
                 ' Locking the aspect ratio and scaling the height to 1.0 relative to the original
                 ' returns the picture to its native size, so it is exported at that size rather
                 ' than as displayed. The width is saved first and written back afterwards. With
                 ' the ratio locked, that also restores the height, and scaling from the top left
                 ' keeps the position.
                 pShape.LockAspectRatio = Microsoft.Office.Core.MsoTriState.msoTrue
-                wTopLeft = pShape.Width
+                savedWidth = pShape.Width
                 pShape.ScaleHeight(1.0, MsoTriState.msoTrue, MsoScaleFrom.msoScaleFromTopLeft)
-                pShape.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName, _
+                pShape.Export(NewFilePath & zFileName.Text & FileNumber & wrdDocs.extFormatName, _
                             wrdDocs.extFormat, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
                 PictureLoopCount = PictureLoopCount + 1
-                pShape.Width = wTopLeft
+                pShape.Width = savedWidth
 
             ElseIf pShape.Type = MsoShapeType.msoPlaceholder Then
                 If pShape.PlaceholderFormat.ContainedType = MsoShapeType.msoPicture Then
                     If pShape.HasTextFrame = False Then
-                        NewFileName = Format(PictureLoopCount, "00")
+                        FileNumber = Format(PictureLoopCount, "00")
                         ' Same resize, export and restore sequence as for plain pictures.
                         pShape.LockAspectRatio = MsoTriState.msoTrue
-                        wTopLeft = pShape.Width
+                        savedWidth = pShape.Width
                         pShape.ScaleHeight(1.0, MsoTriState.msoTrue, MsoScaleFrom.msoScaleFromTopLeft)
-                        pShape.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName,
+                        pShape.Export(NewFilePath & zFileName.Text & FileNumber & wrdDocs.extFormatName,
                             wrdDocs.extFormat, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
                         PictureLoopCount = PictureLoopCount + 1
-                        pShape.Width = wTopLeft
+                        pShape.Width = savedWidth
                     End If
                 End If
             End If
@@ -372,7 +372,7 @@ Public Class frmSlidePicSave
     ' Check each table
     ' **********************************************************************************
     Private Sub Shapes_Table(ByRef pSlide As PowerPoint.Slide)
-        Dim wTopLeft As Single
+        Dim savedWidth As Single
         Dim pShape As PowerPoint.Shape
 
         For Each pShape In pSlide.Shapes
@@ -380,23 +380,23 @@ Public Class frmSlidePicSave
             ' HasTable also catches tables whose shape type is not msoTable. The placeholder
             ' branch is reached only when both tests fail.
             If pShape.Type = MsoShapeType.msoTable OrElse pShape.HasTable = MsoTriState.msoTrue Then
-                NewFileName = Format(PictureLoopCount, "00")
+                FileNumber = Format(PictureLoopCount, "00")
                 pShape.LockAspectRatio = MsoTriState.msoTrue
-                wTopLeft = pShape.Width
-                pShape.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName,
+                savedWidth = pShape.Width
+                pShape.Export(NewFilePath & zFileName.Text & FileNumber & wrdDocs.extFormatName,
                              wrdDocs.extFormat, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
                 PictureLoopCount = PictureLoopCount + 1
-                pShape.Width = wTopLeft
+                pShape.Width = savedWidth
 
             ElseIf pShape.Type = MsoShapeType.msoPlaceholder Then
                 If pShape.PlaceholderFormat.ContainedType = MsoShapeType.msoTable Then
-                    NewFileName = Format(PictureLoopCount, "00")
+                    FileNumber = Format(PictureLoopCount, "00")
                     pShape.LockAspectRatio = MsoTriState.msoTrue
-                    wTopLeft = pShape.Width
-                    pShape.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName,
+                    savedWidth = pShape.Width
+                    pShape.Export(NewFilePath & zFileName.Text & FileNumber & wrdDocs.extFormatName,
                         wrdDocs.extFormat, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
                     PictureLoopCount = PictureLoopCount + 1
-                    pShape.Width = wTopLeft
+                    pShape.Width = savedWidth
                 End If
             End If
         Next
@@ -407,30 +407,30 @@ Public Class frmSlidePicSave
     ' Check each chart
     ' **********************************************************************************
     Private Sub Shapes_Chart(ByRef pSlide As PowerPoint.Slide)
-        Dim wTopLeft As Single
+        Dim savedWidth As Single
         Dim pShape As PowerPoint.Shape
 
         For Each pShape In pSlide.Shapes
             ' HasChart also catches charts whose shape type is not msoChart. The placeholder
             ' branch is reached only when both tests fail.
             If pShape.Type = MsoShapeType.msoChart OrElse pShape.HasChart = MsoTriState.msoTrue Then
-                NewFileName = Format(PictureLoopCount, "00")
+                FileNumber = Format(PictureLoopCount, "00")
                 pShape.LockAspectRatio = MsoTriState.msoTrue
-                wTopLeft = pShape.Width
-                pShape.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName,
+                savedWidth = pShape.Width
+                pShape.Export(NewFilePath & zFileName.Text & FileNumber & wrdDocs.extFormatName,
                              wrdDocs.extFormat, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
                 PictureLoopCount = PictureLoopCount + 1
-                pShape.Width = wTopLeft
+                pShape.Width = savedWidth
 
             ElseIf pShape.Type = MsoShapeType.msoPlaceholder Then
                 If pShape.PlaceholderFormat.ContainedType = MsoShapeType.msoChart Then
-                    NewFileName = Format(PictureLoopCount, "00")
+                    FileNumber = Format(PictureLoopCount, "00")
                     pShape.LockAspectRatio = MsoTriState.msoTrue
-                    wTopLeft = pShape.Width
-                    pShape.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName,
+                    savedWidth = pShape.Width
+                    pShape.Export(NewFilePath & zFileName.Text & FileNumber & wrdDocs.extFormatName,
                         wrdDocs.extFormat, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
                     PictureLoopCount = PictureLoopCount + 1
-                    pShape.Width = wTopLeft
+                    pShape.Width = savedWidth
                 End If
             End If
         Next
@@ -441,28 +441,28 @@ Public Class frmSlidePicSave
     ' Check each smartart
     ' **********************************************************************************
     Private Sub Shapes_SmartArt(ByRef pSlide As PowerPoint.Slide)
-        Dim wTopLeft As Single
+        Dim savedWidth As Single
         Dim pShape As PowerPoint.Shape
 
         For Each pShape In pSlide.Shapes
             If pShape.Type = MsoShapeType.msoSmartArt Then
-                NewFileName = Format(PictureLoopCount, "00")
+                FileNumber = Format(PictureLoopCount, "00")
                 pShape.LockAspectRatio = MsoTriState.msoTrue
-                wTopLeft = pShape.Width
-                pShape.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName,
+                savedWidth = pShape.Width
+                pShape.Export(NewFilePath & zFileName.Text & FileNumber & wrdDocs.extFormatName,
                              wrdDocs.extFormat, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
                 PictureLoopCount = PictureLoopCount + 1
-                pShape.Width = wTopLeft
+                pShape.Width = savedWidth
 
             ElseIf pShape.Type = MsoShapeType.msoPlaceholder Then
                 If pShape.PlaceholderFormat.ContainedType = MsoShapeType.msoSmartArt Then
-                    NewFileName = Format(PictureLoopCount, "00")
+                    FileNumber = Format(PictureLoopCount, "00")
                     pShape.LockAspectRatio = MsoTriState.msoTrue
-                    wTopLeft = pShape.Width
-                    pShape.Export(NewFilePath & zFileName.Text & NewFileName & wrdDocs.extFormatName,
+                    savedWidth = pShape.Width
+                    pShape.Export(NewFilePath & zFileName.Text & FileNumber & wrdDocs.extFormatName,
                         wrdDocs.extFormat, 0, 0, PowerPoint.PpExportMode.ppRelativeToSlide)
                     PictureLoopCount = PictureLoopCount + 1
-                    pShape.Width = wTopLeft
+                    pShape.Width = savedWidth
                 End If
             End If
         Next
@@ -477,15 +477,15 @@ Public Class frmSlidePicSave
         ' Only the part after the last separator is checked against invalid file name characters,
         ' and the rest against invalid path characters. So "Pics\Big" passes, with name "Big" and
         ' directory "Pics".
-        Dim dummy As String = System.IO.Path.GetFileName(fileNameAndPath)
-        Dim dummyPath As String = System.IO.Path.GetDirectoryName(fileNameAndPath)
+        Dim fileName As String = System.IO.Path.GetFileName(fileNameAndPath)
+        Dim directoryName As String = System.IO.Path.GetDirectoryName(fileNameAndPath)
 
         For Each badChar As Char In System.IO.Path.GetInvalidFileNameChars
-            If dummy.Contains(badChar) Then Return False
+            If fileName.Contains(badChar) Then Return False
         Next
 
         For Each badChar As Char In System.IO.Path.GetInvalidPathChars
-            If dummyPath.Contains(badChar) Then Return False
+            If directoryName.Contains(badChar) Then Return False
         Next
 
         Return True
@@ -495,7 +495,7 @@ Public Class frmSlidePicSave
     ' **********************************************************************************
     ' Clear and set the tags
     ' **********************************************************************************
-    Private Sub ClearAndSetTags(ByVal PSlider As PowerPoint.SlideRange)
+    Private Sub ClearAndSetTags(ByVal pSlideRange As PowerPoint.SlideRange)
         Dim i As Integer = 0
 
         ' Clean out all tags 
@@ -506,11 +506,11 @@ Public Class frmSlidePicSave
         Next
 
         ' Set tag for slides in the range
-        For i = 1 To PSlider.Count
+        For i = 1 To pSlideRange.Count
             ' Without a license, the tag is added before the count check, so the sixth selected
             ' slide is still tagged. At most six selected slides are exported, and any slides
             ' after that stay untagged once the message is shown.
-            PSlider.Item(i).Tags.Add("PICSAVE", "YES")
+            pSlideRange.Item(i).Tags.Add("PICSAVE", "YES")
 
 
             ' Limit the number of slides which can be queued concurrently
@@ -528,7 +528,7 @@ Public Class frmSlidePicSave
     ' **********************************************************************************
     ' Help
     ' **********************************************************************************
-    Private Sub btnHelp3_Click(sender As Object, e As EventArgs) Handles PictureBox1.Click
+    Private Sub PictureBox1_Click(sender As Object, e As EventArgs) Handles PictureBox1.Click
         Dim dlg As New frmHelp
 
         dlg.Text = Resources.ResourceStrings.rLbl_Group6 & " > " & Resources.ResourceStrings.rLbl_Save_Button
