@@ -1,5 +1,5 @@
 ' Proofing language, save as picture files, link pictures and insert pictures, each from its
-' ThisAddin command (issue 4 jobs 5-8).
+' ThisAddin command.
 Imports System.Drawing
 Imports System.Windows.Forms
 Imports FileDialog = Microsoft.Office.Core.FileDialog
