@@ -104,7 +104,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
         Friend Items As List(Of Shape)
         Friend Src As String
         Friend Data As Byte()
-        Private _w, _h, _oh As Single
+        Private _w, _h, _originalHeight As Single
 
         Friend Sub New(slide As Slide, group As Shape)
             Me.Slide = slide
@@ -245,7 +245,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
 
         Public Sub ScaleHeight(Factor As Single, RelativeToOriginalSize As MsoTriState, Optional fScale As MsoScaleFrom = MsoScaleFrom.msoScaleFromTopLeft)
             Dim w = _w, h = _h
-            Height = Factor * If(RelativeToOriginalSize = MsoTriState.msoFalse, h, _oh)
+            Height = Factor * If(RelativeToOriginalSize = MsoTriState.msoFalse, h, _originalHeight)
             Left += (w - _w) * fScale / 2
             Top += (h - _h) * fScale / 2
         End Sub
@@ -262,7 +262,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
             Top = y
             _w = w
             _h = h
-            _oh = h
+            _originalHeight = h
         End Sub
 
         ''' <summary>The text of the shape, its table cells and its group items, one per paragraph.</summary>
@@ -303,7 +303,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
             s.Place(Val(x.@x), Val(x.@y), Val(x.@w), Val(x.@h))
             If x.@data IsNot Nothing Then s.Data = Convert.FromBase64String(x.@data)
             s.Tags.Load(x)
-            If x.Element("text") IsNot Nothing OrElse {1, 2, 4, 17}.Contains(s.Content) Then
+            If x.Element("text") IsNot Nothing OrElse {MsoShapeType.msoAutoShape, MsoShapeType.msoCallout, MsoShapeType.msoComment, MsoShapeType.msoTextBox}.Contains(s.Content) Then
                 s.Frame = New TextFrame(s)
                 s.Frame.Load(x.Element("text"))
             End If
