@@ -178,7 +178,7 @@ Public Class DocumentTests
 
         Assert.Equal({"1", "1", "2", "", "1"}, Pres.Slides.Select(Function(s) s.Tags("gPGBmkNbr")))
         Dim text = Doc().Content.Text
-        Assert.Equal(3, text.Count(Function(c) c = ChrW(12)))
+        Assert.Equal(3, text.Count(Function(c) c = vbFormFeed))
         Assert.Equal({"Read 1", "Read 2", "Read 3", "Read 5"}, text.Split(vbCr).Where(Function(l) l.StartsWith("Read") OrElse l.StartsWith("Say")))
         Assert.DoesNotContain(CStr(ChrW(1)), text)
         Assert.DoesNotContain(Resources.ResourceStrings.cMsg_Slide & " 1", text)

@@ -116,7 +116,7 @@ Public Class WordJobsTests
     End Function
 
     Private Shared Function Cell(t As W.Table, r As Integer, c As Integer) As String
-        Return t.Cell(r, c).Range.Text.TrimEnd(ChrW(7)).TrimEnd(ChrW(13))
+        Return t.Cell(r, c).Range.Text.TrimEnd(ChrW(7)).TrimEnd(vbCr)
     End Function
 
     Private Shared Function Rows(t As W.Table) As String()

@@ -79,7 +79,7 @@ Namespace Microsoft.Office.Interop.Word
 
         ''' <summary>The text as Word gives it: cell and row ends read as Chr(13) &amp; Chr(7).</summary>
         Friend Function Shown(s As Integer, e As Integer) As String
-            Return T.ToString(s, e - s).Replace(CellMark, vbCr & ChrW(7)).Replace(RowMark, vbCr & ChrW(7))
+            Return T.ToString(s, e - s).Replace(CellMark, vbCr & CellMark).Replace(RowMark, vbCr & CellMark)
         End Function
 
         ''' <summary>The text for a reader: lines, cells parted by tabs, pictures by name.</summary>
@@ -87,7 +87,7 @@ Namespace Microsoft.Office.Interop.Word
             Dim sb As New StringBuilder
             For i = s To e - 1
                 Select Case T(i)
-                    Case Cr, RowMark, ChrW(11), ChrW(12) : sb.Append(vbCrLf)
+                    Case Cr, RowMark, vbVerticalTab, vbFormFeed : sb.Append(vbCrLf)
                     Case CellMark : sb.Append(vbTab)
                     Case PicChar : If pics Then sb.Append("[" & DirectCast(F(i).V("Pic"), Picture).Name & "]")
                     Case Else : sb.Append(T(i))
@@ -98,7 +98,7 @@ Namespace Microsoft.Office.Interop.Word
 
         ''' <summary>1 + the page breaks before p.</summary>
         Friend Function Page(p As Integer) As Integer
-            Return 1 + T.ToString(0, p).Count(Function(c) c = ChrW(12))
+            Return 1 + T.ToString(0, p).Count(Function(c) c = vbFormFeed)
         End Function
 
         ''' <summary>Where the characters owned by o (always together) begin and end ({-1, -1} when none).</summary>
@@ -525,7 +525,7 @@ Namespace Microsoft.Office.Interop.Word
             End Try
             If x Is Nothing OrElse x.Name <> "wordDocument" Then
                 If bytes.Take(4096).Contains(CByte(0)) Then Throw New COMException("Word found unreadable content in " & IO.Path.GetFileName(file) & " (a format this stand-in does not read).")
-                Body.Edit(0, Body.Len, IO.File.ReadAllText(file).TrimEnd(ChrW(13), ChrW(10)))
+                Body.Edit(0, Body.Len, IO.File.ReadAllText(file).TrimEnd(vbCr, vbLf))
                 Return
             End If
             TrackRevisions = CBool(x.Attribute("trackRevisions"))

@@ -481,7 +481,7 @@ Namespace Microsoft.Office.Interop.Word
 
         ''' <summary>Word's special characters: ^p paragraph, ^t tab, ^g picture, ^l line break, ^m page break.</summary>
         Private Shared Function Code(t As String) As String
-            Return t.Replace("^^", ChrW(0)).Replace("^p", vbCr).Replace("^t", vbTab).Replace("^g", Story.PicChar).Replace("^l", ChrW(11)).Replace("^m", ChrW(12)).Replace(ChrW(0), "^")
+            Return t.Replace("^^", vbNullChar).Replace("^p", vbCr).Replace("^t", vbTab).Replace("^g", Story.PicChar).Replace("^l", vbVerticalTab).Replace("^m", vbFormFeed).Replace(vbNullChar, "^")
         End Function
     End Class
 
