@@ -74,7 +74,7 @@ Namespace Microsoft.Office.Interop.Word
         End Property
 
         Public Function GetEnumerator() As IEnumerator(Of HeaderFooter) Implements IEnumerable(Of HeaderFooter).GetEnumerator
-            Return {1, 2, 3}.Select(Function(i) Item(CType(i, WdHeaderFooterIndex))).GetEnumerator()
+            Return {WdHeaderFooterIndex.wdHeaderFooterPrimary, WdHeaderFooterIndex.wdHeaderFooterFirstPage, WdHeaderFooterIndex.wdHeaderFooterEvenPages}.Select(Function(i) Item(i)).GetEnumerator()
         End Function
 
         Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
@@ -158,8 +158,7 @@ Namespace Microsoft.Office.Interop.Word
         End Sub
 
         Friend Function ToXml() As XElement
-            Dim x = Kept.Save("shape", Me)
-            Return x
+            Return Kept.Save("shape", Me)
         End Function
 
         Friend Shared Function FromXml(x As XElement, owner As Shapes) As Shape
