@@ -29,8 +29,7 @@ Public Module Dialogs
 
     ''' <summary>Clicks the window's button whose text, without its access key, is the one given.</summary>
     Public Sub Click(f As Form, buttonText As String)
-        Dim button = All(f).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = buttonText)
-        button.PerformClick()
+        All(f).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = buttonText).PerformClick()
     End Sub
 
     Public Function All(c As Control) As IEnumerable(Of Control)

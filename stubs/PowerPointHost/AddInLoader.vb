@@ -23,7 +23,7 @@ Public Class AddInLoader
             Return Nothing
         End Try
         Dim startup = asm.GetTypes().First(Function(t) t.GetCustomAttributes(GetType(StartupObjectAttribute), False).Any())
-        Dim addIn = CType(Activator.CreateInstance(startup, factory, CType(Me, IServiceProvider)), AddInBase)
+        Dim addIn = CType(Activator.CreateInstance(startup, factory, Me), AddInBase)
         Dim entry = CType(addIn, IEntryPoint)
         entry.Initialize()
         entry.InitializeDataBindings()
