@@ -170,9 +170,9 @@ Partial Public Class frmDocCreate
         Try
             'Start Creating our document. settings dialog is still visible, in the background, unless promped on error. Or accidentally on purpose.
             'Add the comment for the document type to build some form of structure
-            _presentation.Slides(1).Tags.Add(REGSYS_DOCTYPE, REGSYS_DOCTYPEGEORGE)
+            _presentation.Slides(1).Tags.Add(REGSYS_DOCTYPE, REGSYS_DOCTYPESELLEDOR)
             'If grace then add a comment that it must not be modified by grace
-            If ProductName = REGSYS_GRACE Then _presentation.Slides(1).Tags.Add(REGSYS_GRACE, REGSYS_DOCTYPEGEORGE) 'Can't be modified by grace
+            If ProductName = REGSYS_GRACE Then _presentation.Slides(1).Tags.Add(REGSYS_GRACE, REGSYS_DOCTYPESELLEDOR) 'Can't be modified by grace
             'Add title comment
             wrdDocs.PresentationName = Me.TextBox_Doc_Title.Text
             'Add sub title comment
@@ -186,7 +186,7 @@ Partial Public Class frmDocCreate
                 'Has it already been done?
                 If _presentation.Slides(1).Tags(REGSYS_SUBTITLE) <> wrdDocs.PresentationSubtitle Then _presentation.Slides(1).Tags.Add(REGSYS_SUBTITLE, wrdDocs.PresentationSubtitle)
             End If
-            _presentation.Slides(1).Tags.Add(REGSYS_CONTRIBUTOR, _selectionItems(2))
+            _presentation.Slides(1).Tags.Add(REGSYS_COVERPAGE, _selectionItems(2))
             'Add the cover page preference
             If Me.ChkBoxCoverPage.Checked = True Then
                 wrdDocs.CoverPage = True
@@ -203,16 +203,16 @@ Partial Public Class frmDocCreate
                 ThisAddin.sFile = REGSYS_TEMPLATEP
             ElseIf Me.Button_Orientation_Landscape.Checked = True Then
                 wrdDocs.docLayout = 3 'Landscape
-                ThisAddin.sFile = REGSYS_TEMplATEL
+                ThisAddin.sFile = REGSYS_TEMPLATEL
             End If
-            'Add notes language
-            _presentation.Slides(1).Tags.Add(REGSYS_LANGUAGE, _selectionItems(4))
             'Add organization
-            _presentation.Slides(1).Tags.Add(REGSYS_ORGANIZATION, _selectionItems(6))
-            'Add address
-            _presentation.Slides(1).Tags.Add(REGSYS_ADDR, _selectionItems(7))
-            'Add telephone
-            _presentation.Slides(1).Tags.Add(REGSYS_TEL, _selectionItems(8))
+            _presentation.Slides(1).Tags.Add(REGSYS_ORGANIZATION, _selectionItems(4))
+            'Add hidden slide preference
+            _presentation.Slides(1).Tags.Add(REGSYS_HIDESLIDE, _selectionItems(6))
+            'Add hidden notes preference
+            _presentation.Slides(1).Tags.Add(REGSYS_HIDENOTE, _selectionItems(7))
+            'Add hidden capture preference
+            _presentation.Slides(1).Tags.Add(REGSYS_HIDECAPTURE, _selectionItems(8))
             'Can always surpress this info. Used to enable PowerPoint elements that are not supported in some versions of office...
             'Using presets (such as not printing the presenter notes)
 
@@ -229,12 +229,12 @@ Partial Public Class frmDocCreate
 
             'Add these now as we have more info...
 
-            'Add marker preference
-            _presentation.Slides(1).Tags.Add(REGSYS_MARKERS, _selectionItems(11))
-            'Add date preference
-            _presentation.Slides(1).Tags.Add(REGSYS_DATES, _selectionItems(12))
-            'Add selective layout
-            _presentation.Slides(1).Tags.Add(REGSYS_LAYOUTS, _selectionItems(14))
+            'Add presenter only preference
+            _presentation.Slides(1).Tags.Add(REGSYS_PRESENTERONLY, _selectionItems(11))
+            'Add participant only preference
+            _presentation.Slides(1).Tags.Add(REGSYS_PARTICIPANTONLY, _selectionItems(12))
+            'Add producer only preference
+            _presentation.Slides(1).Tags.Add(REGSYS_PRODUCERONLY, _selectionItems(14))
             'Add the who is responsible to see info
             'Initialise setting for all
             wrdDocs.PresenterOnlyNotes = False
@@ -249,7 +249,7 @@ Partial Public Class frmDocCreate
             'Add producer
             If Me.ChkBoxProducer.Checked = True Then wrdDocs.ProducerOnlyNotes = True
             'Add truly, fully, completely, utterly, absolutely correct method...
-            _presentation.Slides(1).Tags.Add(REGSYS_RESPONSIBLEFOR, _selectionItems(13))
+            _presentation.Slides(1).Tags.Add(REGSYS_PRESENTERTIME, _selectionItems(13))
             'Add time preference
             wrdDocs.PresenterTime = False
             If Me.ChkBoxTime.Checked = True Then wrdDocs.PresenterTime = True
@@ -286,19 +286,14 @@ Partial Public Class frmDocCreate
                 wrdDocs.strFormat = ImgTIF
             End If
 
-            'Add What chapters were selected. They cannot be changed after the build has gone ahead, to ensure 
-            'The possible duplicates.
-            'If no selection if specified, create all
+            'Add the default layout that was selected.
+            'If no layout is specified, use this one
             If _selectionItems(5) = "" Then _selectionItems(5) = "10064"
-            'All Chapters pool / require, the toc, before it is checked.
-            _presentation.Slides(1).Tags.Add(REGSYS_CHAPTERS, _selectionItems(5))
-            'Set file as modied during creation of file. This surpresses alerts that it has been modified, during any faulty Office/Windows installations
-            'or promting by the users other software that may/will auto save the document without the users knowledge.
-            'This will allow the framework to correct any problems. When the document is fully created, the file flag will be set to false.
+            _presentation.Slides(1).Tags.Add(REGSYS_LAYOUTDEFAULT, _selectionItems(5))
+            'Every slide gets the default layout too.
             For i As Integer = 1 To _presentation.Slides.Count
-                ' Slides is 1-based, so the loop runs from 1 to Count. Every slide gets the same
-                ' chapter selection value as its modification tag.
-                _presentation.Slides(i).Tags.Add(REGSYS_MODIFICATION, _selectionItems(5))
+                ' Slides is 1-based, so the loop runs from 1 to Count.
+                _presentation.Slides(i).Tags.Add(REGSYS_LAYOUTDEFAULT, _selectionItems(5))
             Next i
             'Add number of selected layouts to registry
             _presentation.Slides(1).Tags.Add(REGSYS_SELECTIVE, _intStateC.ToString)
@@ -363,12 +358,12 @@ Partial Public Class frmDocCreate
             str2 = Replace(s, ResourceStrings.Doc_LayoutSelective, "", 1, -1, CompareMethod.Binary) 'remove layout selective text
             ' With no comma, LastIndexOf gives -1 and Strings.Left raises an error for a negative
             ' length. On Error Resume Next then leaves str2 as the whole label-stripped text.
-            str2 = Strings.Left(str2, str2.LastIndexOf(CHART_COMMA))
+            str2 = Strings.Left(str2, str2.LastIndexOf(COMMA))
             str = Trim(str2)
         Else
             ' Takes the length after the last comma: for "2-4,Intro", 9 - 3 - 1 = 5 gives "Intro".
             ' With no comma, LastIndexOf is -1, so the whole string is returned.
-            str2 = Strings.Right(s, Len(s) - s.LastIndexOf(CHART_COMMA) - 1)
+            str2 = Strings.Right(s, Len(s) - s.LastIndexOf(COMMA) - 1)
             str = Trim(str2)
         End If
         Return str
