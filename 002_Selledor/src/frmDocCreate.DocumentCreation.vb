@@ -139,31 +139,31 @@ Partial Public Class frmDocCreate
     End Sub
     Private Sub ShowTopicsHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpOnTopics.Click
         'Provide help on topic markers
-        Dim newMDIChild As New frmHelp
-        newMDIChild.Text = ResourceStrings.Help_WithTopicMarkers
-        newMDIChild.RichTextBox1.Text = ResourceStrings.Help_WithTopicMarkersText
-        newMDIChild.Show() 'Show new child
+        Dim helpForm As New frmHelp
+        helpForm.Text = ResourceStrings.Help_WithTopicMarkers
+        helpForm.RichTextBox1.Text = ResourceStrings.Help_WithTopicMarkersText
+        helpForm.Show() 'Show new child
     End Sub
     Private Sub ShowImagesHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpOnImages.Click
         'Provide help on images
-        Dim newMDIChild As New frmHelp
-        newMDIChild.Text = ResourceStrings.Help_WithImages
-        newMDIChild.RichTextBox1.Text = ResourceStrings.Help_WithImagesText
-        newMDIChild.Show() 'Show new child
+        Dim helpForm As New frmHelp
+        helpForm.Text = ResourceStrings.Help_WithImages
+        helpForm.RichTextBox1.Text = ResourceStrings.Help_WithImagesText
+        helpForm.Show() 'Show new child
     End Sub
     Private Sub ShowLayoutsHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpOnLayout.Click
         'Provide help on layout
-        Dim newMDIChild As New frmHelp
-        newMDIChild.Text = ResourceStrings.Help_WithLayouts
-        newMDIChild.RichTextBox1.Text = ResourceStrings.Help_WithLayoutsText
-        newMDIChild.Show() 'Show new child
+        Dim helpForm As New frmHelp
+        helpForm.Text = ResourceStrings.Help_WithLayouts
+        helpForm.RichTextBox1.Text = ResourceStrings.Help_WithLayoutsText
+        helpForm.Show() 'Show new child
     End Sub
     Private Sub ShowRemovalHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpOnRemove.Click
         'Help with selective layouts
-        Dim newMDIChild As New frmHelp
-        newMDIChild.Text = ResourceStrings.Help_WithRemoval
-        newMDIChild.RichTextBox1.Text = ResourceStrings.Help_WithRemovalText
-        newMDIChild.Show() 'Show new child
+        Dim helpForm As New frmHelp
+        helpForm.Text = ResourceStrings.Help_WithRemoval
+        helpForm.RichTextBox1.Text = ResourceStrings.Help_WithRemovalText
+        helpForm.Show() 'Show new child
     End Sub
     Private Sub CreateDocument(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Continue_Settings.Click
         'Create the document
@@ -341,12 +341,12 @@ Partial Public Class frmDocCreate
     Private Sub VerifyTags(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_TOC_Markers.Click
         Me.Hide()
         'Add index numbers
-        Dim Tag As New frmTags
-        Tag.MsgText.Text = ResourceStrings.frmTags_Verify
-        ' ShowDialog blocks until the tags window closes. Only after that is _flagB set and this
-        ' form shown again.
-        Tag.ShowDialog()
-        _flagB = True
+        Dim tagsForm As New frmTags
+        tagsForm.MsgText.Text = ResourceStrings.frmTags_Verify
+        ' ShowDialog blocks until the tags window closes. Only after that is _tagsVerified set and
+        ' this form shown again.
+        tagsForm.ShowDialog()
+        _tagsVerified = True
         MyBase.Show()
     End Sub
 #Region "Helper Functions"

@@ -37,21 +37,21 @@ Partial Public Class frmDocCreate
         MsgText.Text = StringLookup.StringLookup.GetString(28574)
         MsgText.ForeColor = Color.Blue
         On Error Resume Next
-        Dim Popthis As String
+        Dim layoutNumber As String
         If Button_Lay_Default.Checked Then
             _intStateD = ListBox2.SelectedIndex
             TextBox_DefaultLayout.Text = _intStateD + 1
-            Popthis = Format(_intStateD + 1, StringLookup.StringLookup.GetString(28646))
+            layoutNumber = Format(_intStateD + 1, StringLookup.StringLookup.GetString(28646))
         Else
             _intStateD = ListBox2.SelectedIndex
             TextBox_SelectiveLayout.Text = _intStateD + 1
-            Popthis = Format(_intStateD + 1, StringLookup.StringLookup.GetString(28646))
+            layoutNumber = Format(_intStateD + 1, StringLookup.StringLookup.GetString(28646))
         End If
 
         ' The resource name is the looked-up prefix plus the one-based layout number in the
         ' looked-up format. ResourceManager.GetObject returns Nothing for an unknown name, which
         ' clears the preview.
-        PictureBox3.Image = ResourceStrings.ResourceManager.GetObject(StringLookup.StringLookup.GetString(28654) & Popthis)
+        PictureBox3.Image = ResourceStrings.ResourceManager.GetObject(StringLookup.StringLookup.GetString(28654) & layoutNumber)
         ' The preview caption comes from _layoutLabels2, while the summary uses _layoutLabels, so
         ' both arrays must keep the same 18-entry order.
         Label3.Text = _layoutLabels2(_intStateD)
@@ -82,9 +82,9 @@ Partial Public Class frmDocCreate
     ''' Fills exactly 18 entries so a ListBox2 index equals a layout index into both label arrays.
     ''' </summary>
     Private Sub FillLayoutList()
-        Dim O As Integer
-        For O = 0 To 17
-            ListBox2.Items.Add(StringLookup.StringLookup.GetString(26954) & O + 1)
+        Dim i As Integer
+        For i = 0 To 17
+            ListBox2.Items.Add(StringLookup.StringLookup.GetString(26954) & i + 1)
         Next
     End Sub
 

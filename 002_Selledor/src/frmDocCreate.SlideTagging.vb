@@ -18,7 +18,7 @@ Partial Public Class frmDocCreate
         ItemArray = Split(rng, ",", -1, CompareMethod.Text)
 
         Dim i As Integer
-        Dim TheString As Integer = 1
+        Dim slideNumber As Integer = 1
         i = 0
         Dim L As Integer
 
@@ -28,14 +28,14 @@ Partial Public Class frmDocCreate
         Do Until i = L
 
             ' An item that is no number stays 0 and tags nothing.
-            TheString = 0
-            TheString = (ItemArray(i))
+            slideNumber = 0
+            slideNumber = (ItemArray(i))
 
-            If TheString <> 0 Then
+            If slideNumber <> 0 Then
 
                 ' Slide numbers are one-based, so Count + 1 is the first out-of-range value.
-                If TheString < _presentation.Slides.Count + 1 Then
-                    _presentation.Slides(TheString).Tags.Add("docreference", rf)
+                If slideNumber < _presentation.Slides.Count + 1 Then
+                    _presentation.Slides(slideNumber).Tags.Add("docreference", rf)
                 End If
 
             End If

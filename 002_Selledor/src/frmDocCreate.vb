@@ -30,7 +30,7 @@ Partial Public Class frmDocCreate
 #End Region
 #Region "Temporary_Variables"
     Private _flagA As Boolean
-    Private _flagB As Boolean
+    Private _tagsVerified As Boolean
     ''' <summary>
     ''' VB array bounds are upper indices, so this holds 1000 entries, indexed 0 to 999.
     ''' </summary>
