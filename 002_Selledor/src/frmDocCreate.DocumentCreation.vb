@@ -35,9 +35,9 @@ Partial Public Class frmDocCreate
                 Me.TextBox_SelectiveLayout.Text = ""
                 Me.MsgText.Text = ResourceStrings.cMsg_ActionSuccessful
                 Me.MsgText.ForeColor = Color.Blue
-                ' Keeps the count in step with the list, since CreateDocument writes _intStateC as
-                ' the REGSYS_SELECTIVE tag and loops that many times.
-                _intStateC = (_intStateC - 1) 'We have one less layout now
+                ' Keeps the count in step with the list, since CreateDocument writes _selectiveCount
+                ' as the REGSYS_SELECTIVE tag and loops that many times.
+                _selectiveCount = (_selectiveCount - 1) 'We have one less layout now
             End If
         End If
     End Sub
@@ -296,11 +296,11 @@ Partial Public Class frmDocCreate
                 _presentation.Slides(i).Tags.Add(REGSYS_LAYOUTDEFAULT, _selectionItems(5))
             Next i
             'Add number of selected layouts to registry
-            _presentation.Slides(1).Tags.Add(REGSYS_SELECTIVE, _intStateC.ToString)
+            _presentation.Slides(1).Tags.Add(REGSYS_SELECTIVE, _selectiveCount.ToString)
             'Have we selected any layouts in the quick build?
-            If _intStateC > 0 Then
+            If _selectiveCount > 0 Then
                 'Yes so lets get going
-                For _intStateA = 1 To _intStateC
+                For _intStateA = 1 To _selectiveCount
                     'Lets add the selective layout preferences
                     _presentation.Slides(1).Tags.Add(REGSYS_SELECTIVE + _intStateA.ToString, _selectionItems(14 + _intStateA))
                     'Lets do the file rename

@@ -201,17 +201,17 @@ Partial Public Class frmDocCreate
             ' An empty count tag gives 0. A non-numeric value makes CInt throw, and the Catch
             ' reports it.
             If _presentation.Slides(1).Tags(StringLookup.StringLookup.GetString(22312)) <> Nothing Then
-               _intStateC = CInt(_presentation.Slides(1).Tags(StringLookup.StringLookup.GetString(22312)))
+               _selectiveCount = CInt(_presentation.Slides(1).Tags(StringLookup.StringLookup.GetString(22312)))
             Else
-               _intStateC = 0
+               _selectiveCount = 0
             End If
 
-            If _intStateC > 0 Then
+            If _selectiveCount > 0 Then
 
                ' Extra entries start after index 14. A count of 3 reads the keys ending in "1",
                ' "2" and "3" into indices 15 to 17, so _selectionItems must be large enough for 15
                ' plus the count. After the loop _intStateA holds the count plus one.
-               For _intStateA = 1 To _intStateC
+               For _intStateA = 1 To _selectiveCount
                   _selectionItems(14 + _intStateA) = _presentation.Slides(1).Tags(StringLookup.StringLookup.GetString(22360) & _intStateA.ToString())
                   ListBox1.Items.Add(_selectionItems(14 + _intStateA))
                Next

@@ -400,7 +400,7 @@ Partial Public Class frmDocCreate
         TextBox_SelectiveLayout.Text = Nothing
         TextBox_Selective_Slides.Focus()
         ' Counts the selective layout entries added so far.
-        _intStateC += 1
+        _selectiveCount += 1
         _intStateD = -1
     End Sub
 

@@ -17,7 +17,7 @@ Partial Public Class frmDocCreate
 #Region "Object_Initialize"
     Private _intStateA As Integer
     Private _intStateB As Integer
-    Private _intStateC As Integer
+    Private _selectiveCount As Integer
     Private _intStateD As Integer
     ''' <summary>
     ''' Field initializers run before the constructor body, so this reference is taken once when the
