@@ -269,19 +269,19 @@ Partial Public Class frmDocCreate
             ' These three checks run in turn, so if more than one format were checked, the last
             ' one, TIF, would decide. With none checked, the helper keeps its earlier values.
             If Me.ButtonJPG.Checked = True Then
-                wrdDocs.extFormat = 17
+                wrdDocs.extFormat = PowerPoint.PpSaveAsFileType.ppSaveAsJPG
                 wrdDocs.extFormatName = FExtJPG
                 wrdDocs.strFormat = ImgJPG
             End If
 
             If Me.ButtonPNG.Checked = True Then
-                wrdDocs.extFormat = 18
+                wrdDocs.extFormat = PowerPoint.PpSaveAsFileType.ppSaveAsPNG
                 wrdDocs.extFormatName = FExtPNG
                 wrdDocs.strFormat = ImgPNG
             End If
 
             If Me.ButtonTIF.Checked = True Then
-                wrdDocs.extFormat = 21
+                wrdDocs.extFormat = PowerPoint.PpSaveAsFileType.ppSaveAsTIF
                 wrdDocs.extFormatName = FExtTIF
                 wrdDocs.strFormat = ImgTIF
             End If
