@@ -35,10 +35,10 @@ Partial Public Class frmDocAction
 
     Private Sub OK_Button_Click(sender As Object, e As EventArgs) Handles OK_Button.Click
         If RadioButton1.Checked = True Then
-            Dim d1 As New frmDocCreate
+            Dim docCreate As New frmDocCreate
 
             ' Shown modeless; this dialog closes right after, leaving the new form open.
-            d1.Show()
+            docCreate.Show()
         Else
             Me.Hide()
             If OpenCurrentDoc() = True Then
