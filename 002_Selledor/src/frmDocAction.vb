@@ -67,7 +67,7 @@ Partial Public Class frmDocAction
     End Sub
 
 
-    ''' <summary>Declared for the build; this form of another version is opened by nothing.</summary>
+    ''' <summary>Opens no document: always returns False.</summary>
     Private Function OpenCurrentDoc() As Boolean
         Return False
     End Function
