@@ -17,7 +17,7 @@ Partial Public Class frmDocCreate
 #Region "Object_Initialize"
     Private _intStateA As Integer
     Private _intStateB As Integer
-    Private _intStateC As Integer
+    Private _selectiveCount As Integer
     Private _intStateD As Integer
     ''' <summary>
     ''' Field initializers run before the constructor body, so this reference is taken once when the
@@ -30,7 +30,7 @@ Partial Public Class frmDocCreate
 #End Region
 #Region "Temporary_Variables"
     Private _flagA As Boolean
-    Private _flagB As Boolean
+    Private _tagsVerified As Boolean
     ''' <summary>
     ''' VB array bounds are upper indices, so this holds 1000 entries, indexed 0 to 999.
     ''' </summary>

@@ -35,10 +35,10 @@ Partial Public Class frmDocAction
 
     Private Sub OK_Button_Click(sender As Object, e As EventArgs) Handles OK_Button.Click
         If RadioButton1.Checked = True Then
-            Dim d1 As New frmDocCreate
+            Dim docCreate As New frmDocCreate
 
             ' Shown modeless; this dialog closes right after, leaving the new form open.
-            d1.Show()
+            docCreate.Show()
         Else
             Me.Hide()
             If OpenCurrentDoc() = True Then
@@ -67,7 +67,7 @@ Partial Public Class frmDocAction
     End Sub
 
 
-    ''' <summary>Declared for the build; this form of another version is opened by nothing.</summary>
+    ''' <summary>Opens no document: always returns False.</summary>
     Private Function OpenCurrentDoc() As Boolean
         Return False
     End Function

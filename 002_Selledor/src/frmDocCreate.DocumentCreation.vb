@@ -35,9 +35,9 @@ Partial Public Class frmDocCreate
                 Me.TextBox_SelectiveLayout.Text = ""
                 Me.MsgText.Text = ResourceStrings.cMsg_ActionSuccessful
                 Me.MsgText.ForeColor = Color.Blue
-                ' Keeps the count in step with the list, since CreateDocument writes _intStateC as
-                ' the REGSYS_SELECTIVE tag and loops that many times.
-                _intStateC = (_intStateC - 1) 'We have one less layout now
+                ' Keeps the count in step with the list, since CreateDocument writes _selectiveCount
+                ' as the REGSYS_SELECTIVE tag and loops that many times.
+                _selectiveCount = (_selectiveCount - 1) 'We have one less layout now
             End If
         End If
     End Sub
@@ -139,40 +139,40 @@ Partial Public Class frmDocCreate
     End Sub
     Private Sub ShowTopicsHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpOnTopics.Click
         'Provide help on topic markers
-        Dim newMDIChild As New frmHelp
-        newMDIChild.Text = ResourceStrings.Help_WithTopicMarkers
-        newMDIChild.RichTextBox1.Text = ResourceStrings.Help_WithTopicMarkersText
-        newMDIChild.Show() 'Show new child
+        Dim helpForm As New frmHelp
+        helpForm.Text = ResourceStrings.Help_WithTopicMarkers
+        helpForm.RichTextBox1.Text = ResourceStrings.Help_WithTopicMarkersText
+        helpForm.Show() 'Show new child
     End Sub
     Private Sub ShowImagesHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpOnImages.Click
         'Provide help on images
-        Dim newMDIChild As New frmHelp
-        newMDIChild.Text = ResourceStrings.Help_WithImages
-        newMDIChild.RichTextBox1.Text = ResourceStrings.Help_WithImagesText
-        newMDIChild.Show() 'Show new child
+        Dim helpForm As New frmHelp
+        helpForm.Text = ResourceStrings.Help_WithImages
+        helpForm.RichTextBox1.Text = ResourceStrings.Help_WithImagesText
+        helpForm.Show() 'Show new child
     End Sub
     Private Sub ShowLayoutsHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpOnLayout.Click
         'Provide help on layout
-        Dim newMDIChild As New frmHelp
-        newMDIChild.Text = ResourceStrings.Help_WithLayouts
-        newMDIChild.RichTextBox1.Text = ResourceStrings.Help_WithLayoutsText
-        newMDIChild.Show() 'Show new child
+        Dim helpForm As New frmHelp
+        helpForm.Text = ResourceStrings.Help_WithLayouts
+        helpForm.RichTextBox1.Text = ResourceStrings.Help_WithLayoutsText
+        helpForm.Show() 'Show new child
     End Sub
     Private Sub ShowRemovalHelp(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HelpOnRemove.Click
         'Help with selective layouts
-        Dim newMDIChild As New frmHelp
-        newMDIChild.Text = ResourceStrings.Help_WithRemoval
-        newMDIChild.RichTextBox1.Text = ResourceStrings.Help_WithRemovalText
-        newMDIChild.Show() 'Show new child
+        Dim helpForm As New frmHelp
+        helpForm.Text = ResourceStrings.Help_WithRemoval
+        helpForm.RichTextBox1.Text = ResourceStrings.Help_WithRemovalText
+        helpForm.Show() 'Show new child
     End Sub
     Private Sub CreateDocument(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Continue_Settings.Click
         'Create the document
         Try
             'Start Creating our document. settings dialog is still visible, in the background, unless promped on error. Or accidentally on purpose.
             'Add the comment for the document type to build some form of structure
-            _presentation.Slides(1).Tags.Add(REGSYS_DOCTYPE, REGSYS_DOCTYPEGEORGE)
+            _presentation.Slides(1).Tags.Add(REGSYS_DOCTYPE, REGSYS_DOCTYPESELLEDOR)
             'If grace then add a comment that it must not be modified by grace
-            If ProductName = REGSYS_GRACE Then _presentation.Slides(1).Tags.Add(REGSYS_GRACE, REGSYS_DOCTYPEGEORGE) 'Can't be modified by grace
+            If ProductName = REGSYS_GRACE Then _presentation.Slides(1).Tags.Add(REGSYS_GRACE, REGSYS_DOCTYPESELLEDOR) 'Can't be modified by grace
             'Add title comment
             wrdDocs.PresentationName = Me.TextBox_Doc_Title.Text
             'Add sub title comment
@@ -186,7 +186,7 @@ Partial Public Class frmDocCreate
                 'Has it already been done?
                 If _presentation.Slides(1).Tags(REGSYS_SUBTITLE) <> wrdDocs.PresentationSubtitle Then _presentation.Slides(1).Tags.Add(REGSYS_SUBTITLE, wrdDocs.PresentationSubtitle)
             End If
-            _presentation.Slides(1).Tags.Add(REGSYS_CONTRIBUTOR, _selectionItems(2))
+            _presentation.Slides(1).Tags.Add(REGSYS_COVERPAGE, _selectionItems(2))
             'Add the cover page preference
             If Me.ChkBoxCoverPage.Checked = True Then
                 wrdDocs.CoverPage = True
@@ -203,16 +203,16 @@ Partial Public Class frmDocCreate
                 ThisAddin.sFile = REGSYS_TEMPLATEP
             ElseIf Me.Button_Orientation_Landscape.Checked = True Then
                 wrdDocs.docLayout = 3 'Landscape
-                ThisAddin.sFile = REGSYS_TEMplATEL
+                ThisAddin.sFile = REGSYS_TEMPLATEL
             End If
-            'Add notes language
-            _presentation.Slides(1).Tags.Add(REGSYS_LANGUAGE, _selectionItems(4))
             'Add organization
-            _presentation.Slides(1).Tags.Add(REGSYS_ORGANIZATION, _selectionItems(6))
-            'Add address
-            _presentation.Slides(1).Tags.Add(REGSYS_ADDR, _selectionItems(7))
-            'Add telephone
-            _presentation.Slides(1).Tags.Add(REGSYS_TEL, _selectionItems(8))
+            _presentation.Slides(1).Tags.Add(REGSYS_ORGANIZATION, _selectionItems(4))
+            'Add hidden slide preference
+            _presentation.Slides(1).Tags.Add(REGSYS_HIDESLIDE, _selectionItems(6))
+            'Add hidden notes preference
+            _presentation.Slides(1).Tags.Add(REGSYS_HIDENOTE, _selectionItems(7))
+            'Add hidden capture preference
+            _presentation.Slides(1).Tags.Add(REGSYS_HIDECAPTURE, _selectionItems(8))
             'Can always surpress this info. Used to enable PowerPoint elements that are not supported in some versions of office...
             'Using presets (such as not printing the presenter notes)
 
@@ -229,12 +229,12 @@ Partial Public Class frmDocCreate
 
             'Add these now as we have more info...
 
-            'Add marker preference
-            _presentation.Slides(1).Tags.Add(REGSYS_MARKERS, _selectionItems(11))
-            'Add date preference
-            _presentation.Slides(1).Tags.Add(REGSYS_DATES, _selectionItems(12))
-            'Add selective layout
-            _presentation.Slides(1).Tags.Add(REGSYS_LAYOUTS, _selectionItems(14))
+            'Add presenter only preference
+            _presentation.Slides(1).Tags.Add(REGSYS_PRESENTERONLY, _selectionItems(11))
+            'Add participant only preference
+            _presentation.Slides(1).Tags.Add(REGSYS_PARTICIPANTONLY, _selectionItems(12))
+            'Add producer only preference
+            _presentation.Slides(1).Tags.Add(REGSYS_PRODUCERONLY, _selectionItems(14))
             'Add the who is responsible to see info
             'Initialise setting for all
             wrdDocs.PresenterOnlyNotes = False
@@ -249,7 +249,7 @@ Partial Public Class frmDocCreate
             'Add producer
             If Me.ChkBoxProducer.Checked = True Then wrdDocs.ProducerOnlyNotes = True
             'Add truly, fully, completely, utterly, absolutely correct method...
-            _presentation.Slides(1).Tags.Add(REGSYS_RESPONSIBLEFOR, _selectionItems(13))
+            _presentation.Slides(1).Tags.Add(REGSYS_PRESENTERTIME, _selectionItems(13))
             'Add time preference
             wrdDocs.PresenterTime = False
             If Me.ChkBoxTime.Checked = True Then wrdDocs.PresenterTime = True
@@ -269,43 +269,38 @@ Partial Public Class frmDocCreate
             ' These three checks run in turn, so if more than one format were checked, the last
             ' one, TIF, would decide. With none checked, the helper keeps its earlier values.
             If Me.ButtonJPG.Checked = True Then
-                wrdDocs.extFormat = 17
+                wrdDocs.extFormat = PowerPoint.PpSaveAsFileType.ppSaveAsJPG
                 wrdDocs.extFormatName = FExtJPG
                 wrdDocs.strFormat = ImgJPG
             End If
 
             If Me.ButtonPNG.Checked = True Then
-                wrdDocs.extFormat = 18
+                wrdDocs.extFormat = PowerPoint.PpSaveAsFileType.ppSaveAsPNG
                 wrdDocs.extFormatName = FExtPNG
                 wrdDocs.strFormat = ImgPNG
             End If
 
             If Me.ButtonTIF.Checked = True Then
-                wrdDocs.extFormat = 21
+                wrdDocs.extFormat = PowerPoint.PpSaveAsFileType.ppSaveAsTIF
                 wrdDocs.extFormatName = FExtTIF
                 wrdDocs.strFormat = ImgTIF
             End If
 
-            'Add What chapters were selected. They cannot be changed after the build has gone ahead, to ensure 
-            'The possible duplicates.
-            'If no selection if specified, create all
+            'Add the default layout that was selected.
+            'If no layout is specified, use this one
             If _selectionItems(5) = "" Then _selectionItems(5) = "10064"
-            'All Chapters pool / require, the toc, before it is checked.
-            _presentation.Slides(1).Tags.Add(REGSYS_CHAPTERS, _selectionItems(5))
-            'Set file as modied during creation of file. This surpresses alerts that it has been modified, during any faulty Office/Windows installations
-            'or promting by the users other software that may/will auto save the document without the users knowledge.
-            'This will allow the framework to correct any problems. When the document is fully created, the file flag will be set to false.
+            _presentation.Slides(1).Tags.Add(REGSYS_LAYOUTDEFAULT, _selectionItems(5))
+            'Every slide gets the default layout too.
             For i As Integer = 1 To _presentation.Slides.Count
-                ' Slides is 1-based, so the loop runs from 1 to Count. Every slide gets the same
-                ' chapter selection value as its modification tag.
-                _presentation.Slides(i).Tags.Add(REGSYS_MODIFICATION, _selectionItems(5))
+                ' Slides is 1-based, so the loop runs from 1 to Count.
+                _presentation.Slides(i).Tags.Add(REGSYS_LAYOUTDEFAULT, _selectionItems(5))
             Next i
             'Add number of selected layouts to registry
-            _presentation.Slides(1).Tags.Add(REGSYS_SELECTIVE, _intStateC.ToString)
+            _presentation.Slides(1).Tags.Add(REGSYS_SELECTIVE, _selectiveCount.ToString)
             'Have we selected any layouts in the quick build?
-            If _intStateC > 0 Then
+            If _selectiveCount > 0 Then
                 'Yes so lets get going
-                For _intStateA = 1 To _intStateC
+                For _intStateA = 1 To _selectiveCount
                     'Lets add the selective layout preferences
                     _presentation.Slides(1).Tags.Add(REGSYS_SELECTIVE + _intStateA.ToString, _selectionItems(14 + _intStateA))
                     'Lets do the file rename
@@ -346,12 +341,12 @@ Partial Public Class frmDocCreate
     Private Sub VerifyTags(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_TOC_Markers.Click
         Me.Hide()
         'Add index numbers
-        Dim Tag As New frmTags
-        Tag.MsgText.Text = ResourceStrings.frmTags_Verify
-        ' ShowDialog blocks until the tags window closes. Only after that is _flagB set and this
-        ' form shown again.
-        Tag.ShowDialog()
-        _flagB = True
+        Dim tagsForm As New frmTags
+        tagsForm.MsgText.Text = ResourceStrings.frmTags_Verify
+        ' ShowDialog blocks until the tags window closes. Only after that is _tagsVerified set and
+        ' this form shown again.
+        tagsForm.ShowDialog()
+        _tagsVerified = True
         MyBase.Show()
     End Sub
 #Region "Helper Functions"
@@ -363,12 +358,12 @@ Partial Public Class frmDocCreate
             str2 = Replace(s, ResourceStrings.Doc_LayoutSelective, "", 1, -1, CompareMethod.Binary) 'remove layout selective text
             ' With no comma, LastIndexOf gives -1 and Strings.Left raises an error for a negative
             ' length. On Error Resume Next then leaves str2 as the whole label-stripped text.
-            str2 = Strings.Left(str2, str2.LastIndexOf(CHART_COMMA))
+            str2 = Strings.Left(str2, str2.LastIndexOf(COMMA))
             str = Trim(str2)
         Else
             ' Takes the length after the last comma: for "2-4,Intro", 9 - 3 - 1 = 5 gives "Intro".
             ' With no comma, LastIndexOf is -1, so the whole string is returned.
-            str2 = Strings.Right(s, Len(s) - s.LastIndexOf(CHART_COMMA) - 1)
+            str2 = Strings.Right(s, Len(s) - s.LastIndexOf(COMMA) - 1)
             str = Trim(str2)
         End If
         Return str
